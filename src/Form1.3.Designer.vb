@@ -1,0 +1,54 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TimbratureOdiernePerUtentiInOutMultisedeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LinkLabel2 As System.Windows.Forms.LinkLabel
+    Friend WithEvents GestioneLimiteTimbratureperAssociazioniPalestreEccToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents Timer8 As System.Windows.Forms.Timer
+    Friend WithEvents cboVideoSource As System.Windows.Forms.ComboBox
+    Friend WithEvents VideoSourcePlayer1 As AForge.Controls.VideoSourcePlayer
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel4 As System.Windows.Forms.LinkLabel
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents LettoreSmartCardToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AzionamentoDispositivoElettricoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Timer9 As System.Windows.Forms.Timer
+    Friend WithEvents GestioneDisplayLCDToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TextBox3 As System.Windows.Forms.TextBox
+    Friend WithEvents Timer10 As System.Windows.Forms.Timer
+    Friend WithEvents Timer11 As System.Windows.Forms.Timer
+    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents Timer12 As System.Windows.Forms.Timer
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents TextBox5 As System.Windows.Forms.TextBox
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Timer13 As System.Windows.Forms.Timer
+    Friend WithEvents Button7 As System.Windows.Forms.Button
+    Friend WithEvents Timer14 As System.Windows.Forms.Timer
+    Friend WithEvents BloccoOrariDiIngressoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Timer15 As System.Windows.Forms.Timer
+    Friend WithEvents Timer16 As System.Windows.Forms.Timer
+    Friend WithEvents OrariDiTimbraturaConsentitiPrenotatiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Timer17 As System.Windows.Forms.Timer
+    Friend WithEvents InvioDatiInOutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Timer18 As System.Windows.Forms.Timer
+    Friend WithEvents Timer19 As System.Windows.Forms.Timer
+    Friend WithEvents PCNetToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ControlloConnessioneDBToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AggiornamentoManualeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents Timer20 As System.Windows.Forms.Timer
+End Class

@@ -1,0 +1,55 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Timer21 As System.Windows.Forms.Timer
+    Friend WithEvents EsportazioneDatiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InserimentoAssenzeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
+    Friend WithEvents LetturaQRCodeTramiteWebcamToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents Timer22 As System.Windows.Forms.Timer
+    Friend WithEvents Timer23 As System.Windows.Forms.Timer
+    Friend WithEvents BackupAutomaticoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GestioneOspiteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Button8 As System.Windows.Forms.Button
+    Friend WithEvents ScadenzeEAvvisiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TimerGiorno As System.Windows.Forms.Timer
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
+    Friend WithEvents Button11 As System.Windows.Forms.Button
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Button10 As System.Windows.Forms.Button
+    Friend WithEvents TextBox8 As System.Windows.Forms.TextBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents TextBox7 As System.Windows.Forms.TextBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Button9 As System.Windows.Forms.Button
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Button12 As System.Windows.Forms.Button
+    Friend WithEvents Timer24 As System.Windows.Forms.Timer
+    Friend WithEvents Timer25 As System.Windows.Forms.Timer
+    Friend WithEvents TextBox9 As System.Windows.Forms.TextBox
+    Friend WithEvents Button13 As System.Windows.Forms.Button
+    Friend WithEvents GestioneCaricatoreToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Timer26 As System.Windows.Forms.Timer
+    Friend WithEvents Button14 As System.Windows.Forms.Button
+    Friend WithEvents Timer27 As System.Windows.Forms.Timer
+    Friend WithEvents Timer28 As System.Windows.Forms.Timer
+    Friend WithEvents TextBox10 As System.Windows.Forms.TextBox
+    Friend WithEvents Button15 As System.Windows.Forms.Button
+    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
+    Friend WithEvents Button16 As System.Windows.Forms.Button
+    Friend WithEvents Button17 As System.Windows.Forms.Button
+    Friend WithEvents SFD As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents Timer29 As System.Windows.Forms.Timer
+    Friend WithEvents AlertToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AlertEGestioneTurniVariabiliToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AlertMessaggiDiEntrataInRitardoOUscitaInAnticipoOrariFissiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AlertPresentiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CorsiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Timer30 As System.Windows.Forms.Timer
+    Friend WithEvents Timer31 As System.Windows.Forms.Timer
+    Friend WithEvents Button18 As System.Windows.Forms.Button
+    Friend WithEvents TimerKaron As System.Windows.Forms.Timer
+    Friend WithEvents Timer32 As System.Windows.Forms.Timer
+End Class

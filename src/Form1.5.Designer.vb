@@ -1,0 +1,53 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Timer33 As System.Windows.Forms.Timer
+    Friend WithEvents Button19 As System.Windows.Forms.Button
+    Friend WithEvents Timer34 As System.Windows.Forms.Timer
+    Friend WithEvents Button20 As System.Windows.Forms.Button
+    Friend WithEvents Timer35 As System.Windows.Forms.Timer
+    Friend WithEvents Timer36 As System.Windows.Forms.Timer
+    Friend WithEvents Timer37 As System.Windows.Forms.Timer
+    Friend WithEvents Button21 As System.Windows.Forms.Button
+    Friend WithEvents Timer38 As System.Windows.Forms.Timer
+    Friend WithEvents TimerCaserma As System.Windows.Forms.Timer
+    Friend WithEvents TimerCasermaClient As System.Windows.Forms.Timer
+    Friend WithEvents Timer39 As System.Windows.Forms.Timer
+    Friend WithEvents Button22 As System.Windows.Forms.Button
+    Friend WithEvents Button23 As System.Windows.Forms.Button
+    Friend WithEvents TextBox11 As System.Windows.Forms.TextBox
+    Friend WithEvents Timer40 As System.Windows.Forms.Timer
+    Friend WithEvents Timer41 As System.Windows.Forms.Timer
+    Friend WithEvents Timer42 As System.Windows.Forms.Timer
+    Friend WithEvents Button24 As System.Windows.Forms.Button
+    Friend WithEvents MailRiepilogoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Timer43 As System.Windows.Forms.Timer
+    Friend WithEvents Timer44 As System.Windows.Forms.Timer
+    Friend WithEvents Button25 As System.Windows.Forms.Button
+    Friend WithEvents Timer45 As System.Windows.Forms.Timer
+    Friend WithEvents Button26 As System.Windows.Forms.Button
+    Friend WithEvents TimbraturaConSelezioneNominativoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Button27 As System.Windows.Forms.Button
+    Friend WithEvents Timer46 As System.Windows.Forms.Timer
+    Friend WithEvents CreazioneNuovoCorsoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Button28 As System.Windows.Forms.Button
+    Friend WithEvents Timer47 As System.Windows.Forms.Timer
+    Friend WithEvents Timer48 As System.Windows.Forms.Timer
+    Friend WithEvents Button29 As System.Windows.Forms.Button
+    Friend WithEvents LettoreNFCUFRToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GuidaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Timer49 As System.Windows.Forms.Timer
+    Friend WithEvents Timer50 As System.Windows.Forms.Timer
+    Friend WithEvents AlertCommesseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GestioneCreditiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Button40 As System.Windows.Forms.Button
+    Friend WithEvents Button30 As System.Windows.Forms.Button
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents Button31 As System.Windows.Forms.Button
+    Friend WithEvents DataGridView2 As System.Windows.Forms.DataGridView
+    Friend WithEvents Timer51 As System.Windows.Forms.Timer
+    Friend WithEvents TimerPresentiInTempoReale As System.Windows.Forms.Timer
+    Friend WithEvents Button32 As System.Windows.Forms.Button
+    Friend WithEvents Button202 As System.Windows.Forms.Button
+End Class
