@@ -42,8 +42,6 @@ Imports System.Net.Mail.AttachmentBase
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Declare Function SendMessageMon Lib "user32.dll" Alias "SendMessage" (ByVal hWnd As Integer, ByVal hMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
-
     Public Sub aggiornaelencodacsv()
         Dim fileelenco As String = destinazione & "\elenco.csv"
         If File.Exists(fileelenco) Then

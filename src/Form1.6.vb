@@ -32,7 +32,7 @@ Partial Public Class Form1
 
         Try
 
-            If deviceIdentifier = Tinkerforge.BrickMaster.DEVICE_IDENTIFIER Then
+            If deviceIdentifier = Global.Tinkerforge.BrickMaster.DEVICE_IDENTIFIER Then
                 If UIDMaster = "" Then
                     UIDMaster = uid.ToString
                     master1 = New BrickMaster(UIDMaster, ipcon)

@@ -1,0 +1,21 @@
+#!/usr/bin/env bash
+# Installs what the build and the tests need, builds the program and runs its tests under Mono and Xvfb.
+set -euo pipefail
+cd "$(dirname "$0")"
+need=()
+command -v mono >/dev/null || need+=(mono-complete)
+command -v xvfb-run >/dev/null || need+=(xvfb xauth)
+dpkg -s libsqlite3-0 >/dev/null 2>&1 || need+=(libsqlite3-0)
+if [ ${#need[@]} -gt 0 ]; then
+  apt-get update -qq
+  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null
+fi
+dotnet build tests/RilevatoreVirtuale.Tests.vbproj -nologo -v q
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+export MONO_IOMAP=all
+set +e
+xvfb-run -a mono "$runner" tests/bin/Debug/net48/RilevatoreVirtuale.Tests.dll -parallel none -noshadow | tee /tmp/xunit-out.txt
+rc=${PIPESTATUS[0]}
+set -e
+awk -F'[:,]' '/Total:/ {t=$3+0; e=$5+0; f=$7+0; s=$9+0; printf "%d passed, %d failed, %d skipped\n", t-e-f-s, f+e, s}' /tmp/xunit-out.txt | tail -1
+exit $rc
