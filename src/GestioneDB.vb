@@ -2,22 +2,43 @@
 ' Every call opens its own connection, so it can be used from the worker threads too.
 Module GestioneDB
 
-    ' The callers build the paths with backslashes; SQLite opens the file natively,
-    ' so on a system whose separator is "/" they are turned into that.
-    Private Function connessione(ByVal percorsoDb As String, ByVal password As String) As System.Data.SQLite.SQLiteConnection
-        If System.IO.Path.DirectorySeparatorChar <> "\"c Then percorsoDb = percorsoDb.Replace("\", "/")
-        Dim stringa As String = "Data Source=" & percorsoDb & ";Version=3;"
-        If password <> "" Then stringa &= "Password=" & password & ";"
-        Return New System.Data.SQLite.SQLiteConnection(stringa)
+    ' The callers build the paths with backslashes and write the file names in either case
+    ' (DB.s3db, db.s3db); SQLite opens the file natively, so on a system whose separator is "/"
+    ' the path is turned into that and an existing file is found whatever its case.
+    Public Function percorsoLocale(ByVal percorsoDb As String) As String
+        If System.IO.Path.DirectorySeparatorChar = "\"c Then Return percorsoDb
+        percorsoDb = percorsoDb.Replace("\", "/")
+        Dim cartella As String = System.IO.Path.GetDirectoryName(percorsoDb)
+        If Not System.IO.File.Exists(percorsoDb) AndAlso System.IO.Directory.Exists(cartella) Then
+            For Each f In System.IO.Directory.GetFiles(cartella)
+                If String.Equals(System.IO.Path.GetFileName(f), System.IO.Path.GetFileName(percorsoDb), StringComparison.OrdinalIgnoreCase) Then Return f
+            Next
+        End If
+        Return percorsoDb
     End Function
 
-    ' Runs a query and gives its rows in Tables(0); on any error an empty DataSet (no tables).
-    Public Function Seleziona(ByVal sql As String, ByVal percorsoDb As String, ByVal password As String, Optional ByVal opzione As Boolean = False) As DataSet
+    Private Function connessione(ByVal percorsoDb As String, ByVal password As String) As System.Data.SQLite.SQLiteConnection
+        Dim stringa As String = "Data Source=" & percorsoLocale(percorsoDb) & ";Version=3;"
+        If password <> "" Then stringa &= "Password=" & password & ";"
+        Dim conn As New System.Data.SQLite.SQLiteConnection(stringa)
+        conn.Open()
+        Return conn
+    End Function
+
+    ' Values, where given, go in as the parameters @p0, @p1, ... in their order.
+    Private Function comando(ByVal sql As String, ByVal conn As System.Data.SQLite.SQLiteConnection, ByVal valori() As Object) As System.Data.SQLite.SQLiteCommand
+        Dim cmd As New System.Data.SQLite.SQLiteCommand(sql, conn)
+        For i = 0 To valori.Length - 1
+            cmd.Parameters.AddWithValue("@p" & i, valori(i))
+        Next
+        Return cmd
+    End Function
+
+    Private Function riempi(ByVal sql As String, ByVal percorsoDb As String, ByVal password As String, ByVal valori() As Object) As DataSet
         Dim ds As New DataSet
         Try
             Using conn = connessione(percorsoDb, password)
-                conn.Open()
-                Using da As New System.Data.SQLite.SQLiteDataAdapter(sql, conn)
+                Using da As New System.Data.SQLite.SQLiteDataAdapter(comando(sql, conn, valori))
                     da.Fill(ds)
                 End Using
             End Using
@@ -27,28 +48,44 @@ Module GestioneDB
         Return ds
     End Function
 
+    Private Sub esegui(ByVal sql As String, ByVal percorsoDb As String, ByVal password As String, ByVal valori() As Object)
+        Using conn = connessione(percorsoDb, password)
+            Using cmd = comando(sql, conn, valori)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    ' Runs a query and gives its rows in Tables(0); on any error an empty DataSet (no tables).
+    Public Function Seleziona(ByVal sql As String, ByVal percorsoDb As String, ByVal password As String, Optional ByVal opzione As Boolean = False) As DataSet
+        Return riempi(sql, percorsoDb, password, New Object() {})
+    End Function
+
+    Public Function SelezionaP(ByVal sql As String, ByVal percorsoDb As String, ByVal ParamArray valori() As Object) As DataSet
+        Return riempi(sql, percorsoDb, "", valori)
+    End Function
+
     ' Runs a command; errors are swallowed (the callers log their own).
     Public Sub Aggiorna(ByVal sql As String, ByVal percorsoDb As String, ByVal password As String)
         Try
-            Aggiorna2(sql, percorsoDb, password)
+            esegui(sql, percorsoDb, password, New Object() {})
         Catch ex As Exception
         End Try
     End Sub
 
     ' Runs a command and lets the error reach the caller's Try.
     Public Sub Aggiorna2(ByVal sql As String, ByVal percorsoDb As String, ByVal password As String)
-        Using conn = connessione(percorsoDb, password)
-            conn.Open()
-            Using cmd As New System.Data.SQLite.SQLiteCommand(sql, conn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
+        esegui(sql, percorsoDb, password, New Object() {})
+    End Sub
+
+    Public Sub AggiornaP(ByVal sql As String, ByVal percorsoDb As String, ByVal ParamArray valori() As Object)
+        esegui(sql, percorsoDb, "", valori)
     End Sub
 
     ' Runs a command: "" when it went through, otherwise the error text.
     Public Function Aggiorna22(ByVal sql As String, ByVal percorsoDb As String, ByVal password As String) As String
         Try
-            Aggiorna2(sql, percorsoDb, password)
+            esegui(sql, percorsoDb, password, New Object() {})
             Return ""
         Catch ex As Exception
             Return ex.Message
@@ -59,10 +96,8 @@ Module GestioneDB
     Public Function controlla(ByVal sql As String, ByVal percorsoDb As String) As Boolean
         Try
             Using conn = connessione(percorsoDb, "")
-                conn.Open()
                 Using cmd As New System.Data.SQLite.SQLiteCommand(sql, conn)
-                    Using r = cmd.ExecuteReader()
-                    End Using
+                    cmd.ExecuteReader().Close()
                 End Using
             End Using
             Return True
