@@ -17,5 +17,5 @@ set +e
 xvfb-run -a mono "$runner" tests/bin/Debug/net48/RilevatoreVirtuale.Tests.dll -parallel none -noshadow | tee /tmp/xunit-out.txt
 rc=${PIPESTATUS[0]}
 set -e
-awk -F'[:,]' '/Total:/ {t=$3+0; e=$5+0; f=$7+0; s=$9+0; printf "%d passed, %d failed, %d skipped\n", t-e-f-s, f+e, s}' /tmp/xunit-out.txt | tail -1
+awk -F'[:,]' '/Total:/ {t=$2+0; e=$4+0; f=$6+0; s=$8+0; printf "%d passed, %d failed, %d skipped\n", t-e-f-s, f+e, s}' /tmp/xunit-out.txt | tail -1
 exit $rc

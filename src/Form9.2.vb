@@ -15,7 +15,7 @@ Partial Public Class Form9
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
 
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         Try
             If DataGridView1.SelectedRows.Count > 1 Then
                 If MsgBox("Sono state selzionate più righe, salvare i dati 'Categoria' e 'Opzionale' per tutte queste righe?", vbYesNo) = MsgBoxResult.Yes Then
@@ -200,7 +200,7 @@ Partial Public Class Form9
 
 
 
-    Private Sub DataGridView1_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DataGridView1_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.SelectionChanged
         inserisci3()
         Try
             ' inserisci3 must run first so that CodiceTextBox holds the selected row's code, which
@@ -305,15 +305,15 @@ Partial Public Class Form9
         Return stringa
     End Function
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         MsgBox(XmlDoc.SelectSingleNode("//root/" & Me.Name & "/Msg14").InnerText.Trim)
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         MsgBox(XmlDoc.SelectSingleNode("//root/" & Me.Name & "/Msg15").InnerText.Trim)
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         FBD1.ShowDialog()
         TextBox1.Text = FBD1.SelectedPath
     End Sub

@@ -20,7 +20,7 @@ Partial Public Class Form9
     Friend WithEvents CheckBox6 As System.Windows.Forms.CheckBox
     Friend WithEvents CheckBox7 As System.Windows.Forms.CheckBox
 
-    Private Sub Button7_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button7_Click(sender As System.Object, e As System.EventArgs) Handles Button7.Click
 
         If DataGridView1.SelectedRows.Count = 0 Then
             MsgBox(XmlDoc.SelectSingleNode("//root/" & Name & "/Msg16").InnerText.Trim)
@@ -179,7 +179,7 @@ Partial Public Class Form9
 
     End Sub
 
-    Private Sub Button8_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button8_Click(sender As System.Object, e As System.EventArgs) Handles Button8.Click
 
         If DataGridView1.Rows.Count = 0 Then
             MsgBox(XmlDoc.SelectSingleNode("//root/" & Name & "/Msg16").InnerText.Trim)
@@ -308,7 +308,7 @@ Partial Public Class Form9
 
     End Sub
 
-    Private Sub Button9_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button9_Click(sender As System.Object, e As System.EventArgs) Handles Button9.Click
         If ComboBox1.Text <> "" Then
             If SFD.ShowDialog() <> DialogResult.OK Then
                 Exit Sub
@@ -338,7 +338,7 @@ Partial Public Class Form9
     ''' Saves the bare barcode of each selected row with no caption, photo or size options. Only
     ''' Code_128 and Code_39 set a format here.
     ''' </summary>
-    Private Sub Button10_Click(sender As Object, e As EventArgs)
+    Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
         Dim writer As New ZXing.BarcodeWriter
         Select Case ComboBox2.Text
             Case "Code_128"
@@ -366,7 +366,7 @@ Partial Public Class Form9
 
     End Sub
 
-    Private Sub Button11_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button11_Click(sender As System.Object, e As System.EventArgs) Handles Button11.Click
 
         OFD1.ShowDialog()
         ' The dialog result is not read; FileName decides. After a cancel it keeps whatever
@@ -387,7 +387,7 @@ Partial Public Class Form9
 
     End Sub
 
-    Private Sub Button2_Click_1(sender As System.Object, e As System.EventArgs)
+    Private Sub Button2_Click_1(sender As System.Object, e As System.EventArgs) Handles Button20.Click
         Try
             OFD2.ShowDialog()
 
@@ -426,7 +426,7 @@ Partial Public Class Form9
     ''' Sets a default width per format, replacing any typed value. Only QR code also sets the
     ''' height, giving a square 200x200.
     ''' </summary>
-    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox2.SelectedIndexChanged
         If ComboBox2.Text = "Code_128" Then
             TextBox3.Text = 180
         ElseIf ComboBox2.Text = "Code_39" Then
@@ -438,7 +438,7 @@ Partial Public Class Form9
         End If
     End Sub
 
-    Private Sub TextBox4_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox4_TextChanged(sender As Object, e As EventArgs) Handles TextBox4.TextChanged
         Filtriamo()
     End Sub
 

@@ -11,7 +11,7 @@ Partial Public Class Form9
     Friend WithEvents Button13 As System.Windows.Forms.Button
     Friend WithEvents Button16 As System.Windows.Forms.Button
 
-    Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button12.Click
 
         If MsgBox("Attenzione con questa operazione verranno caricati i dati dell'elenco su InOut sovrascrivendo quelli presenti, procedere comunque?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Dim i As Integer
@@ -127,11 +127,11 @@ Partial Public Class Form9
         Return RetImage
     End Function
 
-    Private Sub CodiceFiscaleTextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CodiceFiscaleTextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CodiceFiscaleTextBox.TextChanged
 
     End Sub
 
-    Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button13.Click
         'Elimina Elenco
 
         If MsgBox("Vuoi veramente cancellare tutto l'elenco?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -152,7 +152,7 @@ Partial Public Class Form9
         End If
 
     End Sub
-    Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button15.Click
         If MsgBox("Attenzione con questa operazione verranno caricate Le foto su InOut sovrascrivendo quelle presenti, procedere comunque?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
 
             'Procedo con l'aggiornamento
@@ -251,7 +251,7 @@ Partial Public Class Form9
         End If
     End Sub
 
-    Private Sub Button16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button16.Click
         ' Carica dati da CSV
 
         OFD1.ShowDialog()
@@ -390,22 +390,23 @@ Fuori:
             Button13.Enabled = True
             Button16.Enabled = True
             Form1.opzioneeliminaelenco = 0
+            Form1.suElenco = False
         Catch ex As Exception
 
         End Try
 
     End Sub
 
-    Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
         MsgBox(Label9.Text)
     End Sub
 
-    Private Sub Button17_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button17_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button21.Click
         Me.Close()
         Form30.Show()
     End Sub
 
-    Private Sub Button17_Click_2(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button17_Click_2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button17.Click
         'Elimina Foto
         Try
 
@@ -424,17 +425,17 @@ Fuori:
 
     End Sub
 
-    Private Sub DataGridView1_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
 
     End Sub
 
-    Private Sub Button18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button18.Click
 
         DaDBaCSV()
 
     End Sub
 
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Timer1.Stop()
         Button4.Visible = False
         Button5.Visible = False
@@ -447,11 +448,11 @@ Fuori:
 
     End Sub
 
-    Private Sub GroupBox2_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub GroupBox2_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupBox2.Enter
 
     End Sub
 
-    Private Sub Button19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button19.Click
 
         Dim Cof As String = CategoriaTextBox.Text.Replace("_", "")
         Dim byt(Cof.Length / 2 - 1) As Byte

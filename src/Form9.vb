@@ -180,7 +180,7 @@ Fine2:
     ''' Clears the fields. A suggested next code (highest plus 1) is filled in only when opzioneX is
     ''' "corsiInOut".
     ''' </summary>
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         nuovo()
         If Form1.opzioneX = "corsiInOut" Then
             Dim insegna As New DataSet
@@ -210,7 +210,7 @@ Fine2:
     ''' Confirmation is asked only when Confermacancellazione.txt exists in the startup folder.
     ''' Otherwise the selected rows are deleted at once.
     ''' </summary>
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         If IO.File.Exists(Application.StartupPath + "\Confermacancellazione.txt") Then
             If MsgBox("Sei sicuro di voler eliminare il nominativo?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 For i As Integer = 0 To DataGridView1.SelectedRows.Count - 1
@@ -243,6 +243,94 @@ Fine2:
             Next
             aggiorna()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The staff table is Elenco in destinazione\DB.s3db. While the form is open, badge, NFC and QR
+    ''' reads only fill CodiceFiscaleTextBox (suElenco); Form9_FormClosed clears the flag again.
+    ''' </summary>
+    Private Sub Form9_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        nomeTabella = "Elenco"
+        Form1.suElenco = True
+
+        ' Button4_Click refuses a code or password equal to the exit password. A missing PW.txt
+        ' leaves pwuscita as Nothing, as in Form30.
+        Try
+            Dim objReader As New System.IO.StreamReader(Form1.destinazione + System.IO.Path.DirectorySeparatorChar + "PW.txt")
+            pwuscita = objReader.ReadLine
+            objReader.Close()
+        Catch ex As Exception
+
+        End Try
+
+        ' Form9_FormClosed enables these buttons again and resets opzioneeliminaelenco.
+        If Form1.opzioneeliminaelenco <> 0 Then
+            Button5.Enabled = False
+            Button11.Enabled = False
+            Button13.Enabled = False
+            Button16.Enabled = False
+        End If
+
+        ' The list and photo uploads go to the InOut server.
+        Button12.Visible = Form1.InOut
+        Button15.Visible = Form1.InOut
+
+        ComboBox1.SelectedIndex = 0
+        ComboBox2.SelectedIndex = 0
+
+        aggiorna()
+
+        ' Timer1 rewrites Elenco.csv periodically; Button4_Click restarts it after a save in this
+        ' mode only.
+        If Form1.opzioneX = "PririTor" Then
+            Timer1.Start()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Reloads the whole table into anniset, which the save and export code scan, and shows it; an
+    ''' active filter in TextBox4 is applied again.
+    ''' </summary>
+    Public Sub aggiorna()
+        Try
+            anniset = GestioneDB.Seleziona("SELECT * FROM [" & nomeTabella & "]", Form1.destinazione & "\DB.s3db", "")
+            If TextBox4.Text <> "" Then
+                Filtriamo()
+            Else
+                DataGridView1.DataSource = anniset.Tables(0)
+                DataGridView1.AutoResizeColumns()
+            End If
+        Catch ex As Exception
+            MsgBox(XmlDoc.SelectSingleNode("//root/" & Me.Name & "/Msg1").InnerText.Trim)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Same as Form30.Rimpiazza: doubles apostrophes, turns backticks and typographic quotes into a
+    ''' doubled apostrophe, "^" into a double quote, and removes " &lt; " and " &gt; ".
+    ''' </summary>
+    Public Function Rimpiazza(ByVal newtesto As String) As String
+        Dim Myritorno As String
+        Myritorno = Replace(newtesto, "'", "''")
+        Myritorno = Replace(Myritorno, "`", "''")
+        Myritorno = Replace(Myritorno, "ˆ", "''")
+        Myritorno = Replace(Myritorno, "‘", "''")
+        Myritorno = Replace(Myritorno, "’", "''")
+
+
+        Myritorno = Replace(Myritorno, "^", Chr(34))
+        Myritorno = Replace(Myritorno, " < ", "", 1, -1, CompareMethod.Text)
+        Myritorno = Replace(Myritorno, " > ", "", 1, -1, CompareMethod.Text)
+        Return Myritorno
+    End Function
+
+    ''' <summary>
+    ''' CSV import for opzioneX "calnero" (Button11). It reads the customer's personnel export with
+    ''' the layout DaCSVaDB3 handles (header line, surname and name in fields 2 and 3, category 14,
+    ''' tax code 17, new six-digit codes).
+    ''' </summary>
+    Public Sub DaCSVaDB2(ByVal file As String)
+        DaCSVaDB3(file)
     End Sub
 
 End Class

@@ -1,0 +1,6 @@
+Public Class Form11
+
+    Private Sub Form11_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        Form1.riparti()
+    End Sub
+End Class
