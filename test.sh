@@ -12,7 +12,7 @@ if [ ${#need[@]} -gt 0 ]; then
 fi
 dotnet build tests/RilevatoreVirtuale.Tests.vbproj -nologo -v q
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
-export MONO_IOMAP=all
+export MONO_IOMAP=all LANG=it_IT.UTF-8
 set +e
 xvfb-run -a mono "$runner" tests/bin/Debug/net48/RilevatoreVirtuale.Tests.dll -parallel none -noshadow | tee /tmp/xunit-out.txt
 rc=${PIPESTATUS[0]}

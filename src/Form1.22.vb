@@ -143,6 +143,29 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
+    ''' Exit protection. Raised by MyBase.OnClosing, before the camera and the decoding thread are
+    ''' shut down (Form1.2.vb), so a refused close leaves them running. The form closes when the
+    ''' exit password was typed or the licence was refused (prova = "1"), at logoff (chiusura), or
+    ''' when the exit needs no password (PassUscita not "Si").
+    ''' </summary>
+    Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        If prova <> "1" And Not chiusura And PassUscita = "Si" Then e.Cancel = True
+    End Sub
+
+    ''' <summary>
+    ''' Shutdown. Module1.Main runs Application.Run() with no main form, so the program ends here.
+    ''' </summary>
+    Private Sub Form1_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        chiudiAforge()
+        Try
+            ipcon.Disconnect()
+        Catch ex As Exception
+        End Try
+        nfiIcona.Visible = False
+        Application.Exit()
+    End Sub
+
+    ''' <summary>
     ''' Message and command used by Button13 to switch the display off and on.
     ''' </summary>
     Sub monitor2()
@@ -216,6 +239,10 @@ Partial Public Class Form1
     ''' does not decrypt, destinazione stays "" and Form1_Load falls back to GiorniPresenze.
     ''' </summary>
     Sub decripta()
+        ' This copy holds no master licence password: pwProPiu gets a value that no line read from
+        ' sb.txt can equal (ReadLine never returns a line break), so controllaPassword2 decides by
+        ' the key alone. Left as Nothing it would equal any missing or empty key.
+        pwProPiu = vbCrLf
         If IO.File.Exists(Application.StartupPath & "\Percorso.txt") Then
             Try
                 Dim lettore As New IO.StreamReader(Application.StartupPath & "\Percorso.txt")

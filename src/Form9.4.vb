@@ -391,6 +391,7 @@ Fuori:
             Button16.Enabled = True
             Form1.opzioneeliminaelenco = 0
             Form1.suElenco = False
+            Form1.riparti()
         Catch ex As Exception
 
         End Try

@@ -17,11 +17,21 @@ Module GestioneDB
         Return percorsoDb
     End Function
 
+    ' A data file that does not exist yet is created with the tables of Schema\<name>.sql, the
+    ' ones that the program reads and no code creates.
     Private Function connessione(ByVal percorsoDb As String, ByVal password As String) As System.Data.SQLite.SQLiteConnection
-        Dim stringa As String = "Data Source=" & percorsoLocale(percorsoDb) & ";Version=3;"
+        Dim percorso As String = percorsoLocale(percorsoDb)
+        Dim nuovo As Boolean = Not System.IO.File.Exists(percorso)
+        Dim stringa As String = "Data Source=" & percorso & ";Version=3;"
         If password <> "" Then stringa &= "Password=" & password & ";"
         Dim conn As New System.Data.SQLite.SQLiteConnection(stringa)
         conn.Open()
+        Dim schema As String = Application.StartupPath & "\Schema\" & System.IO.Path.GetFileNameWithoutExtension(percorso) & ".sql"
+        If nuovo AndAlso System.IO.File.Exists(schema) Then
+            Using cmd As New System.Data.SQLite.SQLiteCommand(System.IO.File.ReadAllText(schema), conn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End If
         Return conn
     End Function
 
