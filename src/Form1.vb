@@ -289,7 +289,7 @@ Partial Public Class Form1
     Friend Turni As Boolean
     Friend lafacciamo As Boolean
     Friend NascondiCam As Boolean
-    Friend LunCodAlt As Short
+    Friend LunCodAlt As Short = 16
     Friend InOut As Boolean
     Friend InOutID As String
     Friend TimbraturaPers As Boolean
