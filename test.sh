@@ -11,10 +11,12 @@ if [ ${#need[@]} -gt 0 ]; then
   DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null
 fi
 dotnet build tests/RilevatoreVirtuale.Tests.vbproj -nologo -v q
-runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+# The runner sits beside the tests, so that Application.StartupPath is the program's folder with its
+# language file, schema and data folder, as it is for the program itself.
+cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/* tests/bin/Debug/net48/
 export MONO_IOMAP=all LANG=it_IT.UTF-8
 set +e
-xvfb-run -a mono "$runner" tests/bin/Debug/net48/RilevatoreVirtuale.Tests.dll -parallel none -noshadow | tee /tmp/xunit-out.txt
+(cd tests/bin/Debug/net48 && xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe RilevatoreVirtuale.Tests.dll -parallel none -noshadow) | tee /tmp/xunit-out.txt
 rc=${PIPESTATUS[0]}
 set -e
 awk -F'[:,]' '/Total:/ {t=$2+0; e=$4+0; f=$6+0; s=$8+0; printf "%d passed, %d failed, %d skipped\n", t-e-f-s, f+e, s}' /tmp/xunit-out.txt | tail -1

@@ -114,7 +114,7 @@ Partial Public Class Form1
     Private speaker As System.Speech.Synthesis.SpeechSynthesizer
     Private frasidadire As String()
     Private elencoscadenze As String
-    Private elencoscadenze2 As String
+    Private elencoscadenze2 As String = ""
     Friend remoto As String
     Friend remotohouse As String
     Friend remotoreceiver As String

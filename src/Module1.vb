@@ -124,8 +124,19 @@ Module Module1
         Form1.Show()
         Form1.Visible = False
     End Sub
+    ' The data files (day files, Elenco.csv, job files) have Windows line ends, and their readers
+    ' split them on CR. Mono on Linux would end every WriteLine with LF alone, so its line end is
+    ' set to CR LF here; on Windows these fields do not exist and nothing changes.
+    Public Sub righeWindows()
+        Dim campo = GetType(IO.TextWriter).GetField("s_coreNewLine", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
+        If campo IsNot Nothing Then campo.SetValue(Nothing, vbCrLf.ToCharArray())
+        campo = GetType(Environment).GetField("nl", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
+        If campo IsNot Nothing Then campo.SetValue(Nothing, vbCrLf)
+    End Sub
+
     <STAThread()> _
     Sub Main()
+        righeWindows()
         LoadLangXml()
         Try
             Dim theProcessName As System.Diagnostics.Process()

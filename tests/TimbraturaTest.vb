@@ -1,0 +1,37 @@
+Public Class TimbraturaTest
+    <Fact>
+    Public Sub UnCodiceEntraEPoiEsce()
+        Dim rilevatore = Terminale.Avvia("000001;ROSSI MARIO", "000002;BIANCHI ANNA")
+        Terminale.Timbra(rilevatore, "000001")
+        Assert.Matches("^000001;\d\d:\d\d:\d\d\s*$", Terminale.FileDelGiorno())
+        Assert.Equal("I", Terminale.Timbrature().Rows(0)("IO"))
+        Assert.Contains("ROSSI MARIO", String.Join("|", rilevatore.ListBox1.Items.Cast(Of Object)))
+
+        Terminale.Attendi(1000)
+        Terminale.Timbra(rilevatore, "000001")
+        Assert.Matches("^000001;\d\d:\d\d:\d\d;\d\d:\d\d:\d\d\s*$", Terminale.FileDelGiorno())
+        Assert.Equal("O", Terminale.Timbrature().Rows(1)("IO"))
+        Assert.DoesNotContain("ROSSI MARIO", String.Join("|", rilevatore.ListBox1.Items.Cast(Of Object)))
+    End Sub
+
+    <Fact>
+    Public Sub UnCodiceSconosciutoERifiutato()
+        Dim rilevatore = Terminale.Avvia("000001;ROSSI MARIO")
+        Terminale.Timbra(rilevatore, "000009")
+        Assert.Equal(XmlDoc.SelectSingleNode("//root/Form1/Label3.3").InnerText.Trim, rilevatore.Label3.Text)
+        Assert.Equal("", Terminale.FileDelGiorno())
+        Assert.Equal(0, Terminale.Timbrature().Rows.Count)
+    End Sub
+
+    ' Without a licence (no key in sb.txt) only the first three people of the list can stamp.
+    <Fact>
+    Public Sub SenzaLicenzaIlQuartoNominativoERifiutato()
+        Dim rilevatore = Terminale.Avvia("000001;A", "000002;B", "000003;C", "000004;D")
+        Assert.NotEqual("1", rilevatore.Versione)
+        Terminale.Timbra(rilevatore, "000004")
+        Assert.Equal(XmlDoc.SelectSingleNode("//root/Form1/Label3.4").InnerText.Trim, rilevatore.Label3.Text)
+        Assert.Equal(0, Terminale.Timbrature().Rows.Count)
+        Terminale.Timbra(rilevatore, "000003")
+        Assert.Equal(1, Terminale.Timbrature().Rows.Count)
+    End Sub
+End Class
