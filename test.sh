@@ -1,5 +1,6 @@
 #!/usr/bin/env bash
 # Installs what the build and the tests need, builds the program and runs its tests under Mono and Xvfb.
+# Arguments go to the xunit runner (e.g. -class RilevatoreVirtuale.Tests.TimbraturaTest).
 set -euo pipefail
 cd "$(dirname "$0")"
 need=()
@@ -16,8 +17,8 @@ dotnet build tests/RilevatoreVirtuale.Tests.vbproj -nologo -v q
 cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/* tests/bin/Debug/net48/
 export MONO_IOMAP=all LANG=it_IT.UTF-8
 set +e
-(cd tests/bin/Debug/net48 && xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe RilevatoreVirtuale.Tests.dll -parallel none -noshadow) | tee /tmp/xunit-out.txt
+(cd tests/bin/Debug/net48 && xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe RilevatoreVirtuale.Tests.dll -parallel none -noshadow "$@") | tee tests/bin/xunit-out.txt
 rc=${PIPESTATUS[0]}
 set -e
-awk -F'[:,]' '/Total:/ {t=$2+0; e=$4+0; f=$6+0; s=$8+0; printf "%d passed, %d failed, %d skipped\n", t-e-f-s, f+e, s}' /tmp/xunit-out.txt | tail -1
+awk -F'[:,]' '/Total:/ {t=$2+0; e=$4+0; f=$6+0; s=$8+0; printf "%d passed, %d failed, %d skipped\n", t-e-f-s, f+e, s}' tests/bin/xunit-out.txt | tail -1
 exit $rc
