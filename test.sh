@@ -7,6 +7,9 @@ need=()
 command -v mono >/dev/null || need+=(mono-complete)
 command -v xvfb-run >/dev/null || need+=(xvfb xauth)
 dpkg -s libsqlite3-0 >/dev/null 2>&1 || need+=(libsqlite3-0)
+# socat: a pseudo-terminal pair stands for the serial relay board in the tests.
+command -v socat >/dev/null || need+=(socat)
+dpkg -s python3-aiosmtpd >/dev/null 2>&1 || need+=(python3-aiosmtpd)
 if [ ${#need[@]} -gt 0 ]; then
   apt-get update -qq
   DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null
@@ -16,6 +19,18 @@ dotnet build tests/RilevatoreVirtuale.Tests.vbproj -nologo -v q
 # language file, schema and data folder, as it is for the program itself.
 cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/* tests/bin/Debug/net48/
 export MONO_IOMAP=all LANG=it_IT.UTF-8
+# A local SMTP server (Debian's python3-aiosmtpd, /usr/bin/python3) on the first free port from
+# 8025 (SMTP_PORTA) receives the program's mails into the Maildir Posta beside the tests.
+SMTP_PORTA=$(/usr/bin/python3 -c 'import socket
+for p in range(8025, 8125):
+    try: socket.create_server(("127.0.0.1", p)).close(); print(p); break
+    except OSError: pass')
+export SMTP_PORTA
+rm -rf tests/bin/Debug/net48/Posta
+/usr/bin/python3 -m aiosmtpd -n -l "127.0.0.1:$SMTP_PORTA" -c aiosmtpd.handlers.Mailbox tests/bin/Debug/net48/Posta &
+smtp=$!
+trap 'kill $smtp' EXIT
+sleep 1
 set +e
 (cd tests/bin/Debug/net48 && xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe RilevatoreVirtuale.Tests.dll -parallel none -noshadow "$@") | tee tests/bin/xunit-out.txt
 rc=${PIPESTATUS[0]}

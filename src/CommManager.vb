@@ -25,16 +25,23 @@ Public Class CommManager
     Public Property DisplayWindow As RichTextBox
 
     Private porta As New System.IO.Ports.SerialPort()
+    ' Under Mono a pseudo-terminal (the socat pair that stands for the board in a run) refuses
+    ' the modem-line ioctl of SerialPort.Open: the bytes then go to it as to a file.
+    Private pty As System.IO.FileStream
 
     Public Function OpenPort() As Boolean
         Try
-            If porta.IsOpen Then porta.Close()
+            ClosePort()
             porta.PortName = PortName
             porta.BaudRate = Integer.Parse(BaudRate)
             porta.DataBits = Integer.Parse(DataBits)
             porta.StopBits = [Enum].Parse(GetType(System.IO.Ports.StopBits), StopBits)
             porta.Parity = [Enum].Parse(GetType(System.IO.Ports.Parity), Parity)
-            porta.Open()
+            Try
+                porta.Open()
+            Catch ex As System.IO.IOException When System.IO.File.Exists(PortName)
+                pty = New System.IO.FileStream(PortName, System.IO.FileMode.Open, System.IO.FileAccess.Write)
+            End Try
             DisplayData(MessageType.Normal, "Port opened at " & Now & vbCrLf)
             Return True
         Catch ex As Exception
@@ -44,8 +51,10 @@ Public Class CommManager
     End Function
 
     Public Sub ClosePort()
-        If porta.IsOpen Then
-            porta.Close()
+        If porta.IsOpen Or pty IsNot Nothing Then
+            If porta.IsOpen Then porta.Close()
+            If pty IsNot Nothing Then pty.Close()
+            pty = Nothing
             DisplayData(MessageType.Normal, "Port closed at " & Now & vbCrLf)
         End If
     End Sub
@@ -60,16 +69,20 @@ Public Class CommManager
     ' In Hex mode msg holds byte values in hexadecimal ("65", "6F 70"), sent as bytes.
     Public Sub WriteData(ByVal msg As String)
         Try
-            If Not porta.IsOpen Then porta.Open()
+            Dim dati() As Byte = System.Text.Encoding.ASCII.GetBytes(msg)
             If CurrentTransmissionType = TransmissionType.Hex Then
                 Dim testo As String = msg.Replace(" ", "")
-                Dim dati(testo.Length \ 2 - 1) As Byte
+                ReDim dati(testo.Length \ 2 - 1)
                 For i = 0 To dati.Length - 1
                     dati(i) = Convert.ToByte(testo.Substring(i * 2, 2), 16)
                 Next
-                porta.Write(dati, 0, dati.Length)
+            End If
+            If pty IsNot Nothing Then
+                pty.Write(dati, 0, dati.Length)
+                pty.Flush()
             Else
-                porta.Write(msg)
+                If Not porta.IsOpen Then porta.Open()
+                porta.Write(dati, 0, dati.Length)
             End If
             DisplayData(Type, msg & vbCrLf)
         Catch ex As Exception

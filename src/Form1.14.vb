@@ -275,7 +275,7 @@ Partial Public Class Form1
 								' UltimoCodice holds "code;HMMSS". After Timer10 empties it, data
 								' has one element, data(1) throws, input stays 0 and data(0) is
 								' "", so the next read always passes.
-								Dim data() As String = UltimoCodice.Split(";")
+								Dim data() As String = (UltimoCodice & "").Split(";")
 								Dim input As Integer
 								Try
 									input = CInt(data(1))
@@ -474,7 +474,7 @@ Partial Public Class Form1
 							Dim fulltime As Integer = Now.Hour & minuti & seconds
 							If UltimoCodice <> (datiset.Tables(0).Rows(0)(0).ToString & ";" & fulltime) Then
 
-								Dim data() As String = UltimoCodice.Split(";")
+								Dim data() As String = (UltimoCodice & "").Split(";")
 								Dim input As Integer
 								Try
 									input = CInt(data(1))

@@ -166,18 +166,20 @@ Partial Public Class Form1
         End Try
 
         If remoto = "Si" Then
-            Dim PowerStatus As PowerStatus = SystemInformation.PowerStatus
-            ' BatteryLifePercent is a fraction from 0 to 1, so 0.42 becomes 42.
-            Dim BatteryLifePercent As Single = PowerStatus.BatteryLifePercent * 100
-            Dim PowerLineStatus As PowerLineStatus = SystemInformation.PowerStatus.PowerLineStatus
-
-            If PowerLineStatus = PowerLineStatus.Offline Then
-
-            Else
-
-            End If
-
+            ' Mono does not implement PowerStatus: the exception ends in the catch below instead
+            ' of an error dialog every minute, and the socket is not switched.
             Try
+                Dim PowerStatus As PowerStatus = SystemInformation.PowerStatus
+                ' BatteryLifePercent is a fraction from 0 to 1, so 0.42 becomes 42.
+                Dim BatteryLifePercent As Single = PowerStatus.BatteryLifePercent * 100
+                Dim PowerLineStatus As PowerLineStatus = SystemInformation.PowerStatus.PowerLineStatus
+
+                If PowerLineStatus = PowerLineStatus.Offline Then
+
+                Else
+
+                End If
+
                 ' Below remotomin the socket is switched on, and at or above remotomax it is
                 ' switched off. In between nothing is sent.
                 If BatteryLifePercent < remotomin Then

@@ -302,7 +302,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub CorsiToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CorsiToolStripMenuItem.Click
+    Private Sub CorsiToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CorsiToolStripMenuItem.Click, CreazioneNuovoCorsoToolStripMenuItem.Click
         Timer1.Stop()
         Me.TopMost = False
         Form58.Show()

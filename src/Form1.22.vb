@@ -123,6 +123,14 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
+    ''' Called by Form20 when it closes, also when Form6 closes it: Timer1 gives the focus back to
+    ''' TextBox1, and Button2 opens the keypad again with one click.
+    ''' </summary>
+    Friend Sub tastierinoChiuso()
+        tastierino = False
+    End Sub
+
+    ''' <summary>
     ''' Sets ctrl.Text from any thread. The Tinkerforge NFC callbacks run on the library's own
     ''' thread, so the change is posted to the UI thread; BeginInvoke does not wait, so the
     ''' callback thread cannot block on the UI thread.
@@ -532,6 +540,10 @@ andoavantis:
     ''' seconds of the first [Elettrico] row.
     ''' </summary>
     Sub elettrito()
+        ' Form33 calls it again after a change, so what the rules no longer give is cleared.
+        OkElettro = False
+        OkElettro2 = False
+        relecomsingolo = False
         Try
             DsElettrico = GestioneDB.Seleziona("SELECT * FROM [Elettrico]", destinazione & "\DB.s3db", "")
             If DsElettrico.Tables.Count = 0 Then Exit Sub

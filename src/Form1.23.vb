@@ -1048,38 +1048,20 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Sends a uFR card where the Tinkerforge readers send theirs: the raw tag to TextBox3 while
-    ''' the staff list takes a badge (suElenco); otherwise the code of the one [Elenco] row with
-    ''' that CodiceFiscale (or Opzionale, with timbraconOpzionale) to TextBox3 for Form54
-    ''' (suPerson), to TextBox10 for the job terminal (commessiamo), or to TextBox1, which stamps it
-    ''' as a badge stamp. An unknown card is noted as a read error and signalled on the reader.
+    ''' Stamps the person of the one [Elenco] row whose CodiceFiscale is the card's UID, as a badge
+    ''' stamp. An unknown card gets the reader's error signal, as esegui gives one to an unknown code.
     ''' </summary>
     Private Sub badgeUfr(ByVal tag As String)
-        If suElenco Then
-            badgeletto = tag
-            TextBox3.Text = tag
-            Exit Sub
-        End If
-        Dim sql As String = "SELECT Codice FROM [Elenco] WHERE CodiceFiscale = @p0"
-        If timbraconOpzionale Then sql &= " OR Opzionale = @p0"
-        Dim ds As DataSet = GestioneDB.SelezionaP(sql, destinazione & "\DB.s3db", tag)
+        Dim ds As DataSet = GestioneDB.SelezionaP("SELECT Codice FROM [Elenco] WHERE CodiceFiscale = @p0", destinazione & "\DB.s3db", tag)
         If ds.Tables.Count = 0 OrElse ds.Tables(0).Rows.Count <> 1 Then
-            elencoErrori &= "Errore lettura badge - " & Now.ToString & " - " & tag & vbCrLf
             Try
                 uFCoder.ReaderUISignal(2, 2)
             Catch ex As Exception
             End Try
             Exit Sub
         End If
-        Dim codice As String = ds.Tables(0).Rows(0)(0).ToString
-        If suPerson Or suPerson2 Then
-            TextBox3.Text = codice
-        ElseIf commessiamo Then
-            TextBox10.Text = codice
-        Else
-            timbraturaautorizzatadabadge = True
-            TextBox1.Text = codice
-        End If
+        timbraturaautorizzatadabadge = True
+        TextBox1.Text = ds.Tables(0).Rows(0)(0).ToString
     End Sub
 
 #End Region

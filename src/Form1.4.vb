@@ -290,6 +290,9 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
         'faccio leggere il computer
         Try
             Dim synthFemale As New Speech.Synthesis.SpeechSynthesizer()
+            ' The synthesizer that parlapure speaks with, and its phrases 1 to 15.
+            speaker = synthFemale
+            ReDim frasidadire(15)
 
             Dim voci As ObjectModel.ReadOnlyCollection(Of Speech.Synthesis.InstalledVoice) = synthFemale.GetInstalledVoices()
             Dim stringa As String = ""
@@ -888,6 +891,7 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
                 End If
 
                 opzioneX = "karonn"
+                avviaKaron()
             ElseIf ok = "corsiInOut" Then
                 opzioneX = "corsiInOut"
                 Button21.Visible = True
@@ -1795,6 +1799,7 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
 
         End Try
 
+        aggMailAlert()
         Try
             If GestioneDB.controlla("SELECT * FROM [Alert]", (destinazione & "\DB.s3db")) = True Then
                 aggAlert()

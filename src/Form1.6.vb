@@ -187,7 +187,11 @@ Partial Public Class Form1
             ' each arming gives one announcement and later motion stays silent until it is
             ' re-armed.
             If chiamatomovimento = True Then
-                If motionautorizzato = True Then
+                If Not parla Then
+                    ' Without an Italian voice (as under Mono) the phrase is played from its WAV
+                    ' file, as parlapure does: MessaggiVocali\17.wav harmonic, 18.wav disharmonic.
+                    My.Computer.Audio.Play(Application.StartupPath & "\MessaggiVocali\" & If(motionautorizzato, "17", "18") & ".wav")
+                ElseIf motionautorizzato = True Then
                     speaker.SpeakAsync("Suono armonico")
                 Else
                     speaker.SpeakAsync("Suono disarmonico")

@@ -1363,7 +1363,7 @@ errore1987:
                         Timer20.Stop()
                         Timer20.Start()
                         centra(PictureBox2)
-                        Dim fotoid As New Bitmap(destinazione & "\FotoIdentificativa\" & TextBox1.Text & ".jpg")
+                        Dim fotoid As New Bitmap(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(destinazione & "\FotoIdentificativa\" & TextBox1.Text & ".jpg")))
                         PictureBox2.Image = fotoid
                     Else
                         ' For Wellero, a missing identity photo puts the code in fototrovata,
@@ -1573,7 +1573,7 @@ errore1987:
                         Timer20.Stop()
                         Timer20.Start()
                         centra(PictureBox2)
-                        Dim fotoid As New Bitmap(destinazione & "\FotoIdentificativa\" & TextBox1.Text & ".jpg")
+                        Dim fotoid As New Bitmap(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(destinazione & "\FotoIdentificativa\" & TextBox1.Text & ".jpg")))
                         PictureBox2.Image = fotoid
                     End If
                     Dim alert As String = ""

@@ -213,10 +213,10 @@ Partial Public Class Form1
                 sw = New StreamWriter(path)
                 sw.Write(contenuto)
                 sw.Close()
-                ' The separators are counted over the whole file, not just this employee's row.
-                ' One row with two stamps has 3 separators and with three stamps has 4, so the I/O
-                ' value here follows that parity.
-                Dim arry86() As String = contenuto.Split(CChar(";"))
+                ' The separators of this employee's row with the new time are counted: the file
+                ' also keeps other people and other days. One row with two stamps has 3
+                ' separators and with three stamps has 4, so the I/O value follows that parity.
+                Dim arry86() As String = (arryrighe(w) & ";" & ora).Split(CChar(";"))
                 If OddOrEven(UBound(arry86)) = "pari" Then
                     ioio = "I"
                 Else
@@ -270,7 +270,10 @@ Partial Public Class Form1
 
         End If
         Try
-            VideoSourcePlayer1.GetCurrentVideoFrame().Save(destinazione & "\foto\" & nomefile & ".jpg", ImageFormat.Jpeg)
+            ' Written through File, which maps the backslash path where the separator is "/".
+            Dim foto As New MemoryStream
+            VideoSourcePlayer1.GetCurrentVideoFrame().Save(foto, ImageFormat.Jpeg)
+            File.WriteAllBytes(destinazione & "\foto\" & nomefile & ".jpg", foto.ToArray())
 
         Catch ex As Exception
             Dim categoria As String = "Errore nell'esecuzione della foto"

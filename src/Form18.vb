@@ -22,8 +22,12 @@ Public Class Form18
         ElseIf Global.System.IO.File.Exists(Application.StartupPath & "\Display.txt") Then
             Global.System.IO.File.Delete(Application.StartupPath & "\Display.txt")
         End If
-        ' The layout is set once at start-up.
-        MsgBox("La modifica sarà applicata al prossimo avvio del programma")
+        ' aggiustaMonitor sets the compact layout at once; the standard one is the designer's,
+        ' which only a restart brings back.
+        Form1.aggiustaMonitor()
+        If ComboBox1.SelectedIndex <> 1 And Form1.monitoor = "800x600" Then
+            MsgBox("La modifica sarà applicata al prossimo avvio del programma")
+        End If
         Me.Close()
     End Sub
 End Class

@@ -50,30 +50,11 @@ Public Class Form24
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' One row in each table, replaced on every save (DELETE then INSERT, as Form25.salva does).
         Try
-            ' SQLite opens the file natively, so the path gets the system's separator (as in GestioneDB).
             Dim db As String = Form1.destinazione & "\DB.s3db"
-            If System.IO.Path.DirectorySeparatorChar <> "\"c Then db = db.Replace("\", "/")
-            Using con As New System.Data.SQLite.SQLiteConnection("Data Source=" & db & ";Version=3;")
-                con.Open()
-                Using cmd As New System.Data.SQLite.SQLiteCommand("DELETE FROM [FingerOP]", con)
-                    cmd.ExecuteNonQuery()
-                End Using
-                Using cmd As New System.Data.SQLite.SQLiteCommand("INSERT INTO [FingerOP] VALUES (1, @op1, @op2, @op3, @op4)", con)
-                    cmd.Parameters.AddWithValue("@op1", ComboBox1.Text)
-                    cmd.Parameters.AddWithValue("@op2", ComboBox2.Text)
-                    cmd.Parameters.AddWithValue("@op3", ComboBox3.Text)
-                    cmd.Parameters.AddWithValue("@op4", ComboBox4.Text)
-                    cmd.ExecuteNonQuery()
-                End Using
-                Using cmd As New System.Data.SQLite.SQLiteCommand("DELETE FROM [OpFinger]", con)
-                    cmd.ExecuteNonQuery()
-                End Using
-                Using cmd As New System.Data.SQLite.SQLiteCommand("INSERT INTO [OpFinger] VALUES (1, @descr, @livello)", con)
-                    cmd.Parameters.AddWithValue("@descr", ComboBox5.Text)
-                    cmd.Parameters.AddWithValue("@livello", ComboBox5.SelectedIndex)
-                    cmd.ExecuteNonQuery()
-                End Using
-            End Using
+            GestioneDB.AggiornaP("DELETE FROM [FingerOP]", db)
+            GestioneDB.AggiornaP("INSERT INTO [FingerOP] VALUES (1, @p0, @p1, @p2, @p3)", db, ComboBox1.Text, ComboBox2.Text, ComboBox3.Text, ComboBox4.Text)
+            GestioneDB.AggiornaP("DELETE FROM [OpFinger]", db)
+            GestioneDB.AggiornaP("INSERT INTO [OpFinger] VALUES (1, @p0, @p1)", db, ComboBox5.Text, ComboBox5.SelectedIndex)
         Catch ex As Exception
             MsgBox("Errore nel salvataggio delle opzioni: " & ex.Message)
             Exit Sub

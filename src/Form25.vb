@@ -712,10 +712,8 @@ Public Class Form25
         Dim secuLevel As SGFPMSecurityLevel = (CType(Me.comboBoxSecuLevel_V.SelectedIndex, SGFPMSecurityLevel))
 
         Dim SQL As String = "SELECT * FROM " & tabella & ""
-        Dim CONTESTODB As New SQLiteConnection("Providername=System.Data.SQLite;Data Source=" & Form1.destinazione & "\DB.s3db")
-        Dim dataAdapter As New SQLite.SQLiteDataAdapter(SQL, CONTESTODB)
-        Dim dsCat As New DataSet
-        dataAdapter.Fill(dsCat)
+        ' GestioneDB maps the backslash path for SQLite.
+        Dim dsCat As DataSet = GestioneDB.Seleziona(SQL, Form1.destinazione & "\DB.s3db", "")
         Dim trovato As Boolean = False
         Dim quante As Int16 = 0
         Dim chi As String = ""

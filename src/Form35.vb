@@ -27,6 +27,30 @@ Public Class Form35
         Else
             TextBox2.Text = "4223"
         End If
+        aggiornaOrari()
+    End Sub
+
+    ' The weekly relay timetable that Form1's Timer12 applies each minute (when the Tinkerforge
+    ' relays or the charger are on): Giorno "Lun".."Dom", Ora, Minuto, Rele "1"/"2"/"tutti",
+    ' Secondi.
+    Sub aggiornaOrari()
+        DataGridView1.DataSource = GestioneDB.Seleziona("SELECT * FROM [OrariRele]", Form1.destinazione & "\DB.s3db", "").Tables(0)
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        Dim secondi As Integer
+        If ComboBox4.Text = "" Or ComboBox5.Text = "" Or ComboBox6.Text = "" Or ComboBox7.Text = "" Or Not Integer.TryParse(TextBox3.Text, secondi) Then
+            MsgBox("Indicare giorno, ora, minuto, relè e secondi (numero intero)")
+            Exit Sub
+        End If
+        GestioneDB.AggiornaP("INSERT INTO [OrariRele] ([Giorno], [Ora], [Minuto], [Rele], [Secondi]) VALUES (@p0, @p1, @p2, @p3, @p4)", Form1.destinazione & "\DB.s3db", ComboBox4.Text, CInt(ComboBox5.Text), CInt(ComboBox6.Text), ComboBox7.Text, secondi)
+        aggiornaOrari()
+    End Sub
+
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        If DataGridView1.SelectedRows.Count = 0 Then Exit Sub
+        GestioneDB.AggiornaP("DELETE FROM [OrariRele] WHERE [ID] = @p0", Form1.destinazione & "\DB.s3db", DataGridView1.SelectedRows(0).Cells(0).Value)
+        aggiornaOrari()
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
@@ -46,7 +70,6 @@ Public Class Form35
         sw.WriteLine(ComboBox3.Text)
         sw.Close()
         ' The Tinkerforge connection is made only in Form1_Load: the change applies at restart.
-        ' To do: the relay timetable DB.s3db OrariRele has no editor yet.
         Me.Close()
     End Sub
 End Class

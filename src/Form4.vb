@@ -32,13 +32,27 @@ Public Class Form4
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        ' Only the existing checks decide: "1" is the full version, "2" the limited one.
+        ' The key is checked as controllaPassword2 checks the sb.txt of that folder at start-up.
         Dim esito As String
+        Dim cartella As String
         If TextBox6.Text = "1" Then
-            esito = controllaPasswordmultipostazione(TextBox2.Text.Trim, Form1.destinazione)
+            cartella = Form1.destinazione
+            esito = controllaPasswordmultipostazione(TextBox2.Text.Trim, cartella)
         Else
-            esito = controllaPassword(TextBox2.Text.Trim, Application.StartupPath)
+            cartella = Application.StartupPath
+            esito = controllaPassword(TextBox2.Text.Trim, cartella)
         End If
+        If registra(esito, TextBox2.Text.Trim, cartella) Then
+            Me.Close()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Only the existing checks decide: on their "1" (full version) or "2" (limited one) the key
+    ''' becomes line 1 of cartella\sb.txt and Form1 is set as controllaPassword2 does; anything
+    ''' else is refused. Form65 registers through here too.
+    ''' </summary>
+    Friend Shared Function registra(ByVal esito As String, ByVal chiave As String, ByVal cartella As String) As Boolean
         If esito = "1" Then
             Form1.Versione = "1"
             Form1.maxComm = 30000
@@ -48,10 +62,13 @@ Public Class Form4
             Form1.DatiCriptatiToolStripMenuItem.Visible = False
         Else
             MsgBox("Codice di attivazione non valido")
-            Exit Sub
+            Return False
         End If
+        Dim scrivi As New Global.System.IO.StreamWriter(cartella & "\sb.txt")
+        scrivi.WriteLine(chiave)
+        scrivi.Close()
         ' Form1 closes after ShowDialog while prova is still "1".
         Form1.prova = ""
-        Me.Close()
-    End Sub
+        Return True
+    End Function
 End Class

@@ -19,23 +19,21 @@ Public Class Form49
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        ' Form1_Load creates the table with row ID 1. Button8 is placed only in Form1_Load, so
-        ' the change applies at restart.
+        ' Form1_Load creates the table with row ID 1 and places Button8 from op1; the button is
+        ' shown or hidden here the same way, so the change holds at once.
         Try
-            ' SQLite opens the file natively, so the path gets the system's separator (as in GestioneDB).
-            Dim db As String = Form1.destinazione & "\DB.s3db"
-            If System.IO.Path.DirectorySeparatorChar <> "\"c Then db = db.Replace("\", "/")
-            Using con As New System.Data.SQLite.SQLiteConnection("Data Source=" & db & ";Version=3;")
-                con.Open()
-                Using cmd As New System.Data.SQLite.SQLiteCommand("UPDATE [Ospite] SET [op1] = @op1 WHERE [ID] = (SELECT MAX([ID]) FROM [Ospite])", con)
-                    cmd.Parameters.AddWithValue("@op1", ComboBox1.Text)
-                    cmd.ExecuteNonQuery()
-                End Using
-            End Using
+            GestioneDB.AggiornaP("UPDATE [Ospite] SET [op1] = @p0 WHERE [ID] = (SELECT MAX([ID]) FROM [Ospite])", Form1.destinazione & "\DB.s3db", ComboBox1.Text)
         Catch ex As Exception
             MsgBox("Errore nel salvataggio: " & ex.Message)
             Exit Sub
         End Try
+        If ComboBox1.Text = "Si" Then
+            Form1.Button8.Visible = True
+            Form1.Button8.Location = New Drawing.Point(Form1.Button8.Location.X, 220)
+            Form1.centra(Form1.Button8)
+        Else
+            Form1.Button8.Visible = False
+        End If
         Me.Close()
     End Sub
 End Class

@@ -7,4 +7,16 @@ Public Class Form54
         TextBox1.Text = ""
         Form1.riparti()
     End Sub
+
+    ''' <summary>
+    ''' The badge arrives as the person's [Elenco] Codice (Form1.TextBox3_TextChanged): it is
+    ''' stamped as Form1 stamps a badge read, through its TextBox1, and the dialog closes.
+    ''' </summary>
+    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
+        If TextBox1.Text = "" Then Exit Sub
+        Dim codice As String = TextBox1.Text
+        Me.Close()
+        Form1.timbraturaautorizzatadabadge = True
+        Form1.TextBox1.Text = codice
+    End Sub
 End Class

@@ -37,7 +37,11 @@ Public Class Form55
         If Not IO.Directory.Exists(Form1.destinazione & "\FotoIdentificativa") Then
             IO.Directory.CreateDirectory(Form1.destinazione & "\FotoIdentificativa")
         End If
-        PictureBox1.Image.Save(Form1.destinazione & "\FotoIdentificativa\" & Form1.fototrovata & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+        ' Written through a stream, so the path is found as the program's other files are (a
+        ' file name given to Image.Save goes to GDI+ as it is, backslashes included).
+        Using foto As New IO.FileStream(Form1.destinazione & "\FotoIdentificativa\" & Form1.fototrovata & ".jpg", IO.FileMode.Create)
+            PictureBox1.Image.Save(foto, System.Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
         Me.Close()
     End Sub
 End Class

@@ -31,6 +31,7 @@ Partial Class Form57
         Me.Button1 = New System.Windows.Forms.Button()
         Me.Button2 = New System.Windows.Forms.Button()
         Me.DataGridView1 = New System.Windows.Forms.DataGridView()
+        Me.Label4 = New System.Windows.Forms.Label()
         CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -45,6 +46,7 @@ Partial Class Form57
         '
         'ComboBox1
         '
+        Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.ComboBox1.FormattingEnabled = True
         Me.ComboBox1.Items.AddRange(New Object() {"Tutti", "Lun", "Mar", "Mer", "Gio", "Ven", "Sab", "Dom"})
         Me.ComboBox1.Location = New System.Drawing.Point(90, 12)
@@ -116,11 +118,21 @@ Partial Class Form57
         Me.DataGridView1.Size = New System.Drawing.Size(496, 268)
         Me.DataGridView1.TabIndex = 8
         '
+        'Label4
+        '
+        Me.Label4.AutoSize = True
+        Me.Label4.Location = New System.Drawing.Point(12, 376)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(480, 13)
+        Me.Label4.TabIndex = 9
+        Me.Label4.Text = "Server e indirizzi della mail: menu Alert/Messaggi di entrata in ritardo o uscita in anticipo"
+        '
         'Form57
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(520, 380)
+        Me.ClientSize = New System.Drawing.Size(520, 400)
+        Me.Controls.Add(Me.Label4)
         Me.Controls.Add(Me.DataGridView1)
         Me.Controls.Add(Me.Button2)
         Me.Controls.Add(Me.Button1)
@@ -147,4 +159,5 @@ Partial Class Form57
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents Button2 As System.Windows.Forms.Button
     Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
+    Friend WithEvents Label4 As System.Windows.Forms.Label
 End Class

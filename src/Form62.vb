@@ -16,13 +16,17 @@ Public Class Form62
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        ' Form1_Load shows Button26 "Seleziona Nominativo" when line 1 is "Si"; the change is seen
-        ' at the next start.
+        ' Form1_Load shows Button26 "Seleziona Nominativo" when line 1 is "Si"; the button is
+        ' shown or hidden here the same way, so the change holds at once.
         Dim scrivi As New IO.StreamWriter(Form1.destinazione & "\SelezioneNominativi.txt")
         If ComboBox1.Text = "Si" Then
             scrivi.WriteLine("Si")
+            Form1.Button26.Visible = True
+            Form1.Button26.Location = New Drawing.Point(Form1.Button26.Location.X, 255)
+            Form1.centra(Form1.Button26)
         Else
             scrivi.WriteLine("No")
+            Form1.Button26.Visible = False
         End If
         scrivi.Close()
         Me.Close()

@@ -46,6 +46,9 @@ Public Class Form7
         scrivi.WriteLine(cifrata)
         scrivi.Close()
         Form1.PWAmmin = cifrata
+        ' After a right password Form6 stays loaded, hidden, with the line it read on loading: it
+        ' is closed so that the gate reads the new one.
+        Form6.Close()
         Me.Close()
     End Sub
 End Class

@@ -37,7 +37,27 @@ Public Class Form8
             ComboBox3.SelectedItem = "No"
         End If
         ComboBox4.SelectedItem = If(Form1.menuNascosto = "Si", "Si", "No")
+
+        ' The one-row tables that Form1_Load creates and reads (row 0, the value column), read
+        ' from the database because Form1 may change its copies while it runs.
+        Dim direzione As String = leggi("SELECT Descrizione FROM [Direzione] WHERE ID = 1", "Tutte")
+        ComboBox5.SelectedItem = If(ComboBox5.Items.Contains(direzione), direzione, "Tutte")
+        TextBox1.Text = leggi("SELECT Descrizione FROM [InUso] WHERE ID = 1", "")
+        ComboBox6.SelectedItem = If(leggi("SELECT * FROM [AgOr]", "No") = "Si", "Si", "No")
+        ComboBox7.SelectedItem = If(leggi("SELECT * FROM [AgEl]", "No") = "Si", "Si", "No")
+        ComboBox8.SelectedItem = If(leggi("SELECT * FROM [SincroEl]", "No") = "Si", "Si", "No")
+        ComboBox9.SelectedItem = If(leggi("SELECT * FROM [ConfermaVocale]", "Si").ToUpper = "SI", "Si", "No")
+        ComboBox10.SelectedItem = If(leggi("SELECT Codice FROM [FinPri]", "No").ToLower = "si", "Si", "No")
     End Sub
+
+    ''' <summary>
+    ''' The last column of the first row of the query on DB.s3db, or predefinito without one.
+    ''' </summary>
+    Private Function leggi(ByVal sql As String, ByVal predefinito As String) As String
+        Dim ds As DataSet = GestioneDB.SelezionaP(sql, Form1.destinazione & "\DB.s3db")
+        If ds.Tables.Count = 0 OrElse ds.Tables(0).Rows.Count = 0 Then Return predefinito
+        Return ds.Tables(0).Rows(0)(ds.Tables(0).Columns.Count - 1).ToString
+    End Function
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim valori() As String = {ComboBox1.Text, ComboBox2.Text, ComboBox3.Text}
@@ -47,14 +67,21 @@ Public Class Form8
         Next
         scrivi.Close()
 
+        Dim db As String = Form1.destinazione & "\DB.s3db"
         ' MN row '01': "Si" hides the menu at start-up.
-        Dim conn As New Global.System.Data.SQLite.SQLiteConnection("Data Source=" & Form1.destinazione & "\DB.s3db")
-        Dim cmd As New Global.System.Data.SQLite.SQLiteCommand("UPDATE [MN] SET Val = @val WHERE Codice = '01'", conn)
-        cmd.Parameters.AddWithValue("@val", ComboBox4.Text)
-        conn.Open()
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        GestioneDB.AggiornaP("UPDATE [MN] SET Val = @p0 WHERE Codice = '01'", db, ComboBox4.Text)
         Form1.menuNascosto = ComboBox4.Text
+        GestioneDB.AggiornaP("UPDATE [Direzione] SET Descrizione = @p0 WHERE ID = 1", db, ComboBox5.Text)
+        ' Without a row Label4 keeps the text of the language file.
+        GestioneDB.AggiornaP("DELETE FROM [InUso]", db)
+        If TextBox1.Text.Trim <> "" Then
+            GestioneDB.AggiornaP("INSERT INTO [InUso] ([ID], [Descrizione]) VALUES (1, @p0)", db, TextBox1.Text.Trim)
+        End If
+        GestioneDB.AggiornaP("UPDATE [AgOr] SET Val = @p0 WHERE Codice = '01'", db, ComboBox6.Text)
+        GestioneDB.AggiornaP("UPDATE [AgEl] SET Val = @p0 WHERE Codice = '01'", db, ComboBox7.Text)
+        GestioneDB.AggiornaP("UPDATE [SincroEl] SET Val = @p0 WHERE Codice = '01'", db, ComboBox8.Text)
+        GestioneDB.AggiornaP("UPDATE [ConfermaVocale] SET Val = @p0 WHERE Codice = '01'", db, ComboBox9.Text)
+        GestioneDB.AggiornaP("UPDATE [FinPri] SET Codice = @p0", db, ComboBox10.Text)
 
         MsgBox("Le impostazioni saranno applicate al prossimo avvio del programma")
         Me.Close()

@@ -204,10 +204,11 @@ Partial Public Class Form9
         inserisci3()
         Try
             ' inserisci3 must run first so that CodiceTextBox holds the selected row's code, which
-            ' names the photo file.
+            ' names the photo file. GDI+ loads it by the path as given (not mapped by MONO_IOMAP),
+            ' hence the system separator.
             If IO.File.Exists(Form1.destinazione & "\FotoIdentificativa\" & CodiceTextBox.Text & ".jpg") Then
                 PictureBox2.Visible = True
-                Dim bmp As New Bitmap(Form1.destinazione & "\FotoIdentificativa\" & CodiceTextBox.Text & ".jpg")
+                Dim bmp As New Bitmap(Form1.destinazione & IO.Path.DirectorySeparatorChar & "FotoIdentificativa" & IO.Path.DirectorySeparatorChar & CodiceTextBox.Text & ".jpg")
                 Me.PictureBox2.Image = bmp
 
             Else

@@ -159,12 +159,14 @@ Partial Public Class Form9
                         g.DrawString(testoStr, fontTesto, Brushes.Black, testoRect, formatoStringa)
 
                         'Salvataggio immagine qr code
+                        ' GDI+ opens and saves images by the path as given, which MONO_IOMAP does not map,
+                        ' so these paths use the system separator.
                         If CheckBox6.Checked And IO.File.Exists(Form1.destinazione & "\FotoIdentificativa\" & DataGridView1.SelectedRows(i).Cells(0).Value.ToString & ".jpg") Then
-                            Dim barcodeimg1 = New Bitmap(Form1.destinazione & "\FotoIdentificativa\" & DataGridView1.SelectedRows(i).Cells(0).Value.ToString & ".jpg")
+                            Dim barcodeimg1 = New Bitmap(Form1.destinazione & IO.Path.DirectorySeparatorChar & "FotoIdentificativa" & IO.Path.DirectorySeparatorChar & DataGridView1.SelectedRows(i).Cells(0).Value.ToString & ".jpg")
                             Dim myimgXX = CombineImages(myBitmap, barcodeimg1)
-                            myimgXX.Save(TextBox1.Text & "\" & nomeBarcode & ".jpg")
+                            myimgXX.Save(TextBox1.Text & IO.Path.DirectorySeparatorChar & nomeBarcode & ".jpg")
                         Else
-                            myBitmap.Save(TextBox1.Text & "\" & nomeBarcode & ".jpg")
+                            myBitmap.Save(TextBox1.Text & IO.Path.DirectorySeparatorChar & nomeBarcode & ".jpg")
                         End If
 
                     Next
@@ -291,11 +293,11 @@ Partial Public Class Form9
 
                         'Salvataggio immagine qr code
                         If CheckBox6.Checked And IO.File.Exists(Form1.destinazione & "\FotoIdentificativa\" & DataGridView1.Rows(i).Cells(0).Value.ToString & ".jpg") Then
-                            Dim barcodeimg1 = New Bitmap(Form1.destinazione & "\FotoIdentificativa\" & DataGridView1.Rows(i).Cells(0).Value.ToString & ".jpg")
+                            Dim barcodeimg1 = New Bitmap(Form1.destinazione & IO.Path.DirectorySeparatorChar & "FotoIdentificativa" & IO.Path.DirectorySeparatorChar & DataGridView1.Rows(i).Cells(0).Value.ToString & ".jpg")
                             Dim myimgXX = CombineImages(myBitmap, barcodeimg1)
-                            myimgXX.Save(TextBox1.Text & "\" & nomeBarcode & ".jpg")
+                            myimgXX.Save(TextBox1.Text & IO.Path.DirectorySeparatorChar & nomeBarcode & ".jpg")
                         Else
-                            myBitmap.Save(TextBox1.Text & "\" & nomeBarcode & ".jpg")
+                            myBitmap.Save(TextBox1.Text & IO.Path.DirectorySeparatorChar & nomeBarcode & ".jpg")
                         End If
 
                     Next
@@ -361,7 +363,7 @@ Partial Public Class Form9
             PictureBox1.Image = myimg
             Dim nomeBarcode As String = valoreqrcode & "-" & DataGridView1.SelectedRows(i).Cells(1).Value.ToString
 
-            PictureBox1.Image.Save(TextBox1.Text & "\" & nomeBarcode & ".jpg")
+            PictureBox1.Image.Save(TextBox1.Text & IO.Path.DirectorySeparatorChar & nomeBarcode & ".jpg")
         Next
 
     End Sub
@@ -412,7 +414,7 @@ Partial Public Class Form9
                     ' A Bitmap built from a file keeps that file open while it lives, so
                     ' copying a new photo for the same code can fail. The message in the Catch
                     ' covers that case.
-                    PictureBox2.Image = New Bitmap(Form1.destinazione & "\FotoIdentificativa\" & CodiceTextBox.Text & ".jpg")
+                    PictureBox2.Image = New Bitmap(Form1.destinazione & IO.Path.DirectorySeparatorChar & "FotoIdentificativa" & IO.Path.DirectorySeparatorChar & CodiceTextBox.Text & ".jpg")
                 End If
 
             End If

@@ -414,7 +414,9 @@ Fuori:
 
             Dim img As System.Drawing.Bitmap
             PictureBox2.Visible = False
-            img = New Bitmap(123)
+            ' A blank image in place of the photo; New Bitmap(123) read "123" as a file name and
+            ' threw, so the photo was never deleted.
+            img = New Bitmap(123, 123)
             PictureBox2.Image = img
 
             System.IO.File.Delete(Form1.destinazione & "\FotoIdentificativa\" & CodiceTextBox.Text & ".jpg")

@@ -23,6 +23,7 @@ Partial Class Form9
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Form9))
         Me.Label1 = New System.Windows.Forms.Label()
         Me.TextBox4 = New System.Windows.Forms.TextBox()
         Me.DataGridView1 = New System.Windows.Forms.DataGridView()
@@ -727,7 +728,7 @@ Partial Class Form9
         '
         'Timer1
         '
-        Me.Timer1.Interval = 60000
+        Me.Timer1.Interval = 1000
         '
         'Form9
         '
@@ -783,6 +784,7 @@ Partial Class Form9
         Me.Controls.Add(Me.DataGridView1)
         Me.Controls.Add(Me.TextBox4)
         Me.Controls.Add(Me.Label1)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "Form9"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Modifica Elenco Personale"

@@ -50,7 +50,8 @@ Partial Public Class Form9
                         End If
                     End If
                     'Se l'intestazione è standard, vado subito alla nuova riga
-                    If str = "Codice" + divis + "Nominativo" + divis + "Password" + divis + "CodiceFiscale" + divis + "Categoria" + divis + "Opzionale" Then str = streamReader.ReadLine
+                    ' Button9 writes the header with the Opzionale names run together after it.
+                    If str.StartsWith("Codice" + divis + "Nominativo" + divis + "Password" + divis + "CodiceFiscale" + divis + "Categoria" + divis + "Opzionale") Then str = streamReader.ReadLine
                     ' Jumping to Fine goes to the loop test, so the loop stops once the stream is
                     ' exhausted.
                     If str = vbNullString Then GoTo Fine
@@ -280,11 +281,9 @@ Fine2:
 
         aggiorna()
 
-        ' Timer1 rewrites Elenco.csv periodically; Button4_Click restarts it after a save in this
-        ' mode only.
-        If Form1.opzioneX = "PririTor" Then
-            Timer1.Start()
-        End If
+        ' Timer1 rewrites Elenco.csv, which the terminal reads, from the list while the form is
+        ' open; in PririTor mode Button4_Click restarts it after a save.
+        Timer1.Start()
     End Sub
 
     ''' <summary>

@@ -45,6 +45,11 @@ Module Module3
 
     Dim intervallo As Short
     ''' <summary>
+    ''' Form1.destinazione taken on the UI thread: on the pool thread that sends, Form1 would be a
+    ''' new default instance with no data folder.
+    ''' </summary>
+    Dim cartella As String
+    ''' <summary>
     ''' A single message instance for the whole module. MailMi fills it, and InviaMailAMe sends it
     ''' later on another thread.
     ''' </summary>
@@ -70,6 +75,7 @@ Module Module3
             cc = Form1.CC.Split(";")
         End If
         tipo = tipoo
+        cartella = Form1.destinazione
         ' The send runs on a pool thread and this call returns at once. InviaMailAlert2 reads the
         ' module fields above only when it runs, so they must all be set before this line.
         ' Failures end up only in the Errori databases.
@@ -97,6 +103,7 @@ Module Module3
             cc = Form1.CC.Split(";")
         End If
         tipo = tipoo
+        cartella = Form1.destinazione
         ' The send runs on a pool thread and this call returns at once. InviaMailAlert reads the
         ' module fields above only when it runs, so they must all be set before this line.
         Dim p As New MyDelegate(AddressOf InviaMailAlert)
@@ -167,7 +174,7 @@ Module Module3
             ' The same error row goes to the database beside the program and to the one under
             ' Form1.destinazione.
             Aggiorna(mypar, Application.StartupPath + "\Errori.s3db", "") 'aggiungi errore
-            Aggiorna(mypar, Form1.destinazione & "\Errori.s3db", "") 'aggiungi errore
+            Aggiorna(mypar, cartella & "\Errori.s3db", "") 'aggiungi errore
         End Try
 
     End Function
@@ -224,7 +231,7 @@ Module Module3
             Dim categoria As String = "Invio Email"
             Dim mypar As String = "INSERT INTO [Errori] ([Data], [Categoris], [Descrizione]) VALUES('" & Now.ToString & "', '" & categoria.Replace("'", "''") & "', '" & ex.ToString.Replace("'", "''") & "');"
             Aggiorna(mypar, Application.StartupPath + "\Errori.s3db", "") 'aggiungi errore
-            Aggiorna(mypar, Form1.destinazione & "\Errori.s3db", "") 'aggiungi errore
+            Aggiorna(mypar, cartella & "\Errori.s3db", "") 'aggiungi errore
         End Try
 
     End Function

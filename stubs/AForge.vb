@@ -1,6 +1,12 @@
 ' Stand-in for AForge.NET (AForge.Video, AForge.Video.DirectShow, AForge.Controls). The real
-' capture goes through DirectShow (Windows COM), which cannot be had here: no camera is found,
-' FilterInfoCollection is always empty, and a capture device never delivers a frame.
+' capture goes through DirectShow (Windows COM), which cannot be had here: the stand-in's cameras
+' are image files that a run names.
+'
+' Input: AForge-camere.txt beside the program (Application.StartupPath), one camera a line,
+' "<name>;<image file>", listed in that order by FilterInfoCollection (the image file is the
+' camera's moniker). Without the file no camera is found. A started camera raises a frame about
+' five times a second, read anew each time from its image file while that file exists: changing the
+' file changes what the camera sees, removing it leaves the camera without frames.
 ' Written from the program's callers only.
 
 Namespace AForge.Video
@@ -61,11 +67,17 @@ Namespace AForge.Video.DirectShow
         End Property
     End Class
 
-    ' The devices of a category. No DirectShow here, so it is always empty.
+    ' The cameras of AForge-camere.txt, whatever the category.
     Public Class FilterInfoCollection
         Inherits System.Collections.CollectionBase
 
         Public Sub New(ByVal category As Guid)
+            Dim elenco = IO.Path.Combine(Application.StartupPath, "AForge-camere.txt")
+            If Not IO.File.Exists(elenco) Then Exit Sub
+            For Each riga In IO.File.ReadAllLines(elenco)
+                Dim campi = riga.Split(";"c)
+                If campi.Length >= 2 AndAlso campi(0).Trim <> "" Then InnerList.Add(New FilterInfo(campi(0).Trim, campi(1).Trim))
+            Next
         End Sub
 
         Default Public ReadOnly Property Item(ByVal index As Integer) As FilterInfo
@@ -75,11 +87,14 @@ Namespace AForge.Video.DirectShow
         End Property
     End Class
 
-    ' No camera behind any moniker: Start does not start anything and no frame is raised.
+    ' The camera whose moniker is an image file: once started, a thread of its own raises the
+    ' file's picture as a frame every 200 ms while the file exists.
     Public Class VideoCaptureDevice
         Implements AForge.Video.IVideoSource
 
         Private ReadOnly moniker As String
+        Private filo As Threading.Thread
+        Private ferma As Boolean
 
         Public Event NewFrame As AForge.Video.NewFrameEventHandler Implements AForge.Video.IVideoSource.NewFrame
 
@@ -89,17 +104,47 @@ Namespace AForge.Video.DirectShow
 
         Public ReadOnly Property IsRunning As Boolean Implements AForge.Video.IVideoSource.IsRunning
             Get
-                Return False
+                Return filo IsNot Nothing AndAlso filo.IsAlive
             End Get
         End Property
 
         Public Sub Start() Implements AForge.Video.IVideoSource.Start
+            If IsRunning Then Exit Sub
+            ferma = False
+            filo = New Threading.Thread(AddressOf Riprendi)
+            filo.IsBackground = True
+            filo.Start()
         End Sub
 
         Public Sub SignalToStop() Implements AForge.Video.IVideoSource.SignalToStop
+            ferma = True
         End Sub
 
         Public Sub WaitForStop() Implements AForge.Video.IVideoSource.WaitForStop
+            ferma = True
+            If filo IsNot Nothing Then filo.Join()
+        End Sub
+
+        Private Sub Riprendi()
+            Do Until ferma
+                Dim fotogramma As Bitmap = Nothing
+                Try
+                    If IO.File.Exists(moniker) Then
+                        Using flusso As New IO.MemoryStream(IO.File.ReadAllBytes(moniker))
+                            Using immagine = Image.FromStream(flusso)
+                                fotogramma = New Bitmap(immagine)
+                            End Using
+                        End Using
+                    End If
+                Catch ex As Exception
+                    ' A file being written is read again at the next frame.
+                End Try
+                If fotogramma IsNot Nothing Then
+                    RaiseEvent NewFrame(Me, New AForge.Video.NewFrameEventArgs(fotogramma))
+                    fotogramma.Dispose()
+                End If
+                Threading.Thread.Sleep(200)
+            Loop
         End Sub
     End Class
 
@@ -107,11 +152,25 @@ End Namespace
 
 Namespace AForge.Controls
 
-    ' The designer puts it on Form1; it forwards Start/Stop to its video source.
+    ' The designer puts it on Form1: it starts and stops its video source, keeps the last frame
+    ' and shows it.
     Public Class VideoSourcePlayer
         Inherits Control
 
+        Private sorgente As AForge.Video.IVideoSource
+        Private ultimo As Bitmap
+        Private ReadOnly blocco As New Object
+
         Public Property VideoSource As AForge.Video.IVideoSource
+            Get
+                Return sorgente
+            End Get
+            Set(ByVal value As AForge.Video.IVideoSource)
+                If sorgente IsNot Nothing Then RemoveHandler sorgente.NewFrame, AddressOf Fotogramma
+                sorgente = value
+                If sorgente IsNot Nothing Then AddHandler sorgente.NewFrame, AddressOf Fotogramma
+            End Set
+        End Property
 
         Public ReadOnly Property IsRunning As Boolean
             Get
@@ -131,10 +190,28 @@ Namespace AForge.Controls
             If VideoSource IsNot Nothing Then VideoSource.WaitForStop()
         End Sub
 
-        ' No frame ever arrives without a camera, so there is no current frame.
+        ' A copy of the last frame, or Nothing before the first one.
         Public Function GetCurrentVideoFrame() As Bitmap
-            Return Nothing
+            SyncLock blocco
+                If ultimo Is Nothing Then Return Nothing
+                Return CType(ultimo.Clone(), Bitmap)
+            End SyncLock
         End Function
+
+        Private Sub Fotogramma(ByVal sender As Object, ByVal e As AForge.Video.NewFrameEventArgs)
+            SyncLock blocco
+                If ultimo IsNot Nothing Then ultimo.Dispose()
+                ultimo = CType(e.Frame.Clone(), Bitmap)
+            End SyncLock
+            If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf Invalidate))
+        End Sub
+
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            SyncLock blocco
+                If ultimo IsNot Nothing Then e.Graphics.DrawImage(ultimo, ClientRectangle)
+            End SyncLock
+        End Sub
     End Class
 
 End Namespace
