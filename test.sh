@@ -10,11 +10,14 @@ dpkg -s libsqlite3-0 >/dev/null 2>&1 || need+=(libsqlite3-0)
 # socat: a pseudo-terminal pair stands for the serial relay board in the tests.
 command -v socat >/dev/null || need+=(socat)
 dpkg -s python3-aiosmtpd >/dev/null 2>&1 || need+=(python3-aiosmtpd)
+command -v mariadbd >/dev/null || need+=(mariadb-server)
 if [ ${#need[@]} -gt 0 ]; then
   apt-get update -qq
   DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null
 fi
 dotnet build tests/RilevatoreVirtuale.Tests.vbproj -nologo -v q
+# The stand-in for the green-pass reader's host program, beside the tests that start it.
+dotnet build stubs/LettoreGreenPass/LettoreGreenPass.vbproj -nologo -v q -o tests/bin/Debug/net48
 # The runner sits beside the tests, so that Application.StartupPath is the program's folder with its
 # language file, schema and data folder, as it is for the program itself.
 cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/* tests/bin/Debug/net48/
@@ -29,8 +32,14 @@ export SMTP_PORTA
 rm -rf tests/bin/Debug/net48/Posta
 /usr/bin/python3 -m aiosmtpd -n -l "127.0.0.1:$SMTP_PORTA" -c aiosmtpd.handlers.Mailbox tests/bin/Debug/net48/Posta &
 smtp=$!
-trap 'kill $smtp' EXIT
-sleep 1
+# A MariaDB server (Debian's mariadb-server) of the tests' own on 127.0.0.1, root without a password,
+# which the PC-Net tests fill. Port 3306, because conf_db.txt's DB_HOST cannot carry a port.
+mydb=$(mktemp -d)
+mariadb-install-db --no-defaults --user="$(id -un)" --datadir="$mydb/data" --auth-root-authentication-method=normal >/dev/null
+mariadbd --no-defaults --user="$(id -un)" --datadir="$mydb/data" --socket="$mydb/sock" --bind-address=127.0.0.1 --port=3306 >"$mydb/log" 2>&1 &
+mysql=$!
+trap 'set +e; kill $smtp $mysql 2>/dev/null; wait $mysql; rm -rf "$mydb"' EXIT
+for i in $(seq 30); do [ -S "$mydb/sock" ] || ! kill -0 $mysql 2>/dev/null && break; sleep 1; done
 set +e
 (cd tests/bin/Debug/net48 && xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe RilevatoreVirtuale.Tests.dll -parallel none -noshadow "$@") | tee tests/bin/xunit-out.txt
 rc=${PIPESTATUS[0]}

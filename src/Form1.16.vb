@@ -164,6 +164,10 @@ Partial Public Class Form1
                     IndiceErr = 6
                     sqlLocale = "INSERT INTO Elenco (Codice, Nominativo, CodiceFiscale) VALUES ('" & Codice & "', '" & sDisplayName.Replace("'", "''") & "', '" & CodiceFiscale.Replace("'", "''") & "')"
                     GestioneDB.Aggiorna(sqlLocale, destinazione + "\DB.s3db", "")
+                    ' esegui finds the people in Elenco.csv, so the new person goes there too.
+                    Dim csv As New System.IO.StreamWriter(destinazione & "\Elenco.csv", True)
+                    csv.WriteLine(Codice & ";" & sDisplayName)
+                    csv.Close()
 
                     Dim giornoOK As String
                     ' giornoOK is dd/MM/yyyy, e.g. day 5 of month 3 gives "05/03/" followed by the

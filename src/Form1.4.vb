@@ -608,6 +608,7 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
         End If
         If (IO.File.Exists(Application.StartupPath & "\conf_db.txt")) Then
             PcNetScarico2()
+            PCNetToolStripMenuItem.Visible = True
         End If
 
         If (IO.File.Exists(Application.StartupPath & "\Villa.txt")) Then

@@ -600,7 +600,8 @@ fine:
                         End If
 
                     Else
-                        If Form1.TextBox1.Visible = True Then
+                        ' A hidden main window (smart card station) also hides the code box.
+                        If Form1.TextBox1.Visible = True Or Form1.Visible = False Then
                             Form1.TextBox1.Text = TextBox1.Text
 
                         End If

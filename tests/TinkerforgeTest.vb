@@ -61,7 +61,7 @@ Public Class TinkerforgeTest
     ' Form33 (code 27) adds the rule; closing it reloads the rules (elettrito) and the next entry
     ' pulses relay 2 of the dual relay for the rule's seconds.
     <Fact>
-    Public Sub UnaRegolaElettricoPulsaIlSuoReleperIlSuoTempo()
+    Public Sub UnaRegolaElettricoPulsaIlSuoRelePerIlSuoTempo()
         Dim rilevatore = AvviaConModuli()
         Dim regole = RilevatoreVirtuale.My.MyProject.Forms.Form33
         regole.Show()
