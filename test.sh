@@ -7,13 +7,15 @@ need=()
 command -v mono >/dev/null || need+=(mono-complete)
 command -v xvfb-run >/dev/null || need+=(xvfb xauth)
 dpkg -s libsqlite3-0 >/dev/null 2>&1 || need+=(libsqlite3-0)
-# socat: a pseudo-terminal pair stands for the serial relay board in the tests.
+# socat: a pseudo-terminal pair stands for the serial relay board and the serial RFID reader in the tests.
 command -v socat >/dev/null || need+=(socat)
 dpkg -s python3-aiosmtpd >/dev/null 2>&1 || need+=(python3-aiosmtpd)
 command -v mariadbd >/dev/null || need+=(mariadb-server)
 if [ ${#need[@]} -gt 0 ]; then
   apt-get update -qq
   DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null
+  # The tests start a MariaDB of their own on port 3306, so the service that the install may start stops.
+  [[ " ${need[*]} " == *" mariadb-server "* ]] && { service mariadb stop >/dev/null 2>&1 || true; }
 fi
 dotnet build tests/RilevatoreVirtuale.Tests.vbproj -nologo -v q
 # The stand-in for the green-pass reader's host program, beside the tests that start it.

@@ -528,6 +528,8 @@ andoavantis:
     ''' Consentiti rows are loaded, so the windows it writes are in force from the start.
     ''' </summary>
     Sub PcNetScarico2()
+        ' On a new install Form1_Load makes [Consentiti] only later, and the import writes there.
+        If GestioneDB.controlla("SELECT * FROM [Consentiti]", destinazione & "\DB.s3db") = False Then GestioneDB.Aggiorna("CREATE TABLE [Consentiti] ([ID] INTEGER  PRIMARY KEY AUTOINCREMENT NOT NULL, [Data] vARCHAR(10)  NULL, [Ingresso] vARCHAR(5)  NULL, [Uscita] vARCHAR(5)  NULL, [Codice] vARCHAR(16)  NULL, [UscitaBloccata] vARCHAR(2)  NULL);", destinazione & "\DB.s3db", "")
         PcNetScarico()
     End Sub
 

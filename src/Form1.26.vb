@@ -86,8 +86,10 @@ Partial Public Class Form1
     ''' <summary>
     ''' Caserma: the stamps of [Timbrature] from inizio to fine (the 16:00-07:00 or the 07:00-16:00
     ''' shift), one a line with time, direction and name, in a print preview, which prints them.
+    ''' With no printer installed the pages are saved as images instead.
     ''' </summary>
     Sub stampaTurno(ByVal inizio As Date, ByVal fine As Date, ByVal titolo As String)
+        titolo = titolo.Replace(vbCrLf, " ").Trim
         Timer1.Stop()
         TopMost = False
         Dim righe As New List(Of String) From {titolo & "   " & datacompleta(Today), ""}
@@ -102,16 +104,39 @@ Partial Public Class Form1
         End If
         Dim documento As New Drawing.Printing.PrintDocument With {.DocumentName = titolo}
         Dim prossima As Integer = 0
-        AddHandler documento.PrintPage, Sub(s As Object, pagina As Drawing.Printing.PrintPageEventArgs)
-                                            Dim y As Single = pagina.MarginBounds.Top
-                                            Do While prossima < righe.Count AndAlso y + Font.Height <= pagina.MarginBounds.Bottom
-                                                pagina.Graphics.DrawString(righe(prossima), Font, Brushes.Black, pagina.MarginBounds.Left, y)
-                                                y += Font.GetHeight(pagina.Graphics)
-                                                prossima += 1
-                                            Loop
-                                            pagina.HasMorePages = prossima < righe.Count
-                                            If Not pagina.HasMorePages Then prossima = 0
-                                        End Sub
+        Dim disegna As Drawing.Printing.PrintPageEventHandler = Sub(s As Object, pagina As Drawing.Printing.PrintPageEventArgs)
+                                                                    Dim y As Single = pagina.MarginBounds.Top
+                                                                    Do While prossima < righe.Count AndAlso y + Font.Height <= pagina.MarginBounds.Bottom
+                                                                        pagina.Graphics.DrawString(righe(prossima), Font, Brushes.Black, pagina.MarginBounds.Left, y)
+                                                                        y += Font.GetHeight(pagina.Graphics)
+                                                                        prossima += 1
+                                                                    Loop
+                                                                    pagina.HasMorePages = prossima < righe.Count
+                                                                    If Not pagina.HasMorePages Then prossima = 0
+                                                                End Sub
+        If Drawing.Printing.PrinterSettings.InstalledPrinters.Count = 0 Then
+            ' No printer installed (under Mono, no CUPS queue): the A4 pages become images in the
+            ' data folder, opened with the system's viewer.
+            Dim nome As String = destinazione & "\" & titolo.Replace("/", "-").Replace(":", ".") & " " & Today.ToString("yyyy-MM-dd")
+            Dim numero As Integer = 0
+            Do
+                numero += 1
+                Using foglio As New Bitmap(827, 1169), g As Graphics = Graphics.FromImage(foglio)
+                    g.Clear(Color.White)
+                    Dim pagina As New Drawing.Printing.PrintPageEventArgs(g, New Rectangle(100, 100, 627, 969), New Rectangle(0, 0, 827, 1169), Nothing)
+                    disegna(documento, pagina)
+                    foglio.Save(GestioneDB.percorsoLocale(nome & " " & numero & ".png"), Drawing.Imaging.ImageFormat.Png)
+                    If Not pagina.HasMorePages Then Exit Do
+                End Using
+            Loop
+            Try
+                Process.Start(GestioneDB.percorsoLocale(nome & " 1.png"))
+            Catch ex As Exception
+            End Try
+            riparti()
+            Exit Sub
+        End If
+        AddHandler documento.PrintPage, disegna
         Dim anteprima As New PrintPreviewDialog With {.Document = documento, .WindowState = FormWindowState.Maximized}
         AddHandler anteprima.FormClosed, Sub() riparti()
         anteprima.Show(Me)

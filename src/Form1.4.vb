@@ -720,7 +720,7 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
             ElseIf ok = "renrevan" Then
                 opzioneX = "renrevan"
             ElseIf ok = "Prinonia" Then
-                PictureBox1.Image = New Bitmap(Application.StartupPath & "\TECNO.jpg")
+                PictureBox1.Image = New Bitmap(Application.StartupPath & IO.Path.DirectorySeparatorChar & "TECNO.jpg")
                 centra(PictureBox1)
                 MenuStrip1.Visible = False
                 maxComm = 30000
@@ -742,7 +742,7 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
 
             ElseIf ok = "Tino" Then
 
-                PictureBox1.Image = New Bitmap(Application.StartupPath & "\Logo_tino.jpg")
+                PictureBox1.Image = New Bitmap(Application.StartupPath & IO.Path.DirectorySeparatorChar & "Logo_tino.jpg")
                 centra(PictureBox1)
                 Label4.Text = XmlDoc.SelectSingleNode("//root/" & Me.Name & "/Label4.1").InnerText.Trim
                 centra(Label4)
@@ -753,7 +753,7 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
             ElseIf ok = "quarorix" Then
                 opzioneX = "quarorix"
             ElseIf ok = "shadow" Then
-                PictureBox1.Image = New Bitmap(Application.StartupPath & "\sha.jpg")
+                PictureBox1.Image = New Bitmap(Application.StartupPath & IO.Path.DirectorySeparatorChar & "sha.jpg")
                 centra(PictureBox1)
                 opzioneX = "shadow"
                 Label4.Text = XmlDoc.SelectSingleNode("//root/" & Me.Name & "/Label4.2").InnerText.Trim
@@ -791,7 +791,7 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
                 Dim FontPicForm1 As New Font(Label3.Font.FontFamily, 28, Label3.Font.Style)
                 Label3.Font = FontPicForm1
             ElseIf ok = "CP" Then
-                PictureBox1.Image = New Bitmap(Application.StartupPath & "\LogoCP.jpg")
+                PictureBox1.Image = New Bitmap(Application.StartupPath & IO.Path.DirectorySeparatorChar & "LogoCP.jpg")
                 centra(PictureBox1)
                 Label4.Visible = False
                 opzioneX = "CP"
@@ -811,7 +811,7 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
                 Timer42.Start()
                 Timer45.Start()
             ElseIf ok = "CPTalnetec" Then
-                PictureBox1.Image = New Bitmap(Application.StartupPath & "\LogoCP.jpg")
+                PictureBox1.Image = New Bitmap(Application.StartupPath & IO.Path.DirectorySeparatorChar & "LogoCP.jpg")
                 centra(PictureBox1)
                 Label4.Visible = False
                 opzioneX = "CP"
@@ -828,7 +828,7 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
                 Timer44.Start()
 
             ElseIf ok = "Bridetor&Solrevan" Then
-                PictureBox1.Image = New Bitmap(Application.StartupPath & "\Bridetor&Solrevan.jpg")
+                PictureBox1.Image = New Bitmap(Application.StartupPath & IO.Path.DirectorySeparatorChar & "Bridetor&Solrevan.jpg")
                 Label4.Text = "Bridetor&Solrevan"
                 centra(PictureBox1)
                 centra(Label4)
@@ -952,7 +952,7 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
             ElseIf ok = "telvivik" Then
                 opzioneX = "telvivik"
             ElseIf ok = "meltalio" Then
-                PictureBox1.Image = New Bitmap(Application.StartupPath & "\daltavio.png")
+                PictureBox1.Image = New Bitmap(Application.StartupPath & IO.Path.DirectorySeparatorChar & "daltavio.png")
                 centra(PictureBox1)
                 opzioneX = "meltalio"
             ElseIf ok = "zalnorel" Then
@@ -1085,14 +1085,14 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
 
 
         If IO.File.Exists(Application.StartupPath & "\Logo.jpg") Then
-            PictureBox1.Image = New Bitmap(Application.StartupPath & "\Logo.jpg")
+            PictureBox1.Image = New Bitmap(Application.StartupPath & IO.Path.DirectorySeparatorChar & "Logo.jpg")
             centra(PictureBox1)
         End If
 
         ' Checked after Logo.jpg, so Logo.png wins when both exist. Either one replaces any logo
         ' set by the Op.txt option.
         If IO.File.Exists(Application.StartupPath & "\Logo.png") Then
-            PictureBox1.Image = New Bitmap(Application.StartupPath & "\Logo.png")
+            PictureBox1.Image = New Bitmap(Application.StartupPath & IO.Path.DirectorySeparatorChar & "Logo.png")
             centra(PictureBox1)
         End If
 

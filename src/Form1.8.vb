@@ -458,7 +458,7 @@ Super:
 
             Else
 
-
+                fatto = True
                 Timer1.Interval = 4000
                 Me.BackColor = Color.Red
                 Label2.ForeColor = Color.White

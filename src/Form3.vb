@@ -6,7 +6,7 @@ Public Class Form3
 
     Private Sub Form3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' VersioneProgramma has no writer in the code; the assembly version stands in for it.
-        Label1.Text = "Rilevatore Virtuale " & If(Form1.VersioneProgramma <> "", Form1.VersioneProgramma, Application.ProductVersion)
+        Label1.Text = "Rilevatore Virtuale " & If(Form1.VersioneProgramma <> "", Form1.VersioneProgramma, My.Application.Info.Version.ToString)
         ' Versione is "1" for the full licence and "2" for the limited one (controllaPassword2).
         If Form1.Versione = "1" Then
             Label2.Text = "Versione completa"

@@ -26,6 +26,7 @@ Public Class Form41
         If ds.Tables.Count > 0 Then DataGridView1.DataSource = ds.Tables(0)
         ds = GestioneDB.Seleziona("SELECT Codice, Nominativo, DescrizioneTurno FROM [AssegnaTurni] ORDER BY Nominativo", db, "")
         If ds.Tables.Count > 0 Then DataGridView2.DataSource = ds.Tables(0)
+        Dim turno As Object = ComboBox2.SelectedItem
         ComboBox2.Items.Clear()
         ds = GestioneDB.Seleziona("SELECT DISTINCT Descrizione FROM [OrariMensili] ORDER BY Descrizione", db, "")
         If ds.Tables.Count > 0 Then
@@ -33,6 +34,7 @@ Public Class Form41
                 ComboBox2.Items.Add(riga(0).ToString)
             Next
         End If
+        If turno IsNot Nothing AndAlso ComboBox2.Items.Contains(turno) Then ComboBox2.SelectedItem = turno
         Form1.controllamensili()
     End Sub
 

@@ -14,20 +14,24 @@ Public Class Form59
     Dim usernameDispositivi As String = ""
 
     Private Sub Form59_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Dim Selectdispo As String = "SELECT [Cookie] FROM dbo.[DatiAzienda] WHERE Username Like 'eltavex%'"
-        Dim cookieDispositivo As String = ""
-        Dim daGetTotaledispo As New SqlDataAdapter(selectdispo, connstring)
-        Dim dsdispo As Object = New DataSet()
-        daGetTotaledispo.Fill(dsdispo)
-        connstring.Open()
-        Dim sqlcomm As New SqlCommand
-        For index As Integer = 0 To dsdispo.Tables(0).Rows.Count - 1
-            Selectdispo = "UPDATE dbo.Dispositivi SET aggiornato = 'NO' WHERE Cookie = @cookie"
-            sqlcomm = New SqlCommand(selectdispo, connstring)
-            sqlcomm.Parameters.AddWithValue("@cookie", dsdispo.Tables(0).Rows(index).Item(0).ToString)
-            Dim mysqlreader As Short = sqlcomm.ExecuteNonQuery()
-        Next
-        connstring.Close()
+        ' Without the InOut server the devices are not marked, and the form still closes.
+        Try
+            Dim Selectdispo As String = "SELECT [Cookie] FROM dbo.[DatiAzienda] WHERE Username Like 'eltavex%'"
+            Dim cookieDispositivo As String = ""
+            Dim daGetTotaledispo As New SqlDataAdapter(selectdispo, connstring)
+            Dim dsdispo As Object = New DataSet()
+            daGetTotaledispo.Fill(dsdispo)
+            connstring.Open()
+            Dim sqlcomm As New SqlCommand
+            For index As Integer = 0 To dsdispo.Tables(0).Rows.Count - 1
+                Selectdispo = "UPDATE dbo.Dispositivi SET aggiornato = 'NO' WHERE Cookie = @cookie"
+                sqlcomm = New SqlCommand(selectdispo, connstring)
+                sqlcomm.Parameters.AddWithValue("@cookie", dsdispo.Tables(0).Rows(index).Item(0).ToString)
+                Dim mysqlreader As Short = sqlcomm.ExecuteNonQuery()
+            Next
+            connstring.Close()
+        Catch ex As Exception
+        End Try
         connstring.Dispose()
 
         Form1.riparti()
@@ -38,6 +42,8 @@ Public Class Form59
 
         aggiorna()
         Timer1.Start()
+        ' aggiorna has shown why the list could not be read.
+        If anniset.Tables.Count = 0 Then Exit Sub
 
         totaleaccount = ""
         For index As Integer = 0 To anniset.Tables(0).Rows.Count - 1

@@ -47,8 +47,9 @@ Public Class Form7
         scrivi.Close()
         Form1.PWAmmin = cifrata
         ' After a right password Form6 stays loaded, hidden, with the line it read on loading: it
-        ' is closed so that the gate reads the new one.
-        Form6.Close()
+        ' is disposed (Close leaves a hidden form loaded under Mono) so that the gate reads the
+        ' new one.
+        Form6.Dispose()
         Me.Close()
     End Sub
 End Class

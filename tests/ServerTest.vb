@@ -1,5 +1,6 @@
 ' The jobs that talk to other programs: the PC-Net import from the MariaDB server that test.sh starts
-' on 127.0.0.1, the sync to a shared folder, and an upload to the InOut cloud, which cannot be had.
+' on 127.0.0.1, the sync to a shared folder, the backup, Caserma's client and server, the green-pass
+' reader, and an upload to the InOut cloud, which cannot be had.
 Public Class ServerTest
     Private ReadOnly Programma As String = Application.StartupPath
 
@@ -11,9 +12,9 @@ Public Class ServerTest
         "TABELLA_M_OUT = tessere;", "CODICE_M_OUT = persona_id;", "COGNOME_O_OUT = nominativo;",
         "TABELLA_O_OUT = persone;", "COGNOME_M_OUT = id;", "CODICE_O_OUT = cf;"}
 
-    ' Two people; the first one's card has a check-in from an hour ago to an hour from now, in UTC
-    ' as PC-Net keeps it.
-    Private Sub RiempiPcNet(ByVal ora As Date)
+    ' Two people; the first one's card has a check-in today from entrata to uscita, in UTC as PC-Net
+    ' keeps it.
+    Private Sub RiempiPcNet(ByVal entrata As Date, ByVal uscita As Date)
         Using conn As New MySql.Data.MySqlClient.MySqlConnection("server=127.0.0.1;uid=root;pwd=;")
             conn.Open()
             Dim cmd As New MySql.Data.MySqlClient.MySqlCommand("DROP DATABASE IF EXISTS pcnet; CREATE DATABASE pcnet; USE pcnet;" &
@@ -23,8 +24,8 @@ Public Class ServerTest
                 "INSERT INTO persone VALUES (1, 'BIANCHI ANNA', 'BNCNNA80A41H501X'), (2, 'VERDI LUCA', 'VRDLCU75B12F205Y');" &
                 "INSERT INTO tessere VALUES ('T1', 1);" &
                 "INSERT INTO ingressi VALUES ('T1', @entrata, @uscita);", conn)
-            cmd.Parameters.AddWithValue("@entrata", ora.ToUniversalTime.AddHours(-1))
-            cmd.Parameters.AddWithValue("@uscita", ora.ToUniversalTime.AddHours(1))
+            cmd.Parameters.AddWithValue("@entrata", entrata.ToUniversalTime)
+            cmd.Parameters.AddWithValue("@uscita", uscita.ToUniversalTime)
             cmd.ExecuteNonQuery()
         End Using
     End Sub
@@ -32,7 +33,9 @@ Public Class ServerTest
     <Fact>
     Public Sub PcNetImportaDuePersoneEIlLoroOrarioDiOggi()
         Dim ora = Now
-        RiempiPcNet(ora)
+        Dim entrata = If(ora.Hour = 0, ora.Date.AddMinutes(1), ora.AddHours(-1))
+        Dim uscita = If(ora.Hour = 23, ora.Date.AddMinutes(23 * 60 + 59), ora.AddHours(1))
+        RiempiPcNet(entrata, uscita)
         Dim rilevatore = Terminale.Avvia("000001;ROSSI MARIO")
         File.WriteAllLines(Path.Combine(Programma, "conf_db.txt"), ConfDb)
         Try
@@ -45,7 +48,7 @@ Public Class ServerTest
         Assert.Equal({"000001;ROSSI MARIO;", "000002;BIANCHI ANNA;BNCNNA80A41H501X", "000003;VERDI LUCA;VRDLCU75B12F205Y"},
                      elenco.Rows.Cast(Of DataRow).Select(Function(r) r(0) & ";" & r(1) & ";" & r(2)))
         Dim consentiti = GestioneDB.Seleziona("SELECT Codice, Ingresso, Uscita FROM [Consentiti] ORDER BY ID", Terminale.Cartella & "\DB.s3db", "").Tables(0)
-        Assert.Equal({"000002;00:00:01;00:00:02", "000003;00:00:01;00:00:02", "000002;" & ora.AddHours(-1).ToString("HH:mm") & ";" & ora.AddHours(1).ToString("HH:mm")},
+        Assert.Equal({"000002;00:00:01;00:00:02", "000003;00:00:01;00:00:02", "000002;" & entrata.ToString("HH:mm") & ";" & uscita.ToString("HH:mm")},
                      consentiti.Rows.Cast(Of DataRow).Select(Function(r) r(0) & ";" & r(1) & ";" & r(2)))
 
         ' The person with today's check-in stamps; the other one is outside the windows of the day.
@@ -58,10 +61,11 @@ Public Class ServerTest
     ' sincronizza.txt: the station's id and the shared folder, here a local one.
     <Fact>
     Public Sub SincronizzaCopiaLeTimbratureDelGiorno()
-        Dim condivisa = Path.Combine(Path.GetTempPath(), "RilevatoreCondivisa")
+        Dim condivisa = Path.Combine(Programma, "Condivisa")
         File.WriteAllLines(Path.Combine(Programma, "sincronizza.txt"), {"Postazione1", condivisa})
+        Dim rilevatore As Form1 = Nothing
         Try
-            Dim rilevatore = Terminale.Avvia("000001;ROSSI MARIO")
+            rilevatore = Terminale.Avvia("000001;ROSSI MARIO")
             Terminale.Timbra(rilevatore, "000001")
             rilevatore.vaiDiSincro()
             Dim copia = Path.Combine(condivisa, "Postazione1", Today.ToString("yyyy-MM"), Today.Day & ".csv")
@@ -72,8 +76,100 @@ Public Class ServerTest
             Assert.Equal(Terminale.FileDelGiorno(), File.ReadAllText(copia))
             Assert.True(File.Exists(Path.Combine(condivisa, "Postazione1", "InOut.s3db")))
         Finally
+            rilevatore?.Timer35.Stop()
             File.Delete(Path.Combine(Programma, "sincronizza.txt"))
             If Directory.Exists(condivisa) Then Directory.Delete(condivisa, True)
+        End Try
+    End Sub
+
+    ' AutoBackup.txt: Timer5 copies the data into <folder>\BackupRilevatoreVirtuale; it ticks at once
+    ' instead of every 30 seconds.
+    <Fact>
+    Public Sub BackupAutomaticoCopiaIlGiorno()
+        Dim cartella = Path.Combine(Programma, "Backup")
+        File.WriteAllText(Path.Combine(Programma, "AutoBackup.txt"), cartella & vbCrLf)
+        Dim rilevatore As Form1 = Nothing
+        Try
+            rilevatore = Terminale.Avvia("000001;ROSSI MARIO")
+            Terminale.Timbra(rilevatore, "000001")
+            rilevatore.Timer5.Interval = 200
+            Dim copia = Path.Combine(cartella, "BackupRilevatoreVirtuale", "GiorniPresenze", Today.ToString("yyyy-MM"), Today.Day & ".csv")
+            For i = 1 To 50
+                If File.Exists(copia) Then Exit For
+                Terminale.Attendi(100)
+            Next
+            Assert.Equal(Terminale.FileDelGiorno(), File.ReadAllText(copia))
+        Finally
+            rilevatore?.Timer5.Stop()
+            File.Delete(Path.Combine(Programma, "AutoBackup.txt"))
+            If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        End Try
+    End Sub
+
+    ' Caserma on one machine with two folders: the client (Op.txt CasermaClient) writes its stamp
+    ' into the server's InOut.s3db named in dbserver.txt, and the server (CasermaServer) puts it in
+    ' its day file. The timers tick at once instead of every five minutes.
+    <Fact>
+    Public Sub CasermaLaTimbraturaDelClientArrivaNelGiornoDelServer()
+        Dim server = Path.Combine(Programma, "Server")
+        Directory.CreateDirectory(server)
+        File.WriteAllText(Path.Combine(Programma, "dbserver.txt"), server & "\InOut.s3db")
+        Dim rilevatore As Form1 = Nothing
+        Try
+            File.WriteAllLines(Path.Combine(Programma, "Op.txt"), {"CasermaClient"})
+            Dim client = Terminale.Avvia("000001;ROSSI MARIO")
+            File.Copy(Path.Combine(Terminale.Cartella, "InOut.s3db"), Path.Combine(server, "InOut.s3db"), True)
+            Terminale.Timbra(client, "000001")
+            Dim giorno = Terminale.FileDelGiorno()
+            client.TimerCasermaClient.Interval = 100
+            Terminale.Attendi(500)
+            client.TimerCasermaClient.Stop()
+
+            File.WriteAllLines(Path.Combine(Programma, "Op.txt"), {"CasermaServer"})
+            rilevatore = Terminale.Avvia("000001;ROSSI MARIO")
+            File.Copy(Path.Combine(server, "InOut.s3db"), Path.Combine(Terminale.Cartella, "InOut.s3db"), True)
+            rilevatore.TimerCaserma.Interval = 100
+            Terminale.Attendi(500)
+            Assert.Equal(giorno, Terminale.FileDelGiorno())
+            Assert.Contains("ROSSI MARIO", String.Join("|", rilevatore.ListBox1.Items.Cast(Of Object)))
+        Finally
+            rilevatore?.TimerCaserma.Stop()
+            File.Delete(Path.Combine(Programma, "Op.txt"))
+            File.Delete(Path.Combine(Programma, "dbserver.txt"))
+            Directory.Delete(server, True)
+        End Try
+    End Sub
+
+    ' Button37 (CP with green.txt) opens Form78, which asks the green-pass reader's program on
+    ' localhost:8082, here the stand-in with the reply of this pass.
+    <Fact>
+    Public Sub GreenPassValidoDalLettore()
+        File.WriteAllText(Path.Combine(Programma, "GreenPass.txt"), "HC1:ROSSI;ROSSI,MARIO,1980-01-01,2022-12-31,si" & vbCrLf)
+        Dim lettore = Process.Start(New ProcessStartInfo("mono", "LettoreGreenPass.exe GreenPass.txt") With {.WorkingDirectory = Programma, .UseShellExecute = False})
+        Try
+            For i = 1 To 50
+                Try
+                    Using prova As New Net.Sockets.TcpClient("localhost", 8082)
+                    End Using
+                    Exit For
+                Catch ex As Exception
+                    Threading.Thread.Sleep(100)
+                End Try
+            Next
+            Dim rilevatore = Terminale.Avvia("000001;ROSSI MARIO")
+            rilevatore.Button37.Visible = True
+            rilevatore.Button37.PerformClick()
+            Dim verifica = RilevatoreVirtuale.My.MyProject.Forms.Form78
+            Assert.True(verifica.Visible)
+            verifica.TextBox1.Text = "HC1:ROSSI"
+            verifica.Button1.PerformClick()
+            Terminale.Attendi(1500)
+            Assert.Equal("Green pass corretto", verifica.Label1.Text)
+            Assert.True(verifica.Button2.Visible)
+            verifica.Close()
+        Finally
+            lettore.Kill()
+            File.Delete(Path.Combine(Programma, "GreenPass.txt"))
         End Try
     End Sub
 

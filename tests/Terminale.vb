@@ -6,7 +6,11 @@ Module Terminale
 
     ' persone: "codice;nominativo", written as Form9 keeps them (DB.s3db Elenco and Elenco.csv).
     Public Function Avvia(ParamArray persone() As String) As Form1
-        RilevatoreVirtuale.My.MyProject.Forms.Form1 = Nothing
+        ' Every form of the earlier run goes, as at a new start of the program.
+        Dim forme = RilevatoreVirtuale.My.MyProject.Forms
+        For Each p In forme.GetType().GetProperties()
+            If GetType(Form).IsAssignableFrom(p.PropertyType) AndAlso p.CanWrite Then p.SetValue(forme, Nothing)
+        Next
         If Directory.Exists(Cartella) Then Directory.Delete(Cartella, True)
         Directory.CreateDirectory(Cartella)
         For Each f In {"Errori.s3db", "InOut.s3db", "Salvati.s3db"}
@@ -39,6 +43,16 @@ Module Terminale
     Public Sub Attendi(ByVal millisecondi As Integer)
         Dim fine = Now.AddMilliseconds(millisecondi)
         Do While Now < fine
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
+    ' Pumps the message loop until the condition holds, at most the given time: for what comes on
+    ' the device stand-ins' own threads.
+    Public Sub AttendiFinche(ByVal condizione As Func(Of Boolean), Optional ByVal millisecondi As Integer = 10000)
+        Dim fine = Now.AddMilliseconds(millisecondi)
+        Do Until condizione() OrElse Now > fine
             Application.DoEvents()
             Threading.Thread.Sleep(10)
         Loop

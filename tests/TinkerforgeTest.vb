@@ -40,7 +40,7 @@ Public Class TinkerforgeTest
     Public Sub UnTagNotoTimbraLaSuaPersona()
         Dim rilevatore = AvviaConModuli()
         PresentaTag("4 171 32 9")
-        Terminale.Attendi(2500)
+        Terminale.AttendiFinche(Function() Terminale.Timbrature().Rows.Count > 0)
         Assert.Matches("^000001;\d\d:\d\d:\d\d\s*$", Terminale.FileDelGiorno())
         Assert.Equal("I", Terminale.Timbrature().Rows(0)("IO"))
         Assert.Contains("lcd WriteLine(2, 0, ""Entrata ROSSI MARIO  "")", Registro())
