@@ -63,7 +63,10 @@ Public Class LettoriTest
         Schede.Form45.TextBox1.Text = "ID:"
         Schede.Form45.Button1.PerformClick()
         Riavvia()
-        Terminale.Attendi(3000)
+        ' The code is taken away once read, as a person does (the tests allow a second stamp at once).
+        Terminale.AttendiFinche(Function() Terminale.Timbrature().Rows.Count > 0)
+        File.Delete(Percorso("qr.png"))
+        Terminale.Attendi(1000)
         Assert.Matches("^000001;\d\d:\d\d:\d\d\s*$", Terminale.FileDelGiorno())
         Assert.Equal("I", Terminale.Timbrature().Rows(0)("IO"))
     End Sub

@@ -28,6 +28,7 @@ Module Terminale
         Next
         Module1.righeWindows()
         Module1.LoadLangXml()
+        Module1.nfiIcona = New NotifyIcon()
         Dim terminale = RilevatoreVirtuale.My.MyProject.Forms.Form1
         terminale.Show()
         Attendi(500)
