@@ -387,7 +387,7 @@ Partial Public Class Form1
                 Dim rispostaping As System.Net.NetworkInformation.PingReply
                 ' The ping status is added to the error text so a host that does not answer can be
                 ' told apart from other failures.
-                rispostaping = apri.Send("192.168.1.126")
+                rispostaping = apri.Send(HOST)
                 prova1 = rispostaping.Status.ToString
             Catch exc As Exception
 
