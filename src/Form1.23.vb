@@ -117,27 +117,6 @@ Partial Public Class Form1
     End Function
 
     ''' <summary>
-    ''' A connection to one of the program's SQLite files, found the way GestioneDB finds them.
-    ''' </summary>
-    Private Function connessioneSQLite(ByVal percorsoDb As String) As System.Data.SQLite.SQLiteConnection
-        Return New System.Data.SQLite.SQLiteConnection("Data Source=" & GestioneDB.percorsoLocale(percorsoDb) & ";Version=3;")
-    End Function
-
-    ''' <summary>
-    ''' Runs a command on a connection already open, so that many rows go in one transaction. The
-    ''' values are the parameters @p0, @p1... in order, as with GestioneDB.SelezionaP/AggiornaP.
-    ''' Gives the rows changed; errors reach the caller.
-    ''' </summary>
-    Private Function eseguiSuConnessione(ByVal conn As System.Data.SQLite.SQLiteConnection, ByVal sql As String, ByVal ParamArray valori() As Object) As Integer
-        Using cmd As New System.Data.SQLite.SQLiteCommand(sql, conn)
-            For i As Integer = 0 To valori.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, valori(i))
-            Next
-            Return cmd.ExecuteNonQuery()
-        End Using
-    End Function
-
-    ''' <summary>
     ''' Logs an error in [Errori] beside the program and in destinazione, as the rest of the code
     ''' does. A failure of the log itself is ignored.
     ''' </summary>
@@ -523,38 +502,32 @@ Partial Public Class Form1
             Dim conCausale As Boolean = tabella.Columns.Contains("Causale")
             Dim conQta As Boolean = tabella.Columns.Contains("QTA")
 
-            Using conn As System.Data.SQLite.SQLiteConnection = connessioneSQLite(destinazione & "\DB.s3db")
-                conn.Open()
-                Using transazione As System.Data.SQLite.SQLiteTransaction = conn.BeginTransaction()
-                    eseguiSuConnessione(conn, "DROP TABLE IF EXISTS [commessereport]")
-                    eseguiSuConnessione(conn, "CREATE TABLE [commessereport] ([ID] INTEGER  PRIMARY KEY AUTOINCREMENT NOT NULL, [coddip] vARCHAR(6)  NULL, [Nominativo] vARCHAR(26)  NULL, [Data] vARCHAR(10)  NULL, [Inizio] vARCHAR(8)  NULL, [Fine] vARCHAR(8)  NULL, [Descrizione] vARCHAR(40)  NULL, [Causale] vARCHAR(50)  NULL, [QTA] NUMERIC  NULL, [Ore] vARCHAR(10)  NULL, [Minuti] INTEGER  NULL, [codicecommessa] vARCHAR(10)  NULL);")
+            GestioneDB.AggiornaP("DROP TABLE IF EXISTS [commessereport]", destinazione & "\DB.s3db")
+            GestioneDB.AggiornaP("CREATE TABLE [commessereport] ([ID] INTEGER  PRIMARY KEY AUTOINCREMENT NOT NULL, [coddip] vARCHAR(6)  NULL, [Nominativo] vARCHAR(26)  NULL, [Data] vARCHAR(10)  NULL, [Inizio] vARCHAR(8)  NULL, [Fine] vARCHAR(8)  NULL, [Descrizione] vARCHAR(40)  NULL, [Causale] vARCHAR(50)  NULL, [QTA] NUMERIC  NULL, [Ore] vARCHAR(10)  NULL, [Minuti] INTEGER  NULL, [codicecommessa] vARCHAR(10)  NULL);", destinazione & "\DB.s3db")
 
-                    Dim aperta As DataRow = Nothing
-                    Dim inizio As Date
-                    For Each riga As DataRow In tabella.Rows
-                        If aperta IsNot Nothing AndAlso (aperta("CodDip").ToString <> riga("CodDip").ToString Or aperta("Codice").ToString <> riga("Codice").ToString) Then aperta = Nothing
-                        Dim quando As Date
-                        If Not leggiDataOra(riga("Data").ToString, quando) Then Continue For
-                        If riga("IO").ToString = "I" Then
-                            aperta = riga
-                            inizio = quando
-                        ElseIf riga("IO").ToString = "O" And aperta IsNot Nothing Then
-                            If quando >= inizio Then
-                                Dim minuti As Integer = CInt(Math.Floor((quando - inizio).TotalMinutes))
-                                Dim causale As String = ""
-                                If conCausale Then causale = aperta("Causale").ToString
-                                Dim qta As Object = DBNull.Value
-                                If conQta Then qta = aperta("QTA")
-                                eseguiSuConnessione(conn, "INSERT INTO [commessereport] (coddip, Nominativo, Data, Inizio, Fine, Descrizione, Causale, QTA, Ore, Minuti, codicecommessa) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10)",
-                                    aperta("CodDip").ToString, aperta("Nome").ToString, inizio.ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture), inizio.ToString("HH:mm:ss", Globalization.CultureInfo.InvariantCulture), quando.ToString("HH:mm:ss", Globalization.CultureInfo.InvariantCulture),
-                                    aperta("Descrizione").ToString, causale, qta, (minuti \ 60).ToString("00") & ":" & (minuti Mod 60).ToString("00"), minuti, aperta("Codice").ToString)
-                            End If
-                            aperta = Nothing
-                        End If
-                    Next
-                    transazione.Commit()
-                End Using
-            End Using
+            Dim aperta As DataRow = Nothing
+            Dim inizio As Date
+            For Each riga As DataRow In tabella.Rows
+                If aperta IsNot Nothing AndAlso (aperta("CodDip").ToString <> riga("CodDip").ToString Or aperta("Codice").ToString <> riga("Codice").ToString) Then aperta = Nothing
+                Dim quando As Date
+                If Not leggiDataOra(riga("Data").ToString, quando) Then Continue For
+                If riga("IO").ToString = "I" Then
+                    aperta = riga
+                    inizio = quando
+                ElseIf riga("IO").ToString = "O" And aperta IsNot Nothing Then
+                    If quando >= inizio Then
+                        Dim minuti As Integer = CInt(Math.Floor((quando - inizio).TotalMinutes))
+                        Dim causale As String = ""
+                        If conCausale Then causale = aperta("Causale").ToString
+                        Dim qta As Object = DBNull.Value
+                        If conQta Then qta = aperta("QTA")
+                        GestioneDB.AggiornaP("INSERT INTO [commessereport] (coddip, Nominativo, Data, Inizio, Fine, Descrizione, Causale, QTA, Ore, Minuti, codicecommessa) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10)", destinazione & "\DB.s3db",
+                            aperta("CodDip").ToString, aperta("Nome").ToString, inizio.ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture), inizio.ToString("HH:mm:ss", Globalization.CultureInfo.InvariantCulture), quando.ToString("HH:mm:ss", Globalization.CultureInfo.InvariantCulture),
+                            aperta("Descrizione").ToString, causale, qta, (minuti \ 60).ToString("00") & ":" & (minuti Mod 60).ToString("00"), minuti, aperta("Codice").ToString)
+                    End If
+                    aperta = Nothing
+                End If
+            Next
         Catch ex As Exception
             annotaErrore("inseriscicommessereport", ex)
         End Try
@@ -758,20 +731,14 @@ Partial Public Class Form1
                 Next
             End If
 
-            Using conn As System.Data.SQLite.SQLiteConnection = connessioneSQLite(destinazione & "\DB.s3db")
-                conn.Open()
-                Using transazione As System.Data.SQLite.SQLiteTransaction = conn.BeginTransaction()
-                    If tutte Then
-                        eseguiSuConnessione(conn, "DELETE FROM [PresentiInTempoReale]")
-                    Else
-                        eseguiSuConnessione(conn, "DELETE FROM [PresentiInTempoReale] WHERE IFNULL(Sede, '') = @p0", sedeinoutsalvata & "")
-                    End If
-                    For Each persona As String() In presenti
-                        eseguiSuConnessione(conn, "INSERT OR REPLACE INTO [PresentiInTempoReale] (Nominativo, DataOra, Sede) VALUES (@p0, @p1, @p2)", persona(0), persona(1), persona(2))
-                    Next
-                    transazione.Commit()
-                End Using
-            End Using
+            If tutte Then
+                GestioneDB.AggiornaP("DELETE FROM [PresentiInTempoReale]", destinazione & "\DB.s3db")
+            Else
+                GestioneDB.AggiornaP("DELETE FROM [PresentiInTempoReale] WHERE IFNULL(Sede, '') = @p0", destinazione & "\DB.s3db", sedeinoutsalvata & "")
+            End If
+            For Each persona As String() In presenti
+                GestioneDB.AggiornaP("INSERT OR REPLACE INTO [PresentiInTempoReale] (Nominativo, DataOra, Sede) VALUES (@p0, @p1, @p2)", destinazione & "\DB.s3db", persona(0), persona(1), persona(2))
+            Next
         Catch ex As Exception
             annotaErrore("PresentiInTempoReale", ex)
         End Try
@@ -798,19 +765,13 @@ Partial Public Class Form1
             If persone.Count = 0 Then Exit Sub
             ellencooriginale = persone.ToArray()
 
-            Using conn As System.Data.SQLite.SQLiteConnection = connessioneSQLite(destinazione & "\DB.s3db")
-                conn.Open()
-                Using transazione As System.Data.SQLite.SQLiteTransaction = conn.BeginTransaction()
-                    For Each persona As String In persone
-                        Dim campi() As String = (persona & ";;;;;").Split(";"c)
-                        If campi(0).Trim = "" Then Continue For
-                        If eseguiSuConnessione(conn, "UPDATE [Elenco] SET Nominativo = @p1, Password = @p2, CodiceFiscale = @p3, Categoria = @p4, Opzionale = @p5 WHERE Codice = @p0", campi(0), campi(1), campi(2), campi(3), campi(4), campi(5)) = 0 Then
-                            eseguiSuConnessione(conn, "INSERT INTO [Elenco] (Codice, Nominativo, Password, CodiceFiscale, Categoria, Opzionale) VALUES (@p0, @p1, @p2, @p3, @p4, @p5)", campi(0), campi(1), campi(2), campi(3), campi(4), campi(5))
-                        End If
-                    Next
-                    transazione.Commit()
-                End Using
-            End Using
+            For Each persona As String In persone
+                Dim campi() As String = (persona & ";;;;;").Split(";"c)
+                If campi(0).Trim = "" Then Continue For
+                If GestioneDB.AggiornaP("UPDATE [Elenco] SET Nominativo = @p1, Password = @p2, CodiceFiscale = @p3, Categoria = @p4, Opzionale = @p5 WHERE Codice = @p0", destinazione & "\DB.s3db", campi(0), campi(1), campi(2), campi(3), campi(4), campi(5)) = 0 Then
+                    GestioneDB.AggiornaP("INSERT INTO [Elenco] (Codice, Nominativo, Password, CodiceFiscale, Categoria, Opzionale) VALUES (@p0, @p1, @p2, @p3, @p4, @p5)", destinazione & "\DB.s3db", campi(0), campi(1), campi(2), campi(3), campi(4), campi(5))
+                End If
+            Next
 
             Dim elencoDb As DataSet = GestioneDB.Seleziona("SELECT Codice, Nominativo FROM [Elenco]", destinazione & "\DB.s3db", "")
             If elencoDb.Tables.Count > 0 Then
@@ -841,20 +802,14 @@ Partial Public Class Form1
             If tabella.Columns.Contains("Codice") Then colCodice = tabella.Columns("Codice").Ordinal
             If tabella.Columns.Contains("Descrizione") Then colDescrizione = tabella.Columns("Descrizione").Ordinal
 
-            Using conn As System.Data.SQLite.SQLiteConnection = connessioneSQLite(destinazione & "\DB.s3db")
-                conn.Open()
-                Using transazione As System.Data.SQLite.SQLiteTransaction = conn.BeginTransaction()
-                    For Each riga As DataRow In tabella.Rows
-                        Dim codice As String = riga(colCodice).ToString.Trim
-                        Dim descrizione As String = riga(colDescrizione).ToString.Trim
-                        If codice = "" Then Continue For
-                        If eseguiSuConnessione(conn, "UPDATE [Commesse] SET Descrizione = @p1 WHERE Codice = @p0", codice, descrizione) = 0 Then
-                            eseguiSuConnessione(conn, "INSERT INTO [Commesse] (Codice, Descrizione) VALUES (@p0, @p1)", codice, descrizione)
-                        End If
-                    Next
-                    transazione.Commit()
-                End Using
-            End Using
+            For Each riga As DataRow In tabella.Rows
+                Dim codice As String = riga(colCodice).ToString.Trim
+                Dim descrizione As String = riga(colDescrizione).ToString.Trim
+                If codice = "" Then Continue For
+                If GestioneDB.AggiornaP("UPDATE [Commesse] SET Descrizione = @p1 WHERE Codice = @p0", destinazione & "\DB.s3db", codice, descrizione) = 0 Then
+                    GestioneDB.AggiornaP("INSERT INTO [Commesse] (Codice, Descrizione) VALUES (@p0, @p1)", destinazione & "\DB.s3db", codice, descrizione)
+                End If
+            Next
         Catch ex As Exception
             annotaErrore("AggiornaCommesseInOut", ex)
         End Try

@@ -58,13 +58,14 @@ Module GestioneDB
         Return ds
     End Function
 
-    Private Sub esegui(ByVal sql As String, ByVal percorsoDb As String, ByVal password As String, ByVal valori() As Object)
+    ' Gives the rows changed.
+    Private Function esegui(ByVal sql As String, ByVal percorsoDb As String, ByVal password As String, ByVal valori() As Object) As Integer
         Using conn = connessione(percorsoDb, password)
             Using cmd = comando(sql, conn, valori)
-                cmd.ExecuteNonQuery()
+                Return cmd.ExecuteNonQuery()
             End Using
         End Using
-    End Sub
+    End Function
 
     ' Runs a query and gives its rows in Tables(0); on any error an empty DataSet (no tables).
     Public Function Seleziona(ByVal sql As String, ByVal percorsoDb As String, ByVal password As String, Optional ByVal opzione As Boolean = False) As DataSet
@@ -88,9 +89,9 @@ Module GestioneDB
         esegui(sql, percorsoDb, password, New Object() {})
     End Sub
 
-    Public Sub AggiornaP(ByVal sql As String, ByVal percorsoDb As String, ByVal ParamArray valori() As Object)
-        esegui(sql, percorsoDb, "", valori)
-    End Sub
+    Public Function AggiornaP(ByVal sql As String, ByVal percorsoDb As String, ByVal ParamArray valori() As Object) As Integer
+        Return esegui(sql, percorsoDb, "", valori)
+    End Function
 
     ' Runs a command: "" when it went through, otherwise the error text.
     Public Function Aggiorna22(ByVal sql As String, ByVal percorsoDb As String, ByVal password As String) As String
