@@ -427,7 +427,7 @@ Public Class Form25
 
         SQL = ""
 
-        CONTESTODB = New SQLiteConnection("Providername=System.Data.SQLite;Data Source=" & Form1.destinazione & "\DB.s3db")
+        CONTESTODB = New SQLiteConnection("Providername=System.Data.SQLite;Data Source=" & GestioneDB.percorsoLocale(Form1.destinazione & "\DB.s3db"))
         comando = New SQLiteCommand(SQL, CONTESTODB)
         CONTESTODB.Open()
         Dim numriga As Integer
@@ -567,7 +567,7 @@ Public Class Form25
     End Function
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim SQL As String = "SELECT * FROM ElencoCampi WHERE tabella ='" & tabella & "'"
-        Dim CONTESTODB As New SQLiteConnection("Providername=System.Data.SQLite;Data Source=" & Form1.destinazione & "\DB.s3db")
+        Dim CONTESTODB As New SQLiteConnection("Providername=System.Data.SQLite;Data Source=" & GestioneDB.percorsoLocale(Form1.destinazione & "\DB.s3db"))
         Dim dataAdapter As New SQLite.SQLiteDataAdapter(SQL, CONTESTODB)
         Dim tabellaDB As New DataSet
 
@@ -637,7 +637,7 @@ Public Class Form25
         Dim SQL As String = "SELECT * FROM " & tabella & ""
         ' This reads Dati.s3db in the startup folder, not the DB.s3db under Form1.destinazione
         ' that verifica uses, and it stops at the first record where either template matches.
-        Dim CONTESTODB As New SQLiteConnection("Providername=System.Data.SQLite;Data Source=" & Application.StartupPath & "\Dati.s3db")
+        Dim CONTESTODB As New SQLiteConnection("Providername=System.Data.SQLite;Data Source=" & GestioneDB.percorsoLocale(Application.StartupPath & "\Dati.s3db"))
         Dim dataAdapter As New SQLite.SQLiteDataAdapter(SQL, CONTESTODB)
         Dim dsCat As New DataSet
         dataAdapter.Fill(dsCat)
