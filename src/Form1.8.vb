@@ -50,15 +50,18 @@ Partial Public Class Form1
         Dim limitevalore, punto As Int16
 
         dir = destinazione
-        file = New System.IO.StreamReader(dir & System.IO.Path.DirectorySeparatorChar & "PW.txt")
-        readlines = file.ReadLine
+        ' No PW.txt means no exit password set yet, as in trovaUscita.
+        If System.IO.File.Exists(dir & System.IO.Path.DirectorySeparatorChar & "PW.txt") Then
+            file = New System.IO.StreamReader(dir & System.IO.Path.DirectorySeparatorChar & "PW.txt")
+            readlines = file.ReadLine
+            file.Close()
+        End If
         Dim codicesegretario As String = TextBox1.Text
-        file.Close()
         Dim readlines4 As String = readlines
         Dim codiciin As String = ""
         ' With LunCodAlt below 6, only the first LunCodAlt characters of the PW.txt line are
         ' compared.
-        If LunCodAlt < 6 Then
+        If LunCodAlt < 6 And readlines <> "" Then
             readlines4 = readlines.Substring(0, LunCodAlt)
         End If
 
@@ -92,7 +95,7 @@ Partial Public Class Form1
         Try
             ' Typing that line sets prova to "1" and closes the form instead of stamping. Any
             ' exception here ends the call without a stamp.
-            If TextBox1.Text = readlines4.ToUpper Then
+            If readlines4 <> "" AndAlso TextBox1.Text = readlines4.ToUpper Then
                 prova = "1"
                 Me.Close()
                 GoTo fine

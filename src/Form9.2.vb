@@ -50,7 +50,7 @@ Partial Public Class Form9
                         End If
                     End If
                 End If
-                If PasswordTextBox.Text = pwuscita Or CodiceTextBox.Text = pwuscita Then
+                If pwuscita <> "" And (PasswordTextBox.Text = pwuscita Or CodiceTextBox.Text = pwuscita) Then
                     MsgBox(XmlDoc.SelectSingleNode("//root/" & Me.Name & "/Msg6").InnerText.Trim & " " & pwuscita)
                     Exit Try
                 End If

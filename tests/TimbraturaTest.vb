@@ -23,6 +23,16 @@ Public Class TimbraturaTest
         Assert.Equal(0, Terminale.Timbrature().Rows.Count)
     End Sub
 
+    ' A new station has no exit password (no PW.txt) until Form2 sets one: a code still stamps.
+    <Fact>
+    Public Sub SenzaPasswordDiUscitaUnCodiceTimbra()
+        Dim rilevatore = Terminale.Avvia("000001;ROSSI MARIO")
+        File.Delete(Path.Combine(Terminale.Cartella, "PW.txt"))
+        Terminale.Timbra(rilevatore, "000001")
+        Assert.Equal("I", Terminale.Timbrature().Rows(0)("IO"))
+        Assert.True(rilevatore.Visible)
+    End Sub
+
     ' Without a licence (no key in sb.txt) only the first three people of the list can stamp.
     <Fact>
     Public Sub SenzaLicenzaIlQuartoNominativoERifiutato()
