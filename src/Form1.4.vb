@@ -1711,6 +1711,7 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
                 GestioneDB.Aggiorna(comando, (destinazione & "\DB.s3db"), "")
                 comando = "INSERT INTO [FinPri] (Codice) VALUES ('No')"
                 GestioneDB.Aggiorna(comando, (destinazione & "\DB.s3db"), "")
+                FinPri = "No"
             End If
         Catch ex As Exception
 
@@ -2182,6 +2183,7 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
             ' Unlike the other flag tables, spoken confirmation is seeded on ("Si").
             q = "INSERT INTO [ConfermaVocale] ([Codice], [Val]) VALUES ('01', 'Si')"
             GestioneDB.Aggiorna(q, (destinazione & "\DB.s3db"), "")
+            confermavocale = "Si"
         End If
 
         Try

@@ -19,12 +19,13 @@ Public Class LettoriTest
             Schede.Form25.Close()
         End If
         If Schede.Form19.Visible Then Schede.Form19.Close()
+        If Schede.Form22.Visible Then Schede.Form22.Close()
         If Schede.HelloCardForm.Visible Then
             Schede.HelloCardForm.Hide()
             Subsembly.SmartCard.CardTerminalManager.Singleton.Shutdown()
         End If
         For Each f In {"AForge-camere.txt", "qr.png", "SecuGen-lettore.txt", "dito.bin", "Subsembly-lettore.txt", "carta.txt",
-                       "SmartCard.txt", "uFCoder-lettore.txt", "ufr.txt", "UFR.txt", "uFCoder.log", "RFID.txt", "Camma.txt"}
+                       "SmartCard.txt", "uFCoder-lettore.txt", "ufr.txt", "UFR.txt", "uFCoder.log", "RFID.txt", "PenRFID.txt", "PortaIDT.txt", "Camma.txt"}
             File.Delete(Percorso(f))
         Next
         If socat IsNot Nothing Then
@@ -184,6 +185,45 @@ Public Class LettoriTest
         Terminale.Attendi(2000)
         Assert.Matches("^000001;\d\d:\d\d:\d\d\s*$", Terminale.FileDelGiorno())
         Assert.Equal("ROSSI MARIO", Schede.Form19.Label3.Text)
+    End Sub
+
+    ' With PenRFID.txt the badge window is Form22, on the port of PortaIDT.txt. On the first start
+    ' (a new data folder) the settings that Form1_Load seeds take effect at once: Form22 opens with no
+    ' error, and the stamps are confirmed by voice without an error row.
+    <Fact>
+    Public Sub AlPrimoAvvioIlLettoreDellaPennaTimbraEConfermaAVoce()
+        Dim lettore = "/tmp/ttyIDT" & Process.GetCurrentProcess().Id
+        socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & lettore & " pty,raw,echo=0,link=" & lettore & "b") With {.UseShellExecute = False})
+        Threading.Thread.Sleep(1000)
+        File.WriteAllText(Percorso("RFID.txt"), "Si" & vbCrLf)
+        File.WriteAllText(Percorso("PenRFID.txt"), "")
+        File.WriteAllText(Percorso("PortaIDT.txt"), lettore & vbCrLf)
+        ' A message box (the reader's error) is counted and closed, so that it cannot block the test.
+        Dim messaggi = 0
+        Dim chiudi As New System.Windows.Forms.Timer With {.Interval = 200}
+        AddHandler chiudi.Tick, Sub()
+                                    For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name = "MessageBoxForm").ToList
+                                        messaggi += 1
+                                        f.Close()
+                                    Next
+                                End Sub
+        chiudi.Start()
+        Dim rilevatore = Terminale.Avvia("000001;ROSSI MARIO")
+        Terminale.AttendiFinche(Function() Schede.Form22.Visible)
+        Terminale.Attendi(1500)
+        chiudi.Stop()
+        Assert.Equal(0, messaggi)
+        Assert.True(Schede.Form22.Visible)
+        Assert.False(rilevatore.Visible)
+        Using badge As New FileStream(lettore & "b", FileMode.Open, FileAccess.Write)
+            badge.Write(New Byte() {48, 48, 48, 48, 48, 49, 13}, 0, 7)
+        End Using
+        Terminale.Attendi(2000)
+        Assert.Matches("^000001;\d\d:\d\d:\d\d\s*$", Terminale.FileDelGiorno())
+        For Each errori In {Percorso("Errori.s3db"), Terminale.Cartella & "\Errori.s3db"}
+            Dim vocali = GestioneDB.Seleziona("SELECT * FROM [Errori] WHERE Categoris = 'messaggio vocale'", errori, "")
+            Assert.True(vocali.Tables.Count = 0 OrElse vocali.Tables(0).Rows.Count = 0, errori)
+        Next
     End Sub
 
     ' Form70 (code 70) turns the uFR reader on; after a restart a card on it stamps the person
