@@ -1,11 +1,6 @@
 Imports System.IO
 Public Class Form16
     ''' <summary>
-    ''' GetAsyncKeyState sets the high bit of its Short result while the key is held down, so a
-    ''' negative value means that key is pressed right now.
-    ''' </summary>
-    Private Declare Function GetAsyncKeyState Lib "user32" (ByVal vKey As Keys) As Short
-    ''' <summary>
     ''' The employee is found from the password in Form1.TextBox1 when the window loads. Clearing it
     ''' here means the next opening needs the password typed again.
     ''' </summary>
@@ -20,16 +15,16 @@ Public Class Form16
     ''' </summary>
     Private Sub Form16_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown, DataGridView1.KeyDown, Button1.KeyDown
 
-        If GetAsyncKeyState(Keys.Up) < 0 Then
+        If e.KeyCode = Keys.Up Then
             Return
         End If
-        If GetAsyncKeyState(Keys.Left) < 0 Then
+        If e.KeyCode = Keys.Left Then
             Return
         End If
-        If GetAsyncKeyState(Keys.Right) < 0 Then
+        If e.KeyCode = Keys.Right Then
             Return
         End If
-        If GetAsyncKeyState(Keys.Down) < 0 Then
+        If e.KeyCode = Keys.Down Then
             Return
         End If
         ' The close waits for Timer1, whose interval is 1300 ms, and Timer1_Tick does the closing.
@@ -570,20 +565,18 @@ Public Class Form16
                 tot = tot - trasforma(t9)
                 conta = conta + 1
             End If
-            ' A negative sum is taken as crossing midnight and one day (86400 s) is added. For
-            ' example, in at 22:00 and out at 06:00 gives 21600 - 79200 + 86400 = 28800, shown as
-            ' "08:00:00". This returns before the parity check, so an odd count can still give a
-            ' time here.
-            If tot < 0 Then
-                tot = tot + 86400
-                Return ritrasforma(tot)
-            End If
-            ' An odd number of stamps leaves one of them unmatched, so the total is "0".
-            If Form1.OddOrEven(conta) = "pari" Then
-                Return (ritrasforma(tot))
-            Else
+            ' An odd number of stamps leaves one of them unmatched, so the total is "0". This is
+            ' checked first, so a day with only an entry never gives a time.
+            If Form1.OddOrEven(conta) <> "pari" Then
                 Return "0"
             End If
+            ' A negative sum is taken as crossing midnight and one day (86400 s) is added. For
+            ' example, in at 22:00 and out at 06:00 gives 21600 - 79200 + 86400 = 28800, shown as
+            ' "08:00:00".
+            If tot < 0 Then
+                tot = tot + 86400
+            End If
+            Return ritrasforma(tot)
 
         Catch ex As Exception
             ' Any stamp that trasforma cannot parse makes the whole total "".

@@ -70,4 +70,36 @@ Public Class RegistrazioniTest
         Assert.Matches("^" & riga & "000002;\d\d:\d\d:\d\d\r\n$", Terminale.FileDelGiorno())
         Assert.Equal(2, Terminale.Timbrature().Rows.Count)
     End Sub
+    ' Form16, opened by a personal password: the arrows leave it open to move through the rows, any
+    ' other key closes it through Timer1. A night shift is counted across midnight, a day with only
+    ' an entry totals "0".
+    <Fact>
+    Public Sub LoStoricoPersonaleRestaApertoConLeFrecceEDaITotali()
+        Dim rilevatore = Terminale.Avvia("000001;ROSSI MARIO")
+        GestioneDB.AggiornaP("UPDATE [Elenco] SET Password = @p0 WHERE Codice = @p1", Terminale.Cartella & "\DB.s3db", "112233", "000001")
+        For Each giorno In {Today.AddDays(-1), Today}
+            Directory.CreateDirectory(Path.Combine(Terminale.Cartella, giorno.ToString("yyyy-MM")))
+            File.WriteAllText(Path.Combine(Terminale.Cartella, giorno.ToString("yyyy-MM"), giorno.Day & ".csv"), If(giorno = Today, "000001;06:50:46", "000001;22:00:00;06:00:00") & vbCrLf)
+        Next
+        Dim tasto = GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim totali As String() = Nothing
+        Dim apertoDopoLaFreccia As Boolean
+        Dim storico As Form16 = Nothing
+        Dim prova As New System.Windows.Forms.Timer With {.Interval = 200}
+        AddHandler prova.Tick, Sub()
+                                   storico = RilevatoreVirtuale.My.MyProject.Forms.Form16
+                                   If Not storico.Visible OrElse totali IsNot Nothing Then Exit Sub
+                                   totali = storico.DataGridView1.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells(13).Value.ToString).ToArray
+                                   tasto.Invoke(storico.DataGridView1, {New KeyEventArgs(Keys.Down)})
+                                   apertoDopoLaFreccia = Not storico.Timer1.Enabled
+                                   tasto.Invoke(storico.DataGridView1, {New KeyEventArgs(Keys.A)})
+                               End Sub
+        prova.Start()
+        Terminale.Timbra(rilevatore, "112233")
+        Terminale.Attendi(2000)
+        prova.Stop()
+        Assert.Equal({"08:00:00", "0"}, totali)
+        Assert.True(apertoDopoLaFreccia)
+        Assert.False(storico.Visible)
+    End Sub
 End Class
