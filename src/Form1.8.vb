@@ -2057,7 +2057,7 @@ superping:
                         altro = "INSERT INTO [Timbrature] ([CodDip], [Nome], [GMT], [IO], [Dataora], [locale], [Foto], [Note]) VALUES ('" & cfcod.Replace("'", "''") & "', '" & Rimpiazza(nomedeldipendente) & "', 'GMT1', '" & tipoIO & "', '" & orariocompleto & "', '" & gio & "/" & mese1 & "/" & adesso.Year & " " & oraattua & ":" & minattua & ":" & sccdz & "', '" & fotosuccessiva & "','" & Rimpiazza(noteaggiuntive.ToString) & "')"
                     Else
 
-                        Form67.nominativo = Rimpiazza(nomedeldipendente)
+                        Form67.nominativo = nomedeldipendente
                         Form67.codice = cfcod
                         altro = "INSERT INTO [Timbrature] ([CodDip], [Nome], [GMT], [IO], [Dataora], [locale], [Foto]) VALUES ('" & cfcod.Replace("'", "''") & "', '" & Rimpiazza(nomedeldipendente) & "', 'GMT1', '" & tipoIO & "', '" & orariocompleto & "', '" & gio & "/" & mese1 & "/" & adesso.Year & " " & oraattua & ":" & minattua & ":" & sccdz & "', '" & fotosuccessiva & "')"
 

@@ -1,5 +1,5 @@
 Public Class Form67
-    ' Set by esegui on every stamp; nominativo is already SQL-escaped (Rimpiazza).
+    ' Set by esegui on every stamp: the name as the staff list has it.
     Public nominativo As String
     Public codice As String
 

@@ -118,6 +118,21 @@ Public Class CommesseTest
             Assert.Equal({"I", "O"}, Valori(righe, "IO"))
             Dim orari = Terminale.FileDelGiorno().Trim.Split(";"c)
             Assert.Equal({orari(1), orari(2)}, Valori(righe, "Data").Select(Function(d) d.Split(" "c)(1)))
+
+            ' At the second exit only the new period is asked for, and each period is kept once.
+            Terminale.Attendi(1000)
+            Terminale.Timbra(rilevatore, "000001")
+            Terminale.Attendi(1000)
+            Terminale.Timbra(rilevatore, "000001")
+            dichiara = RilevatoreVirtuale.My.MyProject.Forms.Form52
+            Assert.Equal(1, dichiara.DataGridView1.Rows.Count)
+            orari = Terminale.FileDelGiorno().Trim.Split(";"c)
+            Assert.Equal(orari(3), dichiara.DataGridView1.Rows(0).Cells(0).Value)
+            dichiara.DataGridView1.CurrentCell = dichiara.DataGridView1.Rows(0).Cells(0)
+            dichiara.ComboBox1.SelectedIndex = 0
+            dichiara.Button1.PerformClick()
+            Assert.Equal({"I", "O", "I", "O"}, Valori(CommesseInOut(), "IO"))
+            Assert.EndsWith(String.Join(";", orari.Skip(1)), File.ReadAllLines(Path.Combine(Terminale.Cartella, "Commesse", "C00001.csv")).Last)
         Finally
             File.Delete(Opzioni)
         End Try
