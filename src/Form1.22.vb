@@ -133,11 +133,12 @@ Partial Public Class Form1
     ''' <summary>
     ''' Sets ctrl.Text from any thread. The Tinkerforge NFC callbacks run on the library's own
     ''' thread, so the change is posted to the UI thread; BeginInvoke does not wait, so the
-    ''' callback thread cannot block on the UI thread.
+    ''' callback thread cannot block on the UI thread. The form is asked, not ctrl: a hidden
+    ''' control may have no handle, and then it never asks for the UI thread.
     ''' </summary>
     Friend Sub ChangeControlText(ByVal ctrl As Control, ByVal testo As String)
-        If ctrl.InvokeRequired Then
-            ctrl.BeginInvoke(New Action(Of Control, String)(AddressOf ChangeControlText), ctrl, testo)
+        If InvokeRequired Then
+            BeginInvoke(New Action(Of Control, String)(AddressOf ChangeControlText), ctrl, testo)
         Else
             ctrl.Text = testo
         End If

@@ -102,36 +102,6 @@ Public Class RegoleTest
         Assert.Equal("ROSSI MARIO Visita medica", rilevatore.Label3.Text)
     End Sub
 
-    ' Form54 (Button14 "Timbratura automatica"): the badge read while it is open stamps its person
-    ' and frees the reader for ordinary stamps.
-    <Fact>
-    Public Sub LaTimbraturaAutomaticaTimbraIlBadgeLetto()
-        Dim rilevatore = Terminale.Avvia("000001;ROSSI MARIO")
-        rilevatore.suPerson = True
-        RilevatoreVirtuale.My.MyProject.Forms.Form54.Show()
-        rilevatore.TextBox3.Text = "000001"
-        Terminale.Attendi(1500)
-        Assert.Equal("I", Terminale.Timbrature().Rows(0)("IO"))
-        Assert.False(rilevatore.suPerson)
-    End Sub
-
-    ' Form56 (Button15 "Ferie/Permessi"): the badged person's request is kept.
-    <Fact>
-    Public Sub UnaRichiestaDiFerieERegistrata()
-        Dim rilevatore = Terminale.Avvia("000001;ROSSI MARIO")
-        rilevatore.suPerson2 = True
-        Dim finestra = RilevatoreVirtuale.My.MyProject.Forms.Form56
-        finestra.Show()
-        rilevatore.TextBox3.Text = "000001"
-        finestra.ComboBox1.Text = "Ferie"
-        finestra.MaskedTextBox1.Text = "10/08/2030"
-        finestra.MaskedTextBox2.Text = "20/08/2030"
-        finestra.Button1.PerformClick()
-        Dim richiesta = GestioneDB.Seleziona("SELECT Codice, Nominativo, Tipo, Dal, Al FROM [FeriePermessi]", Terminale.Cartella & "\DB.s3db", "").Tables(0).Rows(0)
-        Assert.Equal("000001;ROSSI MARIO;Ferie;10/08/2030;20/08/2030", String.Join(";", richiesta.ItemArray))
-        Assert.False(rilevatore.suPerson2)
-    End Sub
-
     ' Form43: an absence is one row a day that the InOut upload of the reasons has still to send.
     <Fact>
     Public Sub UnAssenzaEProntaPerLInvioAInOut()

@@ -47,6 +47,39 @@ Public Class TinkerforgeTest
         Assert.Contains("buz Beep(1500, 585)", Registro())
     End Sub
 
+    ' Form54 (Button14 "Timbratura automatica"): the tag laid while it is open stamps its person
+    ' and frees the reader for ordinary stamps. The reader's thread hands the code to the form
+    ' open on the UI thread.
+    <Fact>
+    Public Sub LaTimbraturaAutomaticaTimbraIlTagLetto()
+        Dim rilevatore = AvviaConModuli()
+        rilevatore.suPerson = True
+        RilevatoreVirtuale.My.MyProject.Forms.Form54.Show()
+        PresentaTag("4 171 32 9")
+        Terminale.AttendiFinche(Function() Terminale.Timbrature().Rows.Count > 0)
+        Assert.Equal("I", Terminale.Timbrature().Rows(0)("IO"))
+        Assert.False(rilevatore.suPerson)
+    End Sub
+
+    ' Form56 (Button15 "Ferie/Permessi"): the request of the person whose tag is laid is kept.
+    <Fact>
+    Public Sub UnaRichiestaDiFerieERegistrataColTag()
+        Dim rilevatore = AvviaConModuli()
+        rilevatore.suPerson2 = True
+        Dim finestra = RilevatoreVirtuale.My.MyProject.Forms.Form56
+        finestra.Show()
+        PresentaTag("4 171 32 9")
+        Terminale.AttendiFinche(Function() finestra.TextBox1.Text <> "")
+        Assert.Equal("000001", finestra.TextBox1.Text)
+        finestra.ComboBox1.Text = "Ferie"
+        finestra.MaskedTextBox1.Text = "10/08/2030"
+        finestra.MaskedTextBox2.Text = "20/08/2030"
+        finestra.Button1.PerformClick()
+        Dim richiesta = GestioneDB.Seleziona("SELECT Codice, Nominativo, Tipo, Dal, Al FROM [FeriePermessi]", Terminale.Cartella & "\DB.s3db", "").Tables(0).Rows(0)
+        Assert.Equal("000001;ROSSI MARIO;Ferie;10/08/2030;20/08/2030", String.Join(";", richiesta.ItemArray))
+        Assert.False(rilevatore.suPerson2)
+    End Sub
+
     ' The unknown tag goes to the code box marked ErroreNFC and is refused as an unknown code.
     <Fact>
     Public Sub UnTagSconosciutoERifiutatoConIlSuoMessaggio()
