@@ -5,7 +5,7 @@ Public Class Form1EventiTest
     Implements IDisposable
 
     ' Option files of the program folder written by a test, removed after it.
-    Private ReadOnly opzioni() As String = {"Op.txt", "Presentiintemporeale.txt", "Ammin.txt", "Tinkerforge-moduli.txt", "Tinkerforge-eventi.txt", "LCD.txt", "luncod.txt"}
+    Private ReadOnly opzioni() As String = {"Op.txt", "Presentiintemporeale.txt", "Ammin.txt", "Tinkerforge-moduli.txt", "Tinkerforge-eventi.txt", "LCD.txt", "luncod.txt", "Tablet.txt", "nircmd.log"}
 
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each f In opzioni
@@ -143,6 +143,54 @@ Public Class Form1EventiTest
         Assert.DoesNotContain("led3 SetRGBValue(0, 0, 0)", registro())
         Terminale.Attendi(2500)
         Assert.Contains("led3 SetRGBValue(0, 0, 0)", registro())
+    End Sub
+
+    ' A customer's option starts with its logo (a blank placeholder beside the program) and the
+    ' rest of Form1_Load: Bridetor&Solrevan's "Esportazione dati" and the running clock.
+    <Fact>
+    Public Sub LOpzioneDelClienteSiAvviaColSuoLogo()
+        Dim rilevatore = AvviaCon("Bridetor&Solrevan", "000001;ROSSI MARIO")
+        Assert.NotNull(rilevatore.PictureBox1.Image)
+        Assert.True(rilevatore.EsportazioneDatiToolStripMenuItem.Available)
+        Dim ora = rilevatore.Label2.Text
+        Terminale.Attendi(1500)
+        Assert.NotEqual(ora, rilevatore.Label2.Text)
+    End Sub
+
+    ' Tablet mode: every ten seconds Timer25 moves the mouse and clicks through nircmd.exe in the
+    ' program folder (the stand-in logs the commands in nircmd.log).
+    <Fact>
+    Public Sub InModalitaTabletNircmdCliccaOgniDieciSecondi()
+        File.WriteAllText(Path.Combine(Application.StartupPath, "Tablet.txt"), "")
+        File.Delete(Path.Combine(Application.StartupPath, "nircmd.log"))
+        Terminale.Avvia("000001;ROSSI MARIO")
+        Dim registro = Path.Combine(Application.StartupPath, "nircmd.log")
+        Terminale.AttendiFinche(Function() File.Exists(registro) AndAlso File.ReadAllLines(registro).Length = 2, 15000)
+        Dim righe = File.ReadAllLines(registro)
+        Assert.Contains("sendmouse left click", righe)
+        Assert.Contains(righe, Function(r) Text.RegularExpressions.Regex.IsMatch(r, "^setcursor \d+ 33$"))
+    End Sub
+
+    ' zalnorel: the exit dialog (Form67) shows the name as the staff list has it.
+    <Fact>
+    Public Sub ConZalnorelLUscitaMostraIlNomeComeNellElenco()
+        Dim rilevatore = AvviaCon("zalnorel", "000001;D'ANGELO LUCA")
+        Terminale.Timbra(rilevatore, "000001")
+        Terminale.Attendi(1000)
+        Dim mostrato As String = Nothing
+        Dim chiudi As New System.Windows.Forms.Timer With {.Interval = 200}
+        AddHandler chiudi.Tick, Sub()
+                                    Dim uscita = RilevatoreVirtuale.My.MyProject.Forms.Form67
+                                    If uscita.Visible Then
+                                        mostrato = uscita.Label1.Text
+                                        uscita.Close()
+                                    End If
+                                End Sub
+        chiudi.Start()
+        Terminale.Timbra(rilevatore, "000001")
+        chiudi.Stop()
+        Assert.Equal("D'ANGELO LUCA", mostrato)
+        Assert.Equal("O", Terminale.Timbrature().Rows(1)("IO"))
     End Sub
 
     ' Presenti In Tempo Reale shows who is in now.
