@@ -171,6 +171,7 @@ Partial Public Class Form1
         Catch ex As Exception
         End Try
         nfiIcona.Visible = False
+        chiudpr()
         Application.Exit()
     End Sub
 
@@ -639,17 +640,25 @@ andoavantis:
             scuola_IDGardenia = ds.Tables(0).Rows(0)(2).ToString
         End If
 
+        MacGardenia = macStazione()
+
+        gardenia2()
+    End Sub
+
+    ''' <summary>
+    ''' The station's id for gardenia and Karon: the MAC address of the first network card that is
+    ''' up, loopback aside; "" when none is.
+    ''' </summary>
+    Function macStazione() As String
         Try
             For Each scheda As Net.NetworkInformation.NetworkInterface In Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces()
                 If scheda.OperationalStatus = Net.NetworkInformation.OperationalStatus.Up And scheda.NetworkInterfaceType <> Net.NetworkInformation.NetworkInterfaceType.Loopback Then
-                    MacGardenia = scheda.GetPhysicalAddress().ToString
-                    Exit For
+                    Return scheda.GetPhysicalAddress().ToString
                 End If
             Next
         Catch ex As Exception
         End Try
-
-        gardenia2()
-    End Sub
+        Return ""
+    End Function
 
 End Class

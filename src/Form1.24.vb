@@ -186,38 +186,6 @@ Partial Public Class Form1
         End If
     End Sub
 
-    ' corsiInOut: the staff list behind the admin password, where Nuovo proposes the next code.
-    Private Sub Button21_Click(sender As Object, e As EventArgs) Handles Button21.Click
-        Timer1.Stop()
-        TopMost = False
-        Form6.Show()
-        Form6.TextBox2.Text = "3"
-    End Sub
-
-    ''' <summary>
-    ''' Test of the single COM relay on the port in TextBox11: on (Button22) and off (Button23),
-    ''' with the board and the commands that pulsaReleSingolo uses.
-    ''' </summary>
-    Private Sub Button22_Click(sender As Object, e As EventArgs) Handles Button22.Click, Button23.Click
-        Dim porta As New CommManager
-        Try
-            porta.PortName = TextBox11.Text
-            porta.BaudRate = "19200"
-            porta.Parity = "None"
-            porta.StopBits = "Two"
-            porta.DataBits = "8"
-            porta.CurrentTransmissionType = CommManager.TransmissionType.Hex
-            porta.Type = CommManager.MessageType.Normal
-            If porta.OpenPort() Then porta.WriteData(If(sender Is Button22, "65", "6F"))
-        Catch ex As Exception
-        Finally
-            Try
-                porta.ClosePort()
-            Catch ex As Exception
-            End Try
-        End Try
-    End Sub
-
     ''' <summary>
     ''' SelezioneNominativi.txt "Si": the person picks their name instead of typing the code, and
     ''' esegui stamps the code of that name.
@@ -465,15 +433,7 @@ Partial Public Class Form1
             timbratore_IDKaron = ds.Tables(0).Rows(0)(1).ToString
             scuola_IDKaron = ds.Tables(0).Rows(0)(2).ToString
         End If
-        Try
-            For Each scheda As Net.NetworkInformation.NetworkInterface In Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces()
-                If scheda.OperationalStatus = Net.NetworkInformation.OperationalStatus.Up And scheda.NetworkInterfaceType <> Net.NetworkInformation.NetworkInterfaceType.Loopback Then
-                    macKaron = scheda.GetPhysicalAddress().ToString
-                    Exit For
-                End If
-            Next
-        Catch ex As Exception
-        End Try
+        macKaron = macStazione()
         TimerKaron = New System.Windows.Forms.Timer(components)
         TimerKaron.Interval = TimerGardenia.Interval
         TimerKaron.Start()
