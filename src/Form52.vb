@@ -12,12 +12,13 @@ Public Class Form52
         ' The person's row "CODE;t1;t2;..." of the day file: each entry with the exit after it
         ' is one period of the day. A period given a job at an earlier exit is left out: its entry
         ' is in CommesseInOut with today's date, as aggcommessa2 records it.
-        Dim dichiarati = GestioneDB.SelezionaP("SELECT Data FROM [CommesseInOut] WHERE CodDip = @p0", Form1.destinazione & "\InOut.s3db", Form1.form52codice).Tables.Cast(Of DataTable).SelectMany(Function(t) t.Rows.Cast(Of DataRow)).Select(Function(r) r(0).ToString).ToList
+        Dim oggi As String = Form1.datacompleta(Today) & " "
+        Dim dichiarati = GestioneDB.SelezionaP("SELECT Data FROM [CommesseInOut] WHERE CodDip = @p0 AND Data LIKE @p1", Form1.destinazione & "\InOut.s3db", Form1.form52codice, oggi & "%").Tables.Cast(Of DataTable).SelectMany(Function(t) t.Rows.Cast(Of DataRow)).Select(Function(r) r(0).ToString).ToList
         For Each riga As String In Form1.form52testo.Split(New Char() {ChrW(13), ChrW(10)}, StringSplitOptions.RemoveEmptyEntries)
             Dim campi() As String = riga.Split(";"c)
             If campi(0).ToUpper = Form1.form52codice.ToUpper Then
                 For i As Integer = 1 To campi.Length - 2 Step 2
-                    If campi(i).Trim <> "" And campi(i + 1).Trim <> "" And Not dichiarati.Contains(Today.ToString("dd\/MM\/yyyy ") & campi(i).Trim) Then DataGridView1.Rows.Add(campi(i).Trim, campi(i + 1).Trim, "")
+                    If campi(i).Trim <> "" And campi(i + 1).Trim <> "" And Not dichiarati.Contains(oggi & campi(i).Trim) Then DataGridView1.Rows.Add(campi(i).Trim, campi(i + 1).Trim, "")
                 Next
             End If
         Next
