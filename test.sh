@@ -46,5 +46,7 @@ set +e
 (cd tests/bin/Debug/net48 && xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe RilevatoreVirtuale.Tests.dll -parallel none -noshadow "$@") | tee tests/bin/xunit-out.txt
 rc=${PIPESTATUS[0]}
 set -e
+# Each failed test with its message comes last, after the sound library's messages on stderr.
+grep -A6 '\[FAIL\]' tests/bin/xunit-out.txt || true
 awk -F'[:,]' '/Total:/ {t=$2+0; e=$4+0; f=$6+0; s=$8+0; printf "%d passed, %d failed, %d skipped\n", t-e-f-s, f+e, s}' tests/bin/xunit-out.txt | tail -1
 exit $rc
