@@ -63,6 +63,8 @@ Public Class LettoriTest
         Schede.Form45.ComboBox2.SelectedItem = "Webcam"
         Schede.Form45.TextBox1.Text = "ID:"
         Schede.Form45.Button1.PerformClick()
+        ' The same code is read again from the next minute (ShowResult): the stamp stays inside one.
+        If Now.Second > 50 Then Terminale.Attendi((61 - Now.Second) * 1000)
         Riavvia()
         ' The code is taken away once read, as a person does (the tests allow a second stamp at once).
         Terminale.AttendiFinche(Function() Terminale.Timbrature().Rows.Count > 0)
