@@ -10,7 +10,9 @@ Partial Public Class Form1
             If TextBox1.Text.Length >= 10 Then
                 Try
                     Dim datas As New DataSet
-                    Dim loDiMe2 As String = TextBox1.Text + 352187318272
+                    Dim loDiMe2 As String = ""
+                    If IsNumeric(TextBox1.Text) Then
+                    loDiMe2 = TextBox1.Text + 352187318272
                     datas = GestioneDB.Seleziona("SELECT Codice FROM [Elenco] WHERE CodiceFiscale = '" & loDiMe2.ToString.ToUpper & "' LIMIT 2", destinazione & "\DB.s3db", "", True)
                     If datas.Tables(0).Rows.Count = 1 Then
                         ultimobadgek = loDiMe2 + "-" + TextBox1.Text
@@ -21,11 +23,12 @@ Partial Public Class Form1
                         Dim loDiMe2b As String = TextBox1.Text + 360777252864
                         datas = GestioneDB.Seleziona("SELECT Codice FROM [Elenco] WHERE CodiceFiscale = '" & loDiMe2b.ToString.ToUpper & "' LIMIT 2", destinazione & "\DB.s3db", "", True)
                         If datas.Tables(0).Rows.Count = 1 Then
-                            ultimobadgek = loDiMe2 + "-" + TextBox1.Text
+                            ultimobadgek = loDiMe2b + "-" + TextBox1.Text
                             TextBox1.ReadOnly = True
                             TextBox1.Text = datas.Tables(0).Rows(0).Item(0)
                             GoTo SaltoControllo000
                         End If
+                    End If
                     End If
 
                     datas = GestioneDB.Seleziona("SELECT Codice FROM [Elenco] WHERE CodiceFiscale = '" & TextBox1.Text.ToString.ToUpper.Replace("'", "''") & "' LIMIT 2", destinazione & "\DB.s3db", "", True)
