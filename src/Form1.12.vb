@@ -9,6 +9,11 @@ Imports System.Speech.Synthesis
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
     ''' <summary>
+    ''' True while a file of this month's folder is still to be copied into the backup.
+    ''' </summary>
+    Private copiaMeseIncompleta As Boolean
+
+    ''' <summary>
     ''' Mirrors the attendance files, databases and .txt files into
     ''' backupAuto\BackupRilevatoreVirtuale. There is no Return, so the result is always Nothing.
     ''' Any error not caught per file ends the run and is written to Errorebk.txt.
@@ -44,20 +49,24 @@ Partial Public Class Form1
             ' Padding keeps month folders at two digits, so month 3 gives "03".
             If mese2.Length = 1 Then mese2 = "0" & mese2
             Esi = IO.Directory.Exists(backupAuto & "\BackupRilevatoreVirtuale\GiorniPresenze\" & anno & "-" & mese2)
-            If Esi = True Then
+            If Esi = True And Not copiaMeseIncompleta Then
             Else
                 ' The whole month folder is copied only on the run that creates the backup month
                 ' folder. Later runs in that month refresh just today's and yesterday's CSV below.
+                ' A file that could not be copied is tried again on the next runs, which copy only
+                ' the files still missing.
                 IO.Directory.CreateDirectory(backupAuto & "\BackupRilevatoreVirtuale\GiorniPresenze\" & anno & "-" & mese2)
                 Dim dir As New DirectoryInfo(destinazione & "\" & anno & "-" & mese2)
                 Dim filesss() As FileInfo = dir.GetFiles()
+                copiaMeseIncompleta = False
                 For Each fileItem As FileInfo In filesss
                     nomesolo = fileItem.Name
                     cart = backupAuto & "\BackupRilevatoreVirtuale\GiorniPresenze\" & anno & "-" & mese2 & "\" & nomesolo
                     Try
-                        File.Copy(fileItem.FullName, cart, True)
+                        If Not File.Exists(cart) Then File.Copy(fileItem.FullName, cart, True)
                     Catch ex As Exception
                         esameZip = ex.ToString
+                        copiaMeseIncompleta = True
                     End Try
                 Next
 
@@ -323,7 +332,7 @@ Partial Public Class Form1
         Try
             ' Draw the background of the ListBox control for each item.
             e.DrawBackground()
-            Dim myfont As New Drawing.Font(e.Font.FontFamily, CType(caratterelista, Single), e.Font.Style)
+            Using myfont As New Drawing.Font(e.Font.FontFamily, CType(caratterelista, Single), e.Font.Style)
             ' Determine the color of the brush to draw each item based 
             ' on the index of the item to draw.
             If Not ListBox1.Items(e.Index).ToString.IndexOf(" | ") = -1 Or Not ListBox1.Items(e.Index).ToString.IndexOf("_AUTO") = -1 Or Not ListBox1.Items(e.Index).ToString.IndexOf("#") = -1 Then
@@ -339,6 +348,7 @@ Partial Public Class Form1
                     End If
                 End If
             End If
+            End Using
         Catch ex As Exception
         End Try
     End Sub
