@@ -51,6 +51,7 @@ Partial Public Class Form1
             Dim oldi() As String
             Dim writeou As StreamWriter
             Dim stupring As String
+            Dim rigaLetta As String = ""
             Dim Democle As Boolean = True
             Dim gar As String
             Dim gabin As DataSet
@@ -74,6 +75,7 @@ Partial Public Class Form1
             Try
                 Do While True
                     stupring = readout.ReadLine
+                    rigaLetta = stupring
 
                     tempo = DateTime.Now()
                     gar = ""
@@ -143,7 +145,8 @@ Partial Public Class Form1
                                 End If
                             End If
                             gabin = GestioneDB.Seleziona("SELECT * FROM [Elenco] WHERE Codice = '" & userou(0).ToUpper.Replace("'", "''") & "'", destinazione & "\DB.s3db", "", True)
-                            If Not gabin.Tables.Count = 0 Then
+                            ruvin = ""
+                            If Not gabin.Tables.Count = 0 AndAlso Not gabin.Tables(0).Rows.Count = 0 Then
                                 ruvin = gabin.Tables(0).Rows(0)(1).ToString
                             End If
                             gang = tempo.Day
@@ -195,6 +198,7 @@ prossimo:
                     End If
                 Loop
             Catch ex As Exception
+                datidafile = datidafile & rigaLetta & vbCrLf & readout.ReadToEnd()
             Finally
                 readout.Close()
             End Try
@@ -367,6 +371,7 @@ prossimo:
             ' Close the Stream object.
             dataStream.Close()
         Catch ex As Exception
+            request.Abort()
             Dim colina = New System.Diagnostics.StackTrace(ex, True)
             Dim categoria As String = ""
 
@@ -410,6 +415,7 @@ prossimo:
 
             listapresenti2 = pro.Split("#")
         Catch ex As Exception
+            response.Close()
             pro = "Errore di rete"
 
             Dim colina = New System.Diagnostics.StackTrace(ex, True)
@@ -458,11 +464,11 @@ prossimo:
             If listapresenti2(1).IndexOf(",Errore:") = -1 And Not listapresenti2(1) = "" Then
                 RichTextBox1.Text = listapresenti2(1)
             Else
-                If listapresenti2(0).IndexOf(",Errore:") = 0 Then
+                If listapresenti2(1).IndexOf(",Errore:") = 0 Then
 
                     Dim writer2 = New StreamWriter(Application.StartupPath & Path.DirectorySeparatorChar & "ErroreIO.txt", True)
 
-                    Dim scr2 As String = Now & " - Errore WEB2 Comunicazione - " & listapresenti2(0) & vbCrLf
+                    Dim scr2 As String = Now & " - Errore WEB2 Comunicazione - " & listapresenti2(1) & vbCrLf
                     writer2.WriteLine(scr2)
                     writer2.Close()
 
