@@ -292,11 +292,11 @@ Partial Public Class Form1
 									codiceEuid = codiceEuid & sender.UID & "-" & datiset.Tables(0).Rows(0)(0).ToString & ";"
 									ChangeControlText(TextBox1, tagstring)
 								Else
-									' A repeat of the same code is accepted only if the HMMSS
-									' value grew by more than 5, e.g. 90507 to 90513, or fell by
-									' more than 10, as after midnight. Smaller gaps are dropped as
+									' A repeat of the same code is accepted only if the time of
+									' day grew by more than 5 seconds, e.g. 90507 to 90513, or fell by
+									' more than 10 seconds, as after midnight. Smaller gaps are dropped as
 									' duplicate reads.
-									If ((fulltime - input) > 5) Or (fulltime - input < -10) Then
+									If ((SecondiDaHMMSS(fulltime) - SecondiDaHMMSS(input)) > 5) Or (SecondiDaHMMSS(fulltime) - SecondiDaHMMSS(input) < -10) Then
 										UltimoCodice = (datiset.Tables(0).Rows(0)(0).ToString & ";" & fulltime)
 										codiceEuid = codiceEuid & sender.UID & "-" & datiset.Tables(0).Rows(0)(0).ToString & ";"
 										ChangeControlText(TextBox1, tagstring)
@@ -337,8 +337,13 @@ Partial Public Class Form1
 
 			elencoErrori += "Errore durante la lettura del badge - " & Now.ToString & " - " & ex.ToString & vbCrLf
 
-			' After an unexpected error the shared Tinkerforge references are dropped. Only the
-			' error text and the count are kept.
+			' After an unexpected error the connection is closed and the shared Tinkerforge
+			' references are dropped. Only the error text and the count are kept.
+			Try
+				If ipcon IsNot Nothing Then ipcon.Disconnect()
+			Catch exDisc As Exception
+
+			End Try
 			lcdT = Nothing
 			nfc = Nothing
 			pb = Nothing
@@ -388,6 +393,7 @@ Partial Public Class Form1
 				Next
 				If suElenco = True Then
 
+					badgeletto = tagstring
 					ChangeControlText(Me.TextBox3, tagstring)
 				ElseIf (suPerson = True) Then
 					Dim statest As String = "SELECT * FROM [Elenco] WHERE CodiceFiscale = '" & tagstring & "'"
@@ -488,7 +494,7 @@ Partial Public Class Form1
 									codiceEuid = codiceEuid & sender.UID & "-" & datiset.Tables(0).Rows(0)(0).ToString & ";"
 									ChangeControlText(Me.TextBox1, tagstring)
 								Else
-									If ((fulltime - input) > 5) Or (fulltime - input < -10) Then
+									If ((SecondiDaHMMSS(fulltime) - SecondiDaHMMSS(input)) > 5) Or (SecondiDaHMMSS(fulltime) - SecondiDaHMMSS(input) < -10) Then
 										UltimoCodice = (datiset.Tables(0).Rows(0)(0).ToString & ";" & fulltime)
 										codiceEuid = codiceEuid & sender.UID & "-" & datiset.Tables(0).Rows(0)(0).ToString & ";"
 										ChangeControlText(TextBox1, tagstring)
@@ -516,7 +522,11 @@ Partial Public Class Form1
 
 		Catch ex As Exception
 			elencoErrori += "Errore durante la lettura del badge - " & Now.ToString & " - " & ex.ToString & vbCrLf
+			Try
+				If ipcon IsNot Nothing Then ipcon.Disconnect()
+			Catch exDisc As Exception
 
+			End Try
 			lcdT = Nothing
 			nfc = Nothing
 			pb = Nothing
@@ -559,6 +569,9 @@ Partial Public Class Form1
 		' Forgetting the last code lets the same badge clock again right away.
 		UltimoCodice = ""
 	End Sub
+	Private Function SecondiDaHMMSS(ByVal hmmss As Integer) As Integer
+		Return (hmmss \ 10000) * 3600 + ((hmmss \ 100) Mod 100) * 60 + (hmmss Mod 100)
+	End Function
 	''' <summary>
 	''' All queued errors are written as one row, and only to the local Errori.s3db. If the insert
 	''' throws, the list is kept for the next call.
