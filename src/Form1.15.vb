@@ -77,7 +77,7 @@ Partial Public Class Form1
 
             objClient.UseDefaultCredentials = False
             objClient.Credentials = basicAuthenticationInfo
-            objClient.EnableSsl = False
+            objClient.EnableSsl = True
             objClient.Port = 587
 
             objClient.Send(objMessage)
@@ -302,16 +302,20 @@ Partial Public Class Form1
             bb = aa & "" & System.IO.Path.DirectorySeparatorChar & Today.Year & "-" & meseoggi & "" & System.IO.Path.DirectorySeparatorChar & Today.Day & ".csv"
 
             ' Yesterday's file is read only when today's file is missing or elencocompleto is set.
-            ' If the file it needs does not exist, the rebuild stops there.
+            ' A file that does not exist counts as empty.
             If System.IO.File.Exists(bb) And Not elencocompleto Then
 
                 'imposto i giorni anteriori, solo se spuntato il secondo bottoncino (così pure l'importo delle commesse solo se necessario,  
                 'altrimenti salta tutto, ma uso gg così posso più facilmente escludere quelli già inseriti
             Else
                 bbieri = aa & "" & System.IO.Path.DirectorySeparatorChar & Today.Year & "-" & meseieri & "" & System.IO.Path.DirectorySeparatorChar & Today.AddDays(-1).Day & ".csv"
-                d = New StreamReader(bbieri)
-                lggg = d.ReadToEnd()
-                d.Close()
+                If System.IO.File.Exists(bbieri) Then
+                    d = New StreamReader(bbieri)
+                    lggg = d.ReadToEnd()
+                    d.Close()
+                Else
+                    lggg = ""
+                End If
 
 
                 ' Splitting on CR alone leaves the LF at the start of every following line. That
@@ -357,9 +361,13 @@ Partial Public Class Form1
 
             End If
 
-            c = New StreamReader(bb)
-            lggg = c.ReadToEnd()
-            c.Close()
+            If System.IO.File.Exists(bb) Then
+                c = New StreamReader(bb)
+                lggg = c.ReadToEnd()
+                c.Close()
+            Else
+                lggg = ""
+            End If
 
             contenuto = lggg.Split(CChar(vbCr))
             nota = False
@@ -418,6 +426,7 @@ Partial Public Class Form1
                                 If Not elem(0).Length = 6 Then elem(0) = elem(0).Substring(1)
 
                                 dds = GestioneDB.Seleziona("SELECT * FROM [Elenco] WHERE Codice ='" & elem(0).Replace("'", "''") & "'", destinazione & "\DB.s3db", "")
+                                If dds.Tables.Count = 0 OrElse dds.Tables(0).Rows.Count = 0 Then Exit For
                                 caambiare = dds.Tables(0).Rows(0).Item(1).ToString
                                 ' The match is by substring, so every item containing the name
                                 ' gets the job text.
@@ -485,14 +494,13 @@ Partial Public Class Form1
 
                 locRis = RiPresenti2(InOutID)
 
-                ' risul2 is still the result of the previous run at this point; it is only set
-                ' from locRis further down. So PresentiOnline and okag react to the last cycle's
-                ' RiPresenti2 result, not this one.
-                If risul2 = "#" Then
+                ' PresentiOnline and okag react to this cycle's RiPresenti2 result; risul2 is
+                ' set from locRis further down.
+                If locRis = "#" Then
                     PresentiOnline = ""
                     okag = True
                 Else
-                    PresentiOnline = risul2.Replace("***;", "")
+                    PresentiOnline = locRis.Replace("***;", "")
                 End If
 
                 closeris = RiPresenti3(InOutID)
