@@ -8,12 +8,14 @@ Partial Public Class Form1
         ' means the failure came before the first loop.
         Dim IndiceErr As Int16
         Dim sql As String = ""
+        Dim objReader As IO.StreamReader = Nothing
+        Dim sw As System.IO.StreamWriter = Nothing
         Try
             Dim sqlLocale As String
             Dim mySqlDataAdapater As MySqlDataAdapter
             Dim MySqlConnection As MySqlConnection
             Dim strFile As String
-            Dim objReader As New IO.StreamReader(Application.StartupPath + "\conf_db.txt")
+            objReader = New IO.StreamReader(Application.StartupPath + "\conf_db.txt")
 
             Dim nomedb, userdb, passworddb, serverdb, tabella As String
             Dim nome, cf As String
@@ -123,11 +125,10 @@ Partial Public Class Form1
             dt = New DataSet
 
             mySqlDataAdapater.Fill(dt)
-            Dim index As Int16
+            Dim index As Integer
             Dim sDisplayName As String
 
-            ' index is an Int16, so a result with more than 32,767 rows overflows and ends the run
-            ' in the Catch.
+            ' index is an Integer, so it covers the row count of any result.
             For index = 0 To dt.Tables(0).Rows.Count - 1 Step 1
                 IndiceErr = 1
                 ' A NULL in either column cannot be converted to String and ends the whole run.
@@ -208,7 +209,7 @@ Partial Public Class Form1
             mySqlDataAdapater.Fill(dt)
 
             'per tutti gli audit inputto e scarico i dati
-            Dim sw As New System.IO.StreamWriter(destinazione + "\datiMysql.csv")
+            sw = New System.IO.StreamWriter(destinazione + "\datiMysql.csv")
 
             For index = 0 To dt.Tables(0).Rows.Count - 1 Step 1
                 sw.WriteLine(dt.Tables(0).Rows(index).Item(0) & ";" & dt.Tables(0).Rows(index).Item(1) & ";" & dt.Tables(0).Rows(index).Item(2))
@@ -257,15 +258,16 @@ Partial Public Class Form1
             Dim dataOra11 As System.DateTime = System.DateTime.Now
             Dim dataOra12 As System.DateTime = dataOra11.ToUniversalTime()
             ' periodo is the local offset from UTC at the moment of the run, e.g. 2 hours at
-            ' UTC+2. It is added to the hour of every clock-in and exit below, and the same offset
+            ' UTC+2. It is added to every clock-in and exit below, and the same offset
             ' applies to all records of this run.
             Dim periodo As System.TimeSpan = dataOra11.Subtract(dataOra12)
             'per tutti gli audit inputto e scarico i dati
             For index = 0 To dt.Tables(0).Rows.Count - 1 Step 1
                 IndiceErr = 7
                 sDisplayName = dt.Tables(0).Rows(index).Item(0)
-                Dim dataora2 As String = dt.Tables(0).Rows(index).Item(1)
-                Dim oraOut As String = dt.Tables(0).Rows(index).Item(2)
+                If IsDBNull(dt.Tables(0).Rows(index).Item(2)) Then Continue For
+                Dim dataora2 As String = CDate(dt.Tables(0).Rows(index).Item(1)).Add(periodo).ToString
+                Dim oraOut As String = CDate(dt.Tables(0).Rows(index).Item(2)).Add(periodo).ToString
 
                 sql = "SELECT " & nomecampoCodice_M_Out & " FROM " & TabellaMYSQL_M_Out & " WHERE " & nomecampoCodice_In & " = @valore"
 
@@ -304,17 +306,7 @@ Partial Public Class Form1
 
                         ris = GestioneDB.Seleziona(sql, destinazione + "\DB.s3db", "")
                         If ris.Tables(0).Rows.Count = 1 Then
-                            Dim giornoOK As String
-                            If Today.Day >= 10 Then
-                                giornoOK = Today.Day & "/"
-                            Else
-                                giornoOK = "0" & Today.Day & "/"
-                            End If
-                            If Today.Month < 10 Then
-                                giornoOK = giornoOK & "0" & Today.Month & "/" & Today.Year
-                            Else
-                                giornoOK = giornoOK & Today.Month & "/" & Today.Year
-                            End If
+                            Dim giornoOK As String = CDate(dataora2).ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)
                             IndiceErr = 10
                             Dim CFoutTabuf As String = dataora2
                             carattere = New Char() {" "c}
@@ -347,12 +339,11 @@ Partial Public Class Form1
                                 carattere = New Char() {":"c}
                                 Dim listTemp2 As String() = oraUscita2.Split(carattere)
 
-                                ' The Double sum is rounded into an Int16. Only the hour changes:
-                                ' the minutes in listTemp(1) are copied and the seconds are
-                                ' dropped. Example: "08:30:00" with a 1-hour offset becomes
-                                ' "09:30".
-                                oraArrivo = CInt(listTemp(0)) + periodo.TotalHours
-                                oraUscita = CInt(listTemp2(0)) + periodo.TotalHours
+                                ' The hour is taken as an Int16, the minutes in listTemp(1) are
+                                ' copied and the seconds are dropped. Example: "08:30:00" becomes
+                                ' "08:30".
+                                oraArrivo = CInt(listTemp(0))
+                                oraUscita = CInt(listTemp2(0))
 
 
                                 If oraArrivo < 10 Then
@@ -395,8 +386,8 @@ Partial Public Class Form1
                                 carattere = New Char() {":"c}
                                 Dim listTemp2 As String() = oraUscita2.Split(carattere)
 
-                                oraArrivo = CInt(listTemp(0)) + periodo.TotalHours
-                                oraUscita = CInt(listTemp2(0)) + periodo.TotalHours
+                                oraArrivo = CInt(listTemp(0))
+                                oraUscita = CInt(listTemp2(0))
 
                                 If oraArrivo < 10 Then
                                     oraArrivoFinale = "0" & oraArrivo & ":" & listTemp(1)
@@ -425,9 +416,8 @@ Partial Public Class Form1
                                 Dim startDate As Date
                                 Dim endDate As Date
                                 ' Both dates are parsed from the date parts of the strings using
-                                ' the current culture. endDate.ToString below writes the date with
-                                ' its time part in that culture, not in the dd/MM/yyyy form of
-                                ' giornoOK.
+                                ' the current culture. endDate is written below in the dd/MM/yyyy
+                                ' form of giornoOK.
                                 startDate = ArrStrData2(0)
                                 endDate = ArrStrData1(0)
                                 ' Starts from the clock-in date in endDate and steps one day at a
@@ -439,21 +429,21 @@ Partial Public Class Form1
                                     endDate = endDate.AddDays(1)
                                     If startDate = endDate Then
                                         IndiceErr = 13
-                                        sql = "SELECT * FROM [Consentiti] WHERE Codice = '" & ris.Tables(0).Rows(0).Item(0).ToString.Replace("'", "''") & "' AND Data = '" & endDate.ToString & "' AND Ingresso = '06:00'"
+                                        sql = "SELECT * FROM [Consentiti] WHERE Codice = '" & ris.Tables(0).Rows(0).Item(0).ToString.Replace("'", "''") & "' AND Data = '" & endDate.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "' AND Ingresso = '06:00'"
                                         mydr = New DataSet
                                         mydr = GestioneDB.Seleziona(sql, destinazione + "\DB.s3db", "")
                                         If mydr.Tables(0).Rows.Count = 0 Then
-                                            sql = "INSERT INTO Consentiti (Data, Ingresso, Uscita, Codice, UscitaBloccata) VALUES ('" & endDate.ToString & "', '06:00', '" & oraUscitaFinale.Replace("'", "''") & "','" & ris.Tables(0).Rows(0).Item(0).ToString.Replace("'", "''") & "', 'No')"
+                                            sql = "INSERT INTO Consentiti (Data, Ingresso, Uscita, Codice, UscitaBloccata) VALUES ('" & endDate.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', '06:00', '" & oraUscitaFinale.Replace("'", "''") & "','" & ris.Tables(0).Rows(0).Item(0).ToString.Replace("'", "''") & "', 'No')"
                                             GestioneDB.Aggiorna(sql, destinazione + "\DB.s3db", "")
                                         End If
                                     Else
                                         IndiceErr = 14
-                                        ' This DELETE filters on Data only, so it removes the
-                                        ' Consentiti rows of every person for that in-between day
-                                        ' before adding this person's 06:00–22:00 slot.
-                                        sql = "DELETE FROM Consentiti WHERE Data = '" & endDate.ToString & "'"
+                                        ' This DELETE removes this person's Consentiti rows for
+                                        ' that in-between day before adding this person's
+                                        ' 06:00–22:00 slot.
+                                        sql = "DELETE FROM Consentiti WHERE Data = '" & endDate.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "' AND Codice = '" & ris.Tables(0).Rows(0).Item(0).ToString.Replace("'", "''") & "'"
                                         GestioneDB.Aggiorna(sql, destinazione + "\DB.s3db", "")
-                                        sql = "INSERT INTO Consentiti (Data, Ingresso, Uscita, Codice, UscitaBloccata) VALUES ('" & endDate.ToString & "', '06:00', '22:00','" & ris.Tables(0).Rows(0).Item(0).ToString.Replace("'", "''") & "', 'No')"
+                                        sql = "INSERT INTO Consentiti (Data, Ingresso, Uscita, Codice, UscitaBloccata) VALUES ('" & endDate.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', '06:00', '22:00','" & ris.Tables(0).Rows(0).Item(0).ToString.Replace("'", "''") & "', 'No')"
                                         GestioneDB.Aggiorna(sql, destinazione + "\DB.s3db", "")
                                     End If
 
@@ -480,6 +470,9 @@ Partial Public Class Form1
             sErr = Now & " -- " & IndiceErr & "-" & sql & "-" & ex.ToString & vbCrLf
             DaveLog.WriteLine(sErr)
             DaveLog.Close()
+        Finally
+            If objReader IsNot Nothing Then objReader.Close()
+            If sw IsNot Nothing Then sw.Close()
         End Try
 
 
