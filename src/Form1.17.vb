@@ -530,8 +530,8 @@ Partial Public Class Form1
 
                     ' The guest goes into both Elenco and ElencoOspiti under the same code, with
                     ' an empty password.
-                    GestioneDB.Aggiorna("INSERT INTO [Elenco] (Codice, Nominativo, password, CodiceFiscale) VALUES ('" & progr & "', '" & Rimpiazza(NominativoOspite) & "', '', '" & TextBox7.Text.ToUpper.Replace("'", "''") & "')", destinazione & "\DB.s3db", "")
-                    GestioneDB.Aggiorna("INSERT INTO [ElencoOspiti] (Codice, Nominativo, password, CodiceFiscale) VALUES ('" & progr & "', '" & Rimpiazza(NominativoOspite) & "', '', '" & TextBox7.Text.ToUpper.Replace("'", "''") & "')", destinazione & "\DB.s3db", "")
+                    GestioneDB.Aggiorna("INSERT INTO [Elenco] (Codice, Nominativo, password, CodiceFiscale) VALUES ('" & progr & "', '" & Rimpiazza(NominativoOspite.Replace("''", "'")) & "', '', '" & TextBox7.Text.ToUpper.Replace("'", "''") & "')", destinazione & "\DB.s3db", "")
+                    GestioneDB.Aggiorna("INSERT INTO [ElencoOspiti] (Codice, Nominativo, password, CodiceFiscale) VALUES ('" & progr & "', '" & Rimpiazza(NominativoOspite.Replace("''", "'")) & "', '', '" & TextBox7.Text.ToUpper.Replace("'", "''") & "')", destinazione & "\DB.s3db", "")
 
 
                     Dim aggiy As String
@@ -544,7 +544,7 @@ Partial Public Class Form1
                     Sleep(50)
                     Dim writera As StreamWriter = New StreamWriter(destinazione & "\Elenco.csv")
                     writera.Write(aggiy)
-                    writera.WriteLine(progr & ";" & NominativoOspite)
+                    writera.WriteLine(progr & ";" & NominativoOspite.Replace("''", "'"))
                     writera.Close()
                     Sleep(800)
 
