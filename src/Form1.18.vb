@@ -48,18 +48,19 @@ Partial Public Class Form1
             Dim fs As New StreamReader(fileelenco)
             Try
                 Dim riga As String = ""
-                ' The table is emptied before any line is read. If a later line has no known
-                ' separator, the sub exits with only the rows read so far.
+                Dim avvisato As Boolean = False
+                ' The table is emptied before any line is read. A later line with no known
+                ' separator is skipped, with a single notice.
                 GestioneDB.Aggiorna("DELETE FROM [elenco]", destinazione & "\DB.s3db", "")
                 Do
                     riga = fs.ReadLine
                     Dim separatore As String = ";"
-                    ' Comparing a String to Nothing with = is also true for "", so a blank line
-                    ' ends the import just as end of file does.
-                    If riga = Nothing Then
+                    ' Only end of file ends the import; a blank line is skipped.
+                    If riga Is Nothing Then
                         fs.Close()
                         Exit Sub
                     End If
+                    If riga = "" Then Continue Do
                     ' The separator is chosen again for every line, trying ";" first, then ",",
                     ' then "|", so one file may mix them.
                     If riga.IndexOf(separatore) = -1 Then
@@ -67,8 +68,9 @@ Partial Public Class Form1
                         If riga.IndexOf(separatore) = -1 Then
                             separatore = "|"
                             If riga.IndexOf(separatore) = -1 Then
-                                MsgBox(Module1.XmlDoc.SelectSingleNode("//root/" & Me.Name & "/Msg2").InnerText.Trim)
-                                Exit Sub
+                                If Not avvisato Then MsgBox(Module1.XmlDoc.SelectSingleNode("//root/" & Me.Name & "/Msg2").InnerText.Trim)
+                                avvisato = True
+                                Continue Do
                             End If
                         End If
                     End If
@@ -125,10 +127,9 @@ Partial Public Class Form1
             End If
             Try
                 chiamatomovimento = True
-                ' Text shorter than 7 characters makes Substring throw. The empty catch then
-                ' leaves motionautorizzato at its previous value, while chiamatomovimento is
-                ' already True.
-                Dim inizio As String = testo.Substring(0, 7).ToLower
+                ' Text shorter than 7 characters is padded, so it does not match and
+                ' motionautorizzato becomes False.
+                Dim inizio As String = If(testo, "").PadRight(7).Substring(0, 7).ToLower
                 If inizio = "entrata" Then
                     motionautorizzato = True
                 Else
