@@ -91,7 +91,7 @@ Partial Public Class Form1
 
 7:
 
-    strPerPost = "IDAzienda=" & InOutID & "&timbrature=" & strPerPost
+    strPerPost = "IDAzienda=" & InOutID & "&timbrature=" & strPerPost.Replace("%", "%25").Replace("&", "%26").Replace("+", "%2B")
     ' This setting is process-wide. The body is sent at once, without waiting for a 100-Continue
     ' reply.
     System.Net.ServicePointManager.Expect100Continue = False
@@ -111,6 +111,7 @@ Partial Public Class Form1
       dataStream.Close()
     Catch ex As Exception
       Dim trace = New StackTrace(ex, True)
+      request.Abort()
       Dim msgError As String = "2 Aggiornamento InOut"
       Dim strSQL1 = "INSERT INTO [Errori] ([Data], [Categoris], [Descrizione]) VALUES('" & Now.ToString & "', '" & msgError.Replace("'", "''") & "', '" & ex.ToString.Replace("'", "''") & "');"
       GestioneDB.Aggiorna(strSQL1, Application.StartupPath & "\Errori.s3db", "")
@@ -143,6 +144,7 @@ Partial Public Class Form1
     Catch ex As Exception
       Dim Errore As String = "Errore di rete"
       Dim trace = New StackTrace(ex, True)
+      response.Close()
       Dim msgError As String = "4 Aggiornamento InOut"
       Dim strSQL1 = "INSERT INTO [Errori] ([Data], [Categoris], [Descrizione]) VALUES('" & Now.ToString & "', '" & msgError.Replace("'", "''") & "', '" & ex.ToString.Replace("'", "''") & "');"
       GestioneDB.Aggiorna(strSQL1, Application.StartupPath & "\Errori.s3db", "")
