@@ -138,9 +138,8 @@ Partial Public Class Form1
             Dim RISULTATOLocale As DataSet = GestioneDB.Seleziona(QUERYLocale, destinazione & "\InOut.s3db", "", True)
 
 
-            ' These are Int16 indexes, so the row set must stay below 32768 rows.
-            Dim ID As Int16
-            Dim IDLoc As Int16
+            Dim ID As Integer
+            Dim IDLoc As Integer
             ' This finds the first row whose date in column 6 is on or after the window start. A
             ' value like "7/3/YYYY 08:15" becomes YYYY & "03" & "07". ID is set before the test,
             ' so if no row qualifies, the scan below starts at the last parsed row.
@@ -173,8 +172,10 @@ Partial Public Class Form1
             ' per missing record.
             Dim ScriviFileBackup As New IO.StreamWriter(destinazione & "\ElencoNoncaricate.csv", True)
             ScriviFileBackup.WriteLine(Date.Today.Date.ToString)
+            Dim erroreRegistrato As Boolean = False
+            Try
 
-            For valore As Int16 = ID To RISULTATOLocale.Tables(0).Rows.Count - 1
+            For valore As Integer = ID To RISULTATOLocale.Tables(0).Rows.Count - 1
                 Dim datausatime As Date = RISULTATOLocale.Tables(0).Rows(valore).Item(6)
 
                 ' A local record counts as uploaded only when exactly one server row matches its
@@ -208,9 +209,18 @@ Partial Public Class Form1
 
                 Catch ex As Exception
                     Dim errore1 As String = ex.ToString
+                    ' Only the first failing record of a run is logged.
+                    If Not erroreRegistrato Then
+                        erroreRegistrato = True
+                        Dim rigaSqlRecord As String = "INSERT INTO [Errori] ([Data], [Categoris], [Descrizione]) VALUES('" & Now.ToString & "', 'Errore sub controlliamobene', '" & errore1.Replace("'", "''") & "');"
+                        GestioneDB.Aggiorna(rigaSqlRecord, Application.StartupPath & "\Errori.s3db", "")
+                        GestioneDB.Aggiorna(rigaSqlRecord, destinazione & "\Errori.s3db", "")
+                    End If
                 End Try
             Next
-            ScriviFileBackup.Close()
+            Finally
+                ScriviFileBackup.Close()
+            End Try
             command.Dispose()
         Catch ex As Exception
             ' Errors are written to both Errori.s3db copies, in the startup folder and in
@@ -242,7 +252,7 @@ Partial Public Class Form1
             Catch
             End Try
 
-            stringadipubb = "IDAzienda=" & InOutID & "&timbrature=" & stringadipubb
+            stringadipubb = "IDAzienda=" & InOutID & "&timbrature=" & stringadipubb.Replace("%", "%25").Replace("&", "%26").Replace("+", "%2B")
             Dim url As String = "https://www.timbrature-online.example/it/RilVirTest2.aspx"
             ' This setting is process-wide. The body is sent without waiting for a 100-Continue
             ' reply, and later requests are affected too.
@@ -260,6 +270,7 @@ Partial Public Class Form1
                 os.Close()
             Catch ex As Exception
                 Dim trace As New StackTrace(ex, True)
+                req.Abort()
                 Dim errore As String = "2 Aggiornamento controlliamobene"
                 Dim rigaSql As String = "INSERT INTO [Errori] ([Data], [Categoris], [Descrizione]) VALUES('" & Now.ToString & "', '" & errore.Replace("'", "''") & "', '" & ex.ToString.Replace("'", "''") & "');"
                 GestioneDB.Aggiorna(rigaSql, Application.StartupPath & "\Errori.s3db", "")
@@ -297,6 +308,8 @@ Partial Public Class Form1
                 Dim rigaSql As String = "INSERT INTO [Errori] ([Data], [Categoris], [Descrizione]) VALUES('" & Now.ToString & "', '" & errore.Replace("'", "''") & "', '" & ex.ToString.Replace("'", "''") & "');"
                 GestioneDB.Aggiorna(rigaSql, Application.StartupPath & "\Errori.s3db", "")
                 GestioneDB.Aggiorna(rigaSql, destinazione & "\Errori.s3db", "")
+            Finally
+                resp.Close()
             End Try
 
             ' The reply from NuovoCaricamento is read here. Entries on its first line start at
