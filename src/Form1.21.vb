@@ -139,14 +139,14 @@ Partial Public Class Form1
             SFD.ShowDialog()
             Dim path As String = SFD.FileName
             Dim Elenco As DataSet = Seleziona("SELECT * FROM [Elenco]", destinazione & "\db.s3db", "")
-            Dim str As StreamWriter = New StreamWriter(path)
+            Using str As StreamWriter = New StreamWriter(path)
             Dim SEP As String = ";"
 
             str.WriteLine("Codice" & SEP & "Nominativo" & SEP & "Password" & SEP & "CodiceFiscale" & SEP & "Categoria" & SEP & "Opzionale" & SEP & "Ultima_Timb" & SEP & "E/U")
 
             For cntr = 0 To Elenco.Tables(0).Rows.Count - 1
-                Dim tabstr As String
-                Dim tabTS As String
+                Dim tabstr As String = ""
+                Dim tabTS As String = ""
                 For dgv = 0 To DataGridView1.RowCount - 1
                     If Elenco.Tables(0).Rows(cntr).Item(1) = DataGridView1.Rows(dgv).Cells(0).Value.ToString Then
                         tabTS = DataGridView1.Rows(dgv).Cells(1).Value.ToString
@@ -158,7 +158,7 @@ Partial Public Class Form1
 
             Next
 
-            str.Close()
+            End Using
             MsgBox("elenco esportato")
         Catch ex As Exception
             MsgBox(ex.ToString)
@@ -298,7 +298,7 @@ Partial Public Class Form1
                 End If
             End If
         Catch ex As Exception
-
+            MsgBox(ex.ToString)
         End Try
     End Sub
 
@@ -363,6 +363,8 @@ Partial Public Class Form1
             Dim scrittore As New StreamWriter(destinazione & Path.DirectorySeparatorChar & "ErroreGardenia.txt", True)
             scrittore.WriteLine(ex.ToString)
             scrittore.Close()
+        Finally
+            If risposta IsNot Nothing Then risposta.Close()
         End Try
 
         Try
