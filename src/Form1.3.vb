@@ -67,7 +67,11 @@ Partial Public Class Form1
 
     Private Sub ShowFrame(ByVal frame As Bitmap)
 
+        Dim vecchia As Image = PictureBox3.Image
         PictureBox3.Image = frame
+        If Not vecchia Is Nothing Then
+            vecchia.Dispose()
+        End If
 
     End Sub
 
