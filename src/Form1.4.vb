@@ -416,12 +416,12 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
                 Try
                     Dim ds As DataSet = New DataSet
                     ds = GestioneDB.Seleziona("SELECT * FROM [Errori] order by ID DESC", (destinazione & "\Errori.s3db"), "")
-                    Dim num As Int16 = ds.Tables(0).Rows.Count()
+                    Dim num As Integer = ds.Tables(0).Rows.Count()
                     ' Rows come newest first, so row 1999 is the 2000th newest ID. Deleting every
-                    ' smaller ID keeps exactly the newest 2000 rows. X is Int16, so an ID above
-                    ' 32767 throws and the empty catch leaves the table untrimmed.
+                    ' smaller ID keeps exactly the newest 2000 rows. X is Long, so IDs of any
+                    ' size fit.
                     If num > 2000 Then
-                        Dim X As Int16
+                        Dim X As Long
                         X = ds.Tables(0).Rows(1999)(0)
                         GestioneDB.Aggiorna("DELETE FROM [Errori] WHERE ID < " & X, (destinazione & "\Errori.s3db"), "")
                     End If
@@ -436,11 +436,11 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
             Try
                 Dim ds As DataSet = New DataSet
                 ds = GestioneDB.Seleziona("SELECT * FROM [Errori] order by ID DESC", (Application.StartupPath & "\Errori.s3db"), "")
-                Dim num As Int16 = ds.Tables(0).Rows.Count()
+                Dim num As Integer = ds.Tables(0).Rows.Count()
                 ' Same trim for the copy under the program folder, with a lower cap: row 999 is
                 ' the 1000th newest, so 1000 rows are kept.
                 If num > 1000 Then
-                    Dim x As Int16
+                    Dim x As Long
                     x = ds.Tables(0).Rows(999)(0)
                     GestioneDB.Aggiorna("DELETE FROM [Errori] WHERE ID < " & x, (Application.StartupPath & "\Errori.s3db"), "")
                 End If
@@ -1104,15 +1104,19 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
             w3.Close()
             centra(Label4)
         End If
-        ' Defaults to 1 minute. A Tolleranza.txt line that is not a whole number throws here.
+        ' Defaults to 1 minute. A Tolleranza.txt line that is not a number keeps the default.
         TolleranzaMinuti = 1
         If (IO.File.Exists(Application.StartupPath & "\Tolleranza.txt")) Then
             Dim leggg As System.IO.StreamReader
             leggg = New System.IO.StreamReader(Application.StartupPath & "\Tolleranza.txt")
             Dim qui As String
             qui = leggg.ReadLine
-            TolleranzaMinuti = CInt(qui)
             leggg.Close()
+            Try
+                TolleranzaMinuti = CInt(qui)
+            Catch ex As Exception
+
+            End Try
         End If
 
         If GestioneDB.controlla("SELECT * FROM [InUso]", (destinazione & "\DB.s3db")) = True Then
@@ -1537,13 +1541,13 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
             joij = ""
             Try
                 Dim ds As DataSet
-                ' This read and the insert below use the InOut and Salvati files under the program
-                ' folder (percorsoExe), not destinazione.
-                ds = GestioneDB.Seleziona("SELECT * FROM [Timbrature] Order by ID DESC", (percorsoExe & "\InOut.s3db"), "")
+                ' This read and the insert below use the InOut and Salvati files under
+                ' destinazione.
+                ds = GestioneDB.Seleziona("SELECT * FROM [Timbrature] Order by ID DESC", (destinazione & "\InOut.s3db"), "")
                 ultimaP = ds.Tables(0).Rows(0)(0)
                 ' An ID of 0, an empty table or a missing file (caught below) leaves Foto empty.
                 If ultimaP <> 0 Then
-                    GestioneDB.Aggiorna("INSERT INTO [Foto] (ID) VALUES (" & ultimaP & ")", (percorsoExe & "\Salvati.s3db"), "")
+                    GestioneDB.Aggiorna("INSERT INTO [Foto] (ID) VALUES (" & ultimaP & ")", (destinazione & "\Salvati.s3db"), "")
                 End If
             Catch ex As Exception
 
@@ -1614,6 +1618,11 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
                         Dim nomefile As String
                         nomefile = destinazione & "\InOutAgg.exe"
                         processo.StartInfo.FileName = nomefile
+                        Try
+                            processo.Start()
+                        Catch exAgg As Exception
+                            annotaErrore("InOutAgg", exAgg)
+                        End Try
                     Else
                         ' When InOutAgg is already running, CH.txt under destinazione is
                         ' overwritten with "NO".
@@ -2329,14 +2338,14 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
             campi3 = System.IO.File.ReadAllLines((destinazione & "\commesse.csv"), System.Text.Encoding.GetEncoding("iso-8859-1"))
             Dim i As Integer
             ' Lines whose upper-case text contains "CODICE;" are taken as headers, and lines
-            ' without ";" are skipped. Every other line needs at least three fields, or kp(2)
-            ' throws. Quotes are doubled so the values stay inside the SQL string literals.
+            ' without ";" are skipped. A line with only two fields gets an empty
+            ' CodiceAlternativo. Quotes are doubled so the values stay inside the SQL string literals.
             For i = 0 To UBound(campi3)
                 If campi3(i).ToUpper.IndexOf("CODICE;") = -1 And campi3(i).IndexOf(";") <> -1 Then
                     Dim kp() As String
 
                     kp = campi3(i).Split(";")
-                    GestioneDB.Aggiorna("INSERT INTO [COMMESSE] (Codice, Descrizione, CodiceAlternativo) VALUES('" & kp(0).Replace("'", "''") & "', '" & kp(1).Replace("'", "''") & "', '" & kp(2).Replace("'", "''") & "');", (destinazione & "\DB.s3db"), "")
+                    GestioneDB.Aggiorna("INSERT INTO [COMMESSE] (Codice, Descrizione, CodiceAlternativo) VALUES('" & kp(0).Replace("'", "''") & "', '" & kp(1).Replace("'", "''") & "', '" & If(UBound(kp) >= 2, kp(2), "").Replace("'", "''") & "');", (destinazione & "\DB.s3db"), "")
                 End If
             Next
 
