@@ -11,8 +11,8 @@ Partial Public Class Form1
 
 
     Sub ControllaArtemide()
-        Dim conta As Short = 0
-        Dim indice As Short = 0
+        Dim conta As Integer = 0
+        Dim indice As Integer = 0
         Dim Artemide As String = ""
         Dim pwd As String = ""
         Dim iduniversale As String = ""
@@ -105,9 +105,9 @@ Partial Public Class Form1
                     GestioneDB.Aggiorna("INSERT INTO [Elenco] (Codice, Nominativo, CodiceFiscale) VALUES ('" & codice & "', '" & nominativo.ToUpper.Replace("'", "''") & "', '" & id.Replace("'", "''") & "')", destinazione & "\DB.s3db", "")
                     GestioneDB.Aggiorna("INSERT INTO [ElencoGT] (Codice, Nominativo) VALUES ('" & codice & "', '" & nominativo.ToUpper.Replace("'", "''") & "')", destinazione & "\DB.s3db", "")
                     Dim sw As New StreamWriter(destinazione & "\Elenco.csv", True)
-                    sw.WriteLine(codice & ";" & nominativo.ToUpper.Replace("'", "''"))
+                    sw.WriteLine(codice & ";" & nominativo.ToUpper)
                     sw.Close()
-                    ' indice is a Short, so a CliID above 32767 throws on this assignment.
+                    ' indice takes the CliID of each row in turn.
                     indice = MyDataSet.Tables(0).Rows(i).Item(0)
                 Next
             ElseIf IO.File.Exists(Application.StartupPath & "\sassuolo.txt") = True Then
@@ -126,7 +126,7 @@ Partial Public Class Form1
                     GestioneDB.Aggiorna("INSERT INTO [Elenco] (Codice, Nominativo, CodiceFiscale) VALUES ('" & codice & "', '" & nominativo.ToUpper.Replace("'", "''") & "', '" & id.Replace("'", "''") & "')", destinazione & "\DB.s3db", "")
                     GestioneDB.Aggiorna("INSERT INTO [ElencoGT] (Codice, Nominativo) VALUES ('" & codice & "', '" & nominativo.ToUpper.Replace("'", "''") & "')", destinazione & "\DB.s3db", "")
                     Dim sw As New StreamWriter(destinazione & "\Elenco.csv", True)
-                    sw.WriteLine(codice & ";" & nominativo.ToUpper.Replace("'", "''"))
+                    sw.WriteLine(codice & ";" & nominativo.ToUpper)
                     sw.Close()
                     indice = MyDataSet.Tables(0).Rows(i).Item(0)
                 Next
@@ -143,7 +143,7 @@ Partial Public Class Form1
                     GestioneDB.Aggiorna("INSERT INTO [Elenco] (Codice, Nominativo) VALUES ('" & codice & "', '" & nominativo.ToUpper.Replace("'", "''") & "')", destinazione & "\DB.s3db", "")
                     GestioneDB.Aggiorna("INSERT INTO [ElencoGT] (Codice, Nominativo) VALUES ('" & codice & "', '" & nominativo.ToUpper.Replace("'", "''") & "')", destinazione & "\DB.s3db", "")
                     Dim sw As New StreamWriter(destinazione & "\Elenco.csv", True)
-                    sw.WriteLine(codice & ";" & nominativo.ToUpper.Replace("'", "''"))
+                    sw.WriteLine(codice & ";" & nominativo.ToUpper)
                     sw.Close()
                     indice = MyDataSet.Tables(0).Rows(i).Item(0)
                 Next
@@ -200,7 +200,7 @@ Partial Public Class Form1
                     GestioneDB.Aggiorna("INSERT INTO [Elenco] (Codice, Nominativo) VALUES ('" & codice & "', '" & nominativo.ToUpper.Replace("'", "''") & "')", destinazione & "\DB.s3db", "")
                     GestioneDB.Aggiorna("INSERT INTO [ElencoGT] (Codice, Nominativo) VALUES ('" & codice & "', '" & nominativo.ToUpper.Replace("'", "''") & "')", destinazione & "\DB.s3db", "")
                     Dim sw As New StreamWriter(destinazione & "\Elenco.csv", True)
-                    sw.WriteLine(codice & ";" & nominativo.ToUpper.Replace("'", "''"))
+                    sw.WriteLine(codice & ";" & nominativo.ToUpper)
                     sw.Close()
                     indice = MyDataSet.Tables(0).Rows(i).Item(0)
                 Next
@@ -208,8 +208,8 @@ Partial Public Class Form1
 
 
             Dim myds1 As DataSet
-            ' Only payments with an ID above the stored one are read. conta takes the ID of each
-            ' row in turn, so it ends as the ID of the last row in datafine order.
+            ' Only payments with an ID above the stored one are read. conta takes the highest ID
+            ' among the rows read once all of them are done.
             sSql = "SELECT * From Pagamenti WHERE ID > " & idmonti & " ORDER By datafine"
 
 
@@ -220,6 +220,7 @@ Partial Public Class Form1
 
             MyDataAdapter.Fill(myds1)
 
+            Dim idPiuAlto As Integer = 0
             For i = 0 To myds1.Tables(0).Rows.Count - 1
                 codice = myds1.Tables(0).Rows(i).Item(6)
                 Dim datafine As String = ""
@@ -252,8 +253,11 @@ Partial Public Class Form1
 
                     GestioneDB.Aggiorna("UPDATE [ElencoGT] SET [DataLimite] = '" & datafine.Replace("'", "''") & "' WHERE Codice = '" & codice & "'", destinazione & "\DB.s3db", "")
                 End If
-                conta = myds1.Tables(0).Rows(i).Item(0)
+                If CInt(myds1.Tables(0).Rows(i).Item(0)) > idPiuAlto Then
+                    idPiuAlto = myds1.Tables(0).Rows(i).Item(0)
+                End If
             Next
+            conta = idPiuAlto
 
             ' Tessere is read in full on every run, after the payments, so its end dates overwrite
             ' those just set from Pagamenti.
@@ -288,14 +292,11 @@ Partial Public Class Form1
             End If
             RichTextBox1.Text = ""
         Catch ex As Exception
-            ' The stored ids are still written below after a failure. Lowering iduniversale by one
-            ' lowers the floor used at 295. If no person row completed, the saved id drops by one
-            ' and the row at the old value is read again next run.
+            ' The stored ids are still written below after a failure, and never fall below the
+            ' values read at start.
             Dim sw As New StreamWriter(destinazione & System.IO.Path.DirectorySeparatorChar & "Errore.txt", True)
             sw.WriteLine("Errore in sub EnumerateCB - " & Now.ToString & "-" & ex.ToString)
             sw.Close()
-            conta = conta - 1
-            iduniversale = iduniversale - 1
         End Try
 
 12:
