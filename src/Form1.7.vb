@@ -271,16 +271,20 @@ Partial Public Class Form1
 
             For x = 0 To dsclienti1.Tables(0).Rows.Count - 1
 
-                ' Not (... <> -1) means the code was not found. The ";" suffix matches a whole
-                ' entry's ending.
-                If Not stringaJson.IndexOf(dsclienti1.Tables(0).Rows(x).Item(1).ToString & ";") <> -1 Then 'se non trova la persona nella lista dei clienti in ingresso, vuol dire che  è già uscito
+                ' Not (... <> -1) means the code was not found. The ";" on both sides matches a
+                ' whole entry only.
+                If Not (";" & stringaJson).IndexOf(";" & dsclienti1.Tables(0).Rows(x).Item(1).ToString & ";") <> -1 Then 'se non trova la persona nella lista dei clienti in ingresso, vuol dire che  è già uscito
 
                     If x = dsclienti1.Tables(0).Rows.Count - 1 Then
 
 
                         If dsclienti1.Tables(0).Rows(x).Item(4).ToString = "I" Then 'l'ultimo della lista si è messo in ingresso ed è ancora dentro
                             Dim dsCOM As New DataSet
+                            ' A job started today comes first; yesterday's is taken only when there is none.
                             dsCOM = GestioneDB.Seleziona("Select * from CommesseInOut where coddip = '" & dsclienti1.Tables(0).Rows(x).Item(1).ToString.Replace("'", "''") & "' and Data like '" & dataa & "%' order by data desc", destinazione & "\" & "Inout.s3db", "")
+                            If dsCOM.Tables(0).Rows.Count = 0 Then
+                                dsCOM = GestioneDB.Seleziona("Select * from CommesseInOut where coddip = '" & dsclienti1.Tables(0).Rows(x).Item(1).ToString.Replace("'", "''") & "' and Data like '" & datof & "%' order by data desc", destinazione & "\" & "Inout.s3db", "")
+                            End If
                             If dsCOM.Tables(0).Rows.Count = 0 Then
                                 If contimbratura Then
                                     listatotinout = listatotinout & dsclienti1.Tables(0).Rows(x).Item(2).ToString & "|" & dsclienti1.Tables(0).Rows(x).Item(6).ToString.Substring(11) & ";"
@@ -314,7 +318,11 @@ Partial Public Class Form1
 
                             If dsclienti1.Tables(0).Rows(x).Item(4).ToString = "I" Then 'si è messo in ingresso ed è ancora dentro
                                 Dim dsCOM1 As New DataSet
+                                ' A job started today comes first; yesterday's is taken only when there is none.
                                 dsCOM1 = GestioneDB.Seleziona("Select * from CommesseInOut where coddip = '" & dsclienti1.Tables(0).Rows(x).Item(1).ToString.Replace("'", "''") & "' and Data like '" & dataa & "%' order by data desc", destinazione & "\" & "Inout.s3db", "")
+                                If dsCOM1.Tables(0).Rows.Count = 0 Then
+                                    dsCOM1 = GestioneDB.Seleziona("Select * from CommesseInOut where coddip = '" & dsclienti1.Tables(0).Rows(x).Item(1).ToString.Replace("'", "''") & "' and Data like '" & datof & "%' order by data desc", destinazione & "\" & "Inout.s3db", "")
+                                End If
                                 If dsCOM1.Tables(0).Rows.Count = 0 Then
                                     If contimbratura Then
                                         listatotinout = listatotinout & dsclienti1.Tables(0).Rows(x).Item(2).ToString & "|" & dsclienti1.Tables(0).Rows(x).Item(6).ToString.Substring(11) & ";"
