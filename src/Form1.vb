@@ -419,7 +419,7 @@ Partial Public Class Form1
     ''' Windows can refuse the foreground change when this process is not allowed to take focus. In
     ''' that case the call returns zero and nothing moves.
     ''' </summary>
-    Private Declare Function SetForegroundWindow Lib "user32.dll" (ByVal hwnd As Long) As Long
+    Private Declare Function SetForegroundWindow Lib "user32.dll" (ByVal hwnd As IntPtr) As Integer
     ''' <summary>
     ''' SendMessage waits until the target window's procedure returns, so the caller stays blocked
     ''' for as long as that window takes. SendMessageMon is only the VB name; the Alias binds it to
