@@ -136,7 +136,7 @@ Partial Public Class Form1
     End Function
     Private Sub Button16_Click(sender As System.Object, e As System.EventArgs) Handles Button16.Click
         Try
-            SFD.ShowDialog()
+            If SFD.ShowDialog() <> DialogResult.OK Then Exit Sub
             Dim path As String = SFD.FileName
             Dim Elenco As DataSet = Seleziona("SELECT * FROM [Elenco]", destinazione & "\db.s3db", "")
             Using str As StreamWriter = New StreamWriter(path)

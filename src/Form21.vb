@@ -17,8 +17,9 @@ Public Class Form21
     End Sub
 
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
-        OFD1.ShowDialog()
-        TextBox1.Text = OFD1.FileName
+        If OFD1.ShowDialog() = DialogResult.OK Then
+            TextBox1.Text = OFD1.FileName
+        End If
     End Sub
 
     Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click

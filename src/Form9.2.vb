@@ -315,8 +315,9 @@ Partial Public Class Form9
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        FBD1.ShowDialog()
-        TextBox1.Text = FBD1.SelectedPath
+        If FBD1.ShowDialog() = DialogResult.OK Then
+            TextBox1.Text = FBD1.SelectedPath
+        End If
     End Sub
 
 
