@@ -197,7 +197,7 @@ Public Class Form30
 
             Dim descriz, a(), percorso As String
             percorso = Form1.destinazione
-            Dim objReader As New System.IO.StreamReader(percorso & System.IO.Path.DirectorySeparatorChar + "Elenco.csv")
+            Using objReader As New System.IO.StreamReader(percorso & System.IO.Path.DirectorySeparatorChar + "Elenco.csv")
             Do
                 descriz = objReader.ReadLine()
                 If (Not descriz Is Nothing) Then
@@ -223,7 +223,7 @@ Public Class Form30
                     End If
                 End If
             Loop While Not objReader.EndOfStream
-            objReader.Close()
+            End Using
         Catch ex As Exception
             MsgBox(ex.ToString())
         End Try
@@ -255,7 +255,7 @@ Public Class Form30
             ' on the next load if the code is still in Elenco.
             sstringa = "DELETE FROM [" & nomeTabella & "] WHERE ([" & DataGridView1.Columns.Item(0).HeaderText & "] = '" & TrovaText(DataGridView1.Columns.Item(0).HeaderText).Replace("'", "''") & "')"
 
-            GestioneDB.Aggiorna(sstringa, Form1.destinazione + "\DB.s3db", "")
+            GestioneDB.Aggiorna2(sstringa, Form1.destinazione + "\DB.s3db", "")
 
 
             aggiorna()
@@ -265,7 +265,7 @@ Public Class Form30
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.ToString())
         End Try
 
     End Sub
@@ -344,19 +344,21 @@ Public Class Form30
                         ' Reminders are matched by name, so every reminder for anyone with the
                         ' same name is replaced.
                         sstringa = "DELETE FROM [Scadenze] WHERE Nominativo = '" & NominativoTextBox.Text.Replace("'", "''") & "'"
-                        GestioneDB.Aggiorna(sstringa, Form1.destinazione + "\DB.s3db", "")
+                        GestioneDB.Aggiorna2(sstringa, Form1.destinazione + "\DB.s3db", "")
 
                         Dim data() As String
                         ' With a dd/mm/yyyy mask the parts are day, month, year, and they go into
                         ' giorno, mese, anno as unquoted numbers.
                         data = DataLimiteTextBox.Text.Split("/")
                         sstringa = "INSERT INTO [Scadenze] (Nominativo, Descrizione, anno, mese, giorno, Preavviso, avviso) VALUES ('" & NominativoTextBox.Text.Replace("'", "''") & "', 'Scadenza abbonamento', " & data(2) & ", " & data(1) & ", " & data(0) & ", 5, 'Scade abbonamento')"
-                        GestioneDB.Aggiorna(sstringa, Form1.destinazione + "\DB.s3db", "")
+                        GestioneDB.Aggiorna2(sstringa, Form1.destinazione + "\DB.s3db", "")
                     End If
 
 
                 Catch ex As Exception
-
+                    MsgBox(ex.ToString())
+                    aggiorna()
+                    Exit Sub
                 End Try
 
 
@@ -528,9 +530,12 @@ Public Class Form30
         Dim largetto As String = OFD1.FileName
         objReader = New StreamReader(largetto)
 
-
+        Try
         Do
             r = objReader.ReadLine()
+            If r Is Nothing Then
+                Exit Do
+            End If
 
             Dim esiste As Boolean
             Dim x, y As Int16
@@ -577,8 +582,9 @@ Public Class Form30
 
         Loop While Not objReader.EndOfStream
 
-
-        objReader.Close()
+        Finally
+            objReader.Close()
+        End Try
         MsgBox(XmlDoc.SelectSingleNode("//root/" + Me.Name + "/Msg5").InnerText.Trim())
         aggiorna()
 
@@ -686,7 +692,8 @@ Public Class Form30
 
 
             Dim strExpr2 As String
-            strExpr2 = "Nominativo like '%" & TextBox4.Text.Replace("'", "''") & "%' or Categoria like '%" & TextBox4.Text.Replace("'", "''") & "%' or Opzionale like '%" & TextBox4.Text.Replace("'", "''") & "%'"
+            Dim cerca As String = ProteggiLike(TextBox4.Text)
+            strExpr2 = "Nominativo like '%" & cerca & "%' or Categoria like '%" & cerca & "%' or Opzionale like '%" & cerca & "%'"
 
             dv.RowFilter = strExpr2
             DataGridView1.DataSource = dv
@@ -696,6 +703,20 @@ Public Class Form30
         End Try
 
     End Sub
+
+    Friend Shared Function ProteggiLike(ByVal testo As String) As String
+        Dim sb As New System.Text.StringBuilder()
+        For Each c As Char In testo
+            If c = "*"c Or c = "%"c Or c = "["c Or c = "]"c Then
+                sb.Append("[").Append(c).Append("]")
+            ElseIf c = "'"c Then
+                sb.Append("''")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString()
+    End Function
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
 

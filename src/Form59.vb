@@ -126,7 +126,8 @@ Public Class Form59
             Dim Comandofiltro As String
             dv = New DataView()
             dv.Table = anniset.Tables(0)
-            Comandofiltro = "(Code_ID like '%" & TextBox1.Text & "%' or Full_Name like '%" & TextBox1.Text & "%' or Other_Code like '%" & TextBox1.Text & "%' or Categoria like '%" & TextBox1.Text & "%' or Opzionale like '%" & TextBox1.Text & "%')"
+            Dim testo As String = Form30.ProteggiLike(TextBox1.Text)
+            Comandofiltro = "(Code_ID like '%" & testo & "%' or Full_Name like '%" & testo & "%' or Other_Code like '%" & testo & "%' or Categoria like '%" & testo & "%' or Opzionale like '%" & testo & "%')"
             If CheckBox1.Checked = True Then
                 Comandofiltro = Comandofiltro & " and username = 'eltavex1'"
             End If

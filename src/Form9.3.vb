@@ -454,12 +454,11 @@ Partial Public Class Form9
             dv.Table = anniset.Tables(0)
 
             ' Single quotes are doubled so the text stays inside the RowFilter string literal:
-            ' D'Amico becomes D''Amico.
-            Dim testoFiltro As String = TextBox4.Text.Replace("'", "''")
+            ' D'Amico becomes D''Amico. A typed *, %, [ or ] is matched as itself.
+            Dim testoFiltro As String = Form30.ProteggiLike(TextBox4.Text)
 
             ' Empty text gives '%%', which matches every row with a non-null value in one of
-            ' the four columns. A * or % typed in the middle is not a valid LIKE wildcard
-            ' there and raises an error shown by the Catch.
+            ' the four columns.
             Dim datawise As String = "Nominativo like '%" & testoFiltro & "%' or Codice like '%" & testoFiltro & "%' or Categoria like '%" & testoFiltro & "%' or Opzionale like '%" & testoFiltro & "%'"
 
             dv.RowFilter = datawise
