@@ -98,7 +98,7 @@ Public Class Form32
             Dim yPos As Integer = screen.Top + screen.Height - Me.Height
             Me.Location = New Drawing.Point(xPos, yPos)
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
         ' This line sits outside the Try, so the table name is set even when loading failed.
         ' aggiorna and the SQL builders depend on it.
