@@ -273,6 +273,7 @@ SaltoControllo000:
                                     dato = GestioneDB.Seleziona(query, destinazione & "\DB.s3db", "")
                                     If dato.Tables(0).Rows.Count = 0 Then Exit For
                                 Next
+                                If dato.Tables(0).Rows.Count <> 0 Then TextBox1.Text = "" : Exit Sub
                                 GestioneDB.Aggiorna("INSERT INTO [Elenco] (Codice, Nominativo, password, CodiceFiscale) VALUES ('" + codNews + "', '" + TextBox1.Text.Replace("'", "''") + "', '', '" + TextBox1.Text.Replace("'", "''") + "')", destinazione & "\DB.s3db", "")
 
                                 'AGGIORNA CSV

@@ -522,6 +522,10 @@ Partial Public Class Form1
                         End If
                         cont = cont + 1
                     Loop
+                    If cont > 10000 Then
+                        MsgBox("Nessun codice disponibile")
+                        Exit Sub
+                    End If
 
                     ' Stores the number without the prefix, e.g. 0007, for the next registration.
                     Dim Writera1 As New StreamWriter(destinazione & "\ProgOspite.txt")

@@ -27,9 +27,14 @@ Public Class Form50
                     dt = New DataSet
                     dt = GestioneDB.Seleziona(selezione, Form1.destinazione + "\DB.s3db", "")
                     If dt.Tables(0).Rows.Count = 0 Then
+                        uscitaCiclo = True
                         Exit For
                     End If
                 Next
+                If Not uscitaCiclo Then
+                    MsgBox("Nessun codice disponibile")
+                    Exit Sub
+                End If
                 ' When no name is typed, the tax code is saved as the name in both the database
                 ' and the CSV.
                 Dim nome As String = TextBox1.Text

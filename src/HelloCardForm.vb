@@ -648,6 +648,8 @@ fine:
                             End If
 
                         Next
+                        MsgBox("Nessun codice disponibile")
+                        Exit Sub
 
 
 
