@@ -149,6 +149,8 @@ Public Class Form78
                 End If
             End If
         Catch ex As Exception
+            Timer2.Stop()
+            Button1.Visible = True
             MsgBox(ex.ToString)
         End Try
 
