@@ -31,12 +31,13 @@ Partial Public Class Form9
                     'Leggo la riga
                     str = streamReader.ReadLine()
                     divis = ";"
-                    ' In VB a Nothing string and "" compare equal, so a blank line ends the import
-                    ' just like end of file. Later lines are never read.
-                    If str = vbNullString Then
+                    ' End of file ends the import. A blank line is skipped and later lines are
+                    ' still read.
+                    If str Is Nothing Then
                         streamReader.Close()
                         Exit Do
                     End If
+                    If str = "" Then GoTo Fine
                     ' Tries ";" first, then ",", then "|". A line with none of the three shows
                     ' Msg2 and stops the whole import, not just that line.
                     If str.IndexOf(divis) = -1 Then
@@ -67,32 +68,32 @@ Partial Public Class Form9
                             Dim datiN As New DataSet
                             Dim testo As String
                             ' The tax code duplicate check runs only when at least 4 fields exist.
-                            ' The name check below always runs. Both compare the raw field, while
-                            ' the insert stores it uppercased.
+                            ' The name check below always runs. Both match the field as it is and,
+                            ' in any letter case, as the insert stores it uppercased.
                             If UBound(arra) >= 3 Then
-                                testo = "SELECT * FROM [" + nomeTabella + "] WHERE CodiceFiscale = '" + arra(3).Replace("'", "''") + "'"
+                                testo = "SELECT * FROM [" + nomeTabella + "] WHERE CodiceFiscale = '" + arra(3).Replace("'", "''") + "' OR CodiceFiscale = '" + arra(3).ToUpper.Replace("'", "''") + "' COLLATE NOCASE"
                                 dati = GestioneDB.Seleziona(testo, Form1.destinazione + "\DB.s3db", "")
                                 If dati.Tables(0).Rows.Count <> 0 Then GoTo Fine
                             End If
-                            testo = "SELECT * FROM [" + nomeTabella + "] WHERE Nominativo = '" + arra(1).Replace("'", "''") + "'"
+                            testo = "SELECT * FROM [" + nomeTabella + "] WHERE Nominativo = '" + arra(1).Replace("'", "''") + "' OR Nominativo = '" + arra(1).ToUpper.Replace("'", "''") + "' COLLATE NOCASE"
                             datiN = GestioneDB.Seleziona(testo, Form1.destinazione + "\DB.s3db", "")
                             If datiN.Tables(0).Rows.Count <> 0 Then GoTo Fine
                             ' The next code is the first row of this descending order plus 1, e.g.
-                            ' 41 becomes 42. On an empty table, Rows.Item(0) throws, the outer
-                            ' handler shows the error and the import stops.
+                            ' 41 becomes 42. On an empty table, the first code is 1.
                             testo = "Select * from [" + nomeTabella + "] order by codice desc"
                             Dim dati2 As New DataSet
                             dati2 = GestioneDB.Seleziona(testo, Form1.destinazione + "\DB.s3db", "")
                             ' The stored code must convert to Integer, otherwise the import stops
                             ' at the outer handler.
-                            Dim codice As Integer = dati2.Tables(0).Rows.Item(0).Item(0).ToString
+                            Dim codice As Integer = 0
+                            If dati2.Tables(0).Rows.Count > 0 Then codice = dati2.Tables(0).Rows.Item(0).Item(0).ToString
                             Try
                                 codice += 1
                             Catch ex As Exception
 
                             End Try
-                            ' UBound is the field count minus 1. Without a code, only 2, 4, 5, 6
-                            ' or 11 fields insert a row. Any other count, e.g. "A;B;C" (UBound 2),
+                            ' UBound is the field count minus 1. Without a code, 2 or 4 to 11
+                            ' fields insert a row. Any other count, e.g. "A;B;C" (UBound 2),
                             ' is skipped silently.
                             If UBound(arra) = 1 Then
                                 testo = "INSERT INTO [" + nomeTabella + "] (Codice, Nominativo) VALUES ('" + CStr(codice) + "', '" + arra(1).ToUpper.Replace("'", "''") + "')"
@@ -105,6 +106,18 @@ Partial Public Class Form9
                                 GestioneDB.Aggiorna(testo, Form1.destinazione + "\DB.s3db", "")
                             ElseIf UBound(arra) = 5 Then
                                 testo = "INSERT INTO [" + nomeTabella + "] (Codice, Nominativo, Password, CodiceFiscale, Categoria, Opzionale) VALUES ('" + CStr(codice) + "', '" + arra(1).ToUpper.Replace("'", "''") + "',  '" + arra(2).ToUpper.Replace("'", "''") + "',  '" + arra(3).ToUpper.Replace("'", "''") + "', '" + arra(4).ToUpper.Replace("'", "''") + "', '" + arra(5).ToUpper.Replace("'", "''") + "')"
+                                GestioneDB.Aggiorna(testo, Form1.destinazione + "\DB.s3db", "")
+                            ElseIf UBound(arra) = 6 Then
+                                testo = "INSERT INTO [" + nomeTabella + "] (Codice, Nominativo, Password, CodiceFiscale, Categoria, Opzionale, Opzionale2) VALUES ('" + CStr(codice) + "', '" + arra(1).ToUpper.Replace("'", "''") + "',  '" + arra(2).ToUpper.Replace("'", "''") + "',  '" + arra(3).ToUpper.Replace("'", "''") + "', '" + arra(4).ToUpper.Replace("'", "''") + "', '" + arra(5).ToUpper.Replace("'", "''") + "', '" + arra(6).ToUpper.Replace("'", "''") + "')"
+                                GestioneDB.Aggiorna(testo, Form1.destinazione + "\DB.s3db", "")
+                            ElseIf UBound(arra) = 7 Then
+                                testo = "INSERT INTO [" + nomeTabella + "] (Codice, Nominativo, Password, CodiceFiscale, Categoria, Opzionale, Opzionale2, Opzionale3) VALUES ('" + CStr(codice) + "', '" + arra(1).ToUpper.Replace("'", "''") + "',  '" + arra(2).ToUpper.Replace("'", "''") + "',  '" + arra(3).ToUpper.Replace("'", "''") + "', '" + arra(4).ToUpper.Replace("'", "''") + "', '" + arra(5).ToUpper.Replace("'", "''") + "', '" + arra(6).ToUpper.Replace("'", "''") + "', '" + arra(7).ToUpper.Replace("'", "''") + "')"
+                                GestioneDB.Aggiorna(testo, Form1.destinazione + "\DB.s3db", "")
+                            ElseIf UBound(arra) = 8 Then
+                                testo = "INSERT INTO [" + nomeTabella + "] (Codice, Nominativo, Password, CodiceFiscale, Categoria, Opzionale, Opzionale2, Opzionale3, Opzionale4) VALUES ('" + CStr(codice) + "', '" + arra(1).ToUpper.Replace("'", "''") + "',  '" + arra(2).ToUpper.Replace("'", "''") + "',  '" + arra(3).ToUpper.Replace("'", "''") + "', '" + arra(4).ToUpper.Replace("'", "''") + "', '" + arra(5).ToUpper.Replace("'", "''") + "', '" + arra(6).ToUpper.Replace("'", "''") + "', '" + arra(7).ToUpper.Replace("'", "''") + "', '" + arra(8).ToUpper.Replace("'", "''") + "')"
+                                GestioneDB.Aggiorna(testo, Form1.destinazione + "\DB.s3db", "")
+                            ElseIf UBound(arra) = 9 Then
+                                testo = "INSERT INTO [" + nomeTabella + "] (Codice, Nominativo, Password, CodiceFiscale, Categoria, Opzionale, Opzionale2, Opzionale3, Opzionale4, Opzionale5) VALUES ('" + CStr(codice) + "', '" + arra(1).ToUpper.Replace("'", "''") + "',  '" + arra(2).ToUpper.Replace("'", "''") + "',  '" + arra(3).ToUpper.Replace("'", "''") + "', '" + arra(4).ToUpper.Replace("'", "''") + "', '" + arra(5).ToUpper.Replace("'", "''") + "', '" + arra(6).ToUpper.Replace("'", "''") + "', '" + arra(7).ToUpper.Replace("'", "''") + "', '" + arra(8).ToUpper.Replace("'", "''") + "', '" + arra(9).ToUpper.Replace("'", "''") + "')"
                                 GestioneDB.Aggiorna(testo, Form1.destinazione + "\DB.s3db", "")
                             ElseIf UBound(arra) = 10 Then
                                 'Salvataggio alunno
@@ -159,11 +172,12 @@ Fine2:
     ''' </summary>
     Public Sub DaDBaCSV()
         Try
-            Dim path As New IO.StreamWriter(Form1.destinazione + "\Elenco.csv")
+            Using path As New IO.StreamWriter(Form1.destinazione + "\Elenco.csv")
             For i As Integer = 0 To anniset.Tables.Item(0).Rows.Count - 1
                 path.WriteLine(anniset.Tables.Item(0).Rows.Item(i).Item(0) & ";" & anniset.Tables.Item(0).Rows.Item(i).Item(1))
             Next
             path.Close()
+            End Using
         Catch ex As Exception
             Dim est As String
             Dim sqldati As String
