@@ -93,7 +93,7 @@ Public Class HelloCardForm
             Dim y As Integer = workingArea.Top + workingArea.Height - Height
             Me.Location = New Point(x, y)
         Catch ex2 As Exception
-            MsgBox(ex2)
+            MsgBox(ex2.Message)
         End Try
 
         ' Start card terminal manager
@@ -205,20 +205,22 @@ Public Class HelloCardForm
             ' Get card's PCSC part3 information
             Dim pcscPart3 As New CardPcscPart3(card.GetATR())
 
+            m_aPromptLabel.Text = XmlDoc.SelectSingleNode("//root/" & Me.Name & "/m_aPromptLabel.4").InnerText.Trim
+
             If pcscPart3.isValid Then
                 contactlessRilevatore = True
                 m_aPromptLabel.Text += "(contactless)"
             End If
 
-            m_aPromptLabel.Text = XmlDoc.SelectSingleNode("//root/" & Me.Name & "/m_aPromptLabel.4").InnerText.Trim
-
             ' Shows terminal info until the card data overwrites it.
             TextBox2.Text = aCardSlot.CardTerminal.ProductAdditionalInfo
 
+            Dim transactionStarted As Boolean = False
             Try
-                ' EndTransaction is reached only when no exception escapes; the card handle is
-                ' disposed in Finally either way.
+                ' EndTransaction and disposal of the card handle both happen in Finally, so
+                ' they run whether or not an exception escapes.
                 aCardSlot.BeginTransaction()
+                transactionStarted = True
 
                 ' Obtain the ATR (Answer to Reset) code of the card
                 Dim cardAtr As Byte() = card.GetATR()
@@ -528,9 +530,6 @@ fine:
                 End If
 
 
-                aCardSlot.EndTransaction()
-
-
             Catch ex As Exception
                 ' Handle card acccess exception
                 Trace.WriteLine(String.Format("Card access error: {0}", ex.Message))
@@ -539,6 +538,13 @@ fine:
 
                 ' Only the success branch holds a card handle; on failed activation card is
                 ' Nothing.
+                If transactionStarted Then
+                    Try
+                        aCardSlot.EndTransaction()
+                    Catch exFine As Exception
+                        Trace.WriteLine(String.Format("Card access error: {0}", exFine.Message))
+                    End Try
+                End If
                 card.Dispose()
 
             End Try
@@ -553,14 +559,14 @@ fine:
     End Sub
 
     ''' <summary>
-    ''' Only TextBox1 has a change handler. Clearing it first copies TextBox2's old value to Form50
-    ''' before TextBox2 is emptied.
+    ''' Only TextBox1 has a change handler. TextBox2 is emptied first so that clearing TextBox1
+    ''' copies both empty values to Form50.
     ''' </summary>
     Private Sub ResetCardRelatedText()
         m_aPromptLabel.Text = XmlDoc.SelectSingleNode("//root/" & Me.Name & "/m_aPromptLabel").InnerText.Trim
 
-        TextBox1.Text = ""
         TextBox2.Text = ""
+        TextBox1.Text = ""
 
 
     End Sub
