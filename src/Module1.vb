@@ -65,7 +65,7 @@ Module Module1
             'Eventuali eccezioni generate dal metodo verranno catturate in questo blocco!
         End Try
     End Sub
-    Private Declare Function SetForegroundWindow Lib "user32.dll" (ByVal hwnd As Long) As Long
+    Private Declare Function SetForegroundWindow Lib "user32.dll" (ByVal hwnd As IntPtr) As Integer
 #End Region
 
     Friend WithEvents nfiIcona As NotifyIcon
@@ -145,8 +145,10 @@ Module Module1
 
             Dim num As System.Int16 = CShort(UBound(theProcessName, 1))
             If num >= 1 Then ' se num è maggiore o uguale a uno vuol dire che il processo è aperto
-                theProcessName(0).Kill()
-                theProcessName(0).WaitForExit()                 ' attendiamo la chiusura del processo
+                Dim idxVecchio As Integer = 0
+                If theProcessName(0).Id = System.Diagnostics.Process.GetCurrentProcess().Id Then idxVecchio = 1
+                theProcessName(idxVecchio).Kill()
+                theProcessName(idxVecchio).WaitForExit()                 ' attendiamo la chiusura del processo
                 System.Threading.Thread.Sleep(1000)
                 Init()
                 nfiIcona.Visible = True
