@@ -14,6 +14,7 @@ Module Module2
     Dim stringaco As String
     Friend mostra As Boolean = False
     Dim opzioney As String = ""
+    Dim inCorso As Integer = 0
     Public Sub Maino(ByVal veloce As Boolean)
         'adesso prende il codice dall'se Form1
         'quando è stato scelto adesso va avanti così
@@ -35,6 +36,7 @@ Module Module2
         If (IO.File.Exists(Application.StartupPath & "\op.txt")) Then
             Dim streamreadero As New IO.StreamReader(Application.StartupPath & "\op.txt")
             opzioney = streamreadero.ReadLine
+            streamreadero.Close()
         End If
         If stringaco = "" Then
             If (IO.File.Exists(Application.StartupPath & "\stringacon.txt")) Then
@@ -53,8 +55,10 @@ Module Module2
         End If
 
         If veloce Then
-            Dim chiamo1 As New MyDelegate(AddressOf aggInOut)
-            chiamo1.BeginInvoke("hello world", Nothing, Nothing)
+            If Threading.Interlocked.CompareExchange(inCorso, 1, 0) = 0 Then
+                Dim chiamo1 As New MyDelegate(AddressOf aggInOut)
+                chiamo1.BeginInvoke("hello world", AddressOf fineAggInOut, chiamo1)
+            End If
 
         Else
 
@@ -192,7 +196,7 @@ Module Module2
         End Try
 
 7:
-        app = "IDAzienda=" & InOutID & "&timbrature=" & app
+        app = "IDAzienda=" & InOutID & "&timbrature=" & app.Replace("%", "%25").Replace("&", "%26").Replace("+", "%2B")
         Net.ServicePointManager.Expect100Continue = False
 
         Dim request As Net.WebRequest
@@ -213,6 +217,7 @@ Module Module2
             dataStream.Write(postData, 0, postData.Length)
             dataStream.Close()
         Catch ex As Exception
+            request.Abort()
             Dim st As New StackTrace(ex, True)
             Dim eestring As String
             eestring = "INSERT INTO [Errori] ([Data], [Categoris], [Descrizione]) VALUES('" & Now().ToString & "', '" & "2 Aggiornamento InOut".Replace("'", "''") & "', '" & ex.ToString.Replace("'", "''") & "');"
@@ -252,6 +257,7 @@ Module Module2
             errorcode = responseFromServer
             xml = errorcode
         Catch ex As Exception
+            response.Close()
             errorcode = "Errore di rete"
             Dim st As New StackTrace(ex, True)
             Dim eestring As String
@@ -424,6 +430,7 @@ ESCI:
         Dim ui As String = ""
         Dim tava As String = ""
         Dim dato As String = ""
+        Dim tr As SqlClient.SqlTransaction = Nothing
 
         sql = "SELECT * FROM dbo.DatiAzienda WHERE Cookie = '" & Replace(parametro, "'", "''") & "'"
 
@@ -443,8 +450,9 @@ ESCI:
             For i = 0 To ilmio.Tables(0).Rows.Count - 1
                 ''''condizioniamo ripercorrendo tutti i visitatori
                 'per ora mettiamo un update anzich un controllo
+                tr = Connessione.BeginTransaction()
                 sql = "DELETE FROM dbo.ElencoPersone WHERE Username = '" & uno.Replace("'", "''") & "' AND Code_ID = '" & ilmio.Tables(0).Rows(i).Item(0).ToString.Replace("'", "''") & "'"
-                cmd = New SqlClient.SqlCommand(sql, Connessione)
+                cmd = New SqlClient.SqlCommand(sql, Connessione, tr)
 
                 ddi1 = cmd.ExecuteNonQuery()
                 sql = "INSERT INTO dbo.ElencoPersone (Username, Code_ID, Full_Name, Personal_Password, Other_Code, Categoria, Opzionale) VALUES ('" &
@@ -452,8 +460,10 @@ ESCI:
                     ilmio.Tables(0).Rows(i).Item(0).ToString.Replace("'", "''") & "', '" &
                     ilmio.Tables(0).Rows(i).Item(1).ToString.Replace("'", "''") & "', '', '" &
                     ilmio.Tables(0).Rows(i).Item(3).ToString.Replace("'", "''") & "', '', '')"
-                cmd = New SqlClient.SqlCommand(sql, Connessione)
+                cmd = New SqlClient.SqlCommand(sql, Connessione, tr)
                 ddi1 = cmd.ExecuteNonQuery()
+                tr.Commit()
+                tr = Nothing
 
                 If ddi1 = 1 Then
                     ''Dovremmo cancellare l'elemento
@@ -463,18 +473,37 @@ ESCI:
 13:
             Next
         Catch ex As Exception
-
+            Try
+                If tr IsNot Nothing Then tr.Rollback()
+            Catch exr As Exception
+            End Try
+            Dim eestring As String
+            eestring = "INSERT INTO [Errori] ([Data], [Categoris], [Descrizione]) VALUES('" & Now().ToString & "', '" & "1 CaricaNomi Module2".Replace("'", "''") & "', '" & ex.ToString.Replace("'", "''") & "');"
+            Aggiorna(eestring, Application.StartupPath & "\Errori.s3db", "")
+            Aggiorna(eestring, Form1.destinazione & "\Errori.s3db", "")
         End Try
         Connessione.Close()
         Return strato
     End Function
     Private Sub Timer122_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer122.Tick
+        If Threading.Interlocked.CompareExchange(inCorso, 1, 0) <> 0 Then Exit Sub
         Dim chiamo1 As New MyDelegate(AddressOf aggInOut)
-        chiamo1.BeginInvoke("hello world", Nothing, Nothing)
+        chiamo1.BeginInvoke("hello world", AddressOf fineAggInOut, chiamo1)
 
 
 
     End Sub
+    Private Sub fineAggInOut(ByVal ar As IAsyncResult)
+        Try
+            CType(ar.AsyncState, MyDelegate).EndInvoke(ar)
+        Catch ex As Exception
+        End Try
+        Threading.Interlocked.Exchange(inCorso, 0)
+    End Sub
+    Private Function timbratureInSospeso() As Boolean
+        Dim ds As DataSet = Seleziona("SELECT * FROM [Timbrature] WHERE Caricato IS NULL OR Caricato = ''", cartella & "\InOut.s3db", "")
+        Return ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0
+    End Function
     Private Sub Timer123_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer123.Tick
         Dim chiamo1 As New MyDelegate2(AddressOf aggInOutEl2)
         chiamo1.BeginInvoke("hello world", Nothing, Nothing)
@@ -508,6 +537,7 @@ ESCI:
             dataStream.Write(postData2, 0, postData2.Length)
             dataStream.Close()
         Catch ex As Exception
+            request2.Abort()
             Dim st As New StackTrace(ex, True)
             Dim eestring As String
             eestring = "INSERT INTO [Errori] ([Data], [Categoris], [Descrizione]) VALUES('" & Now().ToString & "', '" & "1 aggInOutEl2 Module2".Replace("'", "''") & "', '" & ex.ToString.Replace("'", "''") & "');"
@@ -540,6 +570,7 @@ ESCI:
             rispo = responsa2.Split(vbCrLf)
         Catch ex As Exception
             responsa2 = "Errore di rete"
+            responsa.Close()
             Dim st As New StackTrace(ex, True)
             Dim eestring As String
             eestring = "INSERT INTO [Errori] ([Data], [Categoris], [Descrizione]) VALUES('" & Now().ToString & "', '" & "3 aggInOutEl2 Module2".Replace("'", "''") & "', '" & ex.ToString.Replace("'", "''") & "');"
@@ -821,7 +852,11 @@ Affuso:
             cmd.Dispose()
 
         Catch ex As Exception
-
+            Dim eestring As String
+            eestring = "INSERT INTO [Errori] ([Data], [Categoris], [Descrizione]) VALUES('" & Now().ToString & "', '" & "1 GetArray Module2".Replace("'", "''") & "', '" & ex.ToString.Replace("'", "''") & "');"
+            Aggiorna(eestring, Application.StartupPath & "\Errori.s3db", "")
+            Aggiorna(eestring, Form1.destinazione & "\Errori.s3db", "")
+            Connessione.Close()
         End Try
 
         Connessione = Nothing
@@ -957,12 +992,12 @@ ESCI:
         Dim datasetti As DataSet = Seleziona("SELECT * FROM [CommesseInOut] WHERE Caricato <> 'S'", cartella & "\InOut.s3db", "")
 
         If datasetti.Tables.Count = 0 Then
-            Timer122.Stop()
+            If Not timbratureInSospeso() Then Timer122.Stop()
             GoTo ESCI
         End If
 
         If datasetti.Tables(0).Rows.Count = 0 Then
-            Timer122.Stop()
+            If Not timbratureInSospeso() Then Timer122.Stop()
             GoTo ESCI
         End If
 
@@ -1013,7 +1048,7 @@ ESCI:
         End Try
 
 7:
-        Dim parametro2 As String = "IDAzienda=" & InOutID & "&timbrature=" & appStr
+        Dim parametro2 As String = "IDAzienda=" & InOutID & "&timbrature=" & appStr.Replace("%", "%25").Replace("&", "%26").Replace("+", "%2B")
         Dim parametro3 As String = appStr
         Dim postData As Byte()
         Net.ServicePointManager.Expect100Continue = False
@@ -1038,6 +1073,7 @@ ESCI:
             dataStream.Write(postData, 0, postData.Length)
             dataStream.Close()
         Catch ex As Exception
+            request.Abort()
             Dim st As New StackTrace(ex, True)
             Dim eestring As String
             eestring = "INSERT INTO [Errori] ([Data], [Categoris], [Descrizione]) VALUES('" & Now().ToString & "', '" & "2 Aggiornamento InOutCommesse".Replace("'", "''") & "', '" & ex.ToString.Replace("'", "''") & "');"
@@ -1079,6 +1115,7 @@ ESCI:
 
         Catch ex As Exception
             errorcode = "Errore di rete"
+            response.Close()
             Dim st As New StackTrace(ex, True)
             Dim eestring As String
             eestring = "INSERT INTO [Errori] ([Data], [Categoris], [Descrizione]) VALUES('" & Now().ToString & "', '" & "4 Aggiornamento InOut".Replace("'", "''") & "', '" & ex.ToString.Replace("'", "''") & "');"
@@ -1158,6 +1195,12 @@ risultati:
                 cmd.Dispose()
             Catch ex As Exception
                 Dim bidone As String = ex.ToString
+                Dim erStreamWriter As New IO.StreamWriter(Application.StartupPath &
+                                                     System.IO.Path.DirectorySeparatorChar &
+                                                     "ErroreIO.txt", True)
+                bidone = Now & " - Errore aggInOutCommesse - " & vbCrLf & ex.ToString
+                erStreamWriter.WriteLine(bidone)
+                erStreamWriter.Close()
             End Try
             Try
                 Connessione.Close()
