@@ -54,10 +54,14 @@ Module Module3
     ''' later on another thread.
     ''' </summary>
     Dim AspNetMessage As New MailMessage()
+    ' Held from the moment the module fields are set until the pool-thread send has taken its own
+    ' copy of them.
+    Dim bloccoMail As New System.Threading.Semaphore(1, 1)
 
     Public Sub MailPresenti(ByVal nome As String, ByVal tipoo As String)
         ' cc keeps the previous split, but it is read only when vaidiCC is True, so an empty
         ' Form1.CC sends no CC.
+        bloccoMail.WaitOne()
         vaidiCC = False
 
         denomin = Form1.denominAlert
@@ -76,7 +80,7 @@ Module Module3
         End If
         tipo = tipoo
         cartella = Form1.destinazione
-        ' The send runs on a pool thread and this call returns at once. InviaMailAlert2 reads the
+        ' The send runs on a pool thread, and this call waits only until an earlier send has taken its settings. InviaMailAlert2 reads the
         ' module fields above only when it runs, so they must all be set before this line.
         ' Failures end up only in the Errori databases.
         Dim p As New MyDelegate(AddressOf InviaMailAlert2)
@@ -86,6 +90,7 @@ Module Module3
 
 
     Public Sub Mailsi(ByVal nome As String, ByVal tipoo As String)
+        bloccoMail.WaitOne()
         vaidiCC = False
 
         denomin = Form1.denominAlert
@@ -104,7 +109,7 @@ Module Module3
         End If
         tipo = tipoo
         cartella = Form1.destinazione
-        ' The send runs on a pool thread and this call returns at once. InviaMailAlert reads the
+        ' The send runs on a pool thread, and this call waits only until an earlier send has taken its settings. InviaMailAlert reads the
         ' module fields above only when it runs, so they must all be set before this line.
         Dim p As New MyDelegate(AddressOf InviaMailAlert)
         p.BeginInvoke(nome, Nothing, Nothing)
@@ -112,6 +117,10 @@ Module Module3
     End Sub
 
     Function InviaMailAlert(ByVal testo As String) As String
+        ' This call's settings, taken before the next call may set the module fields again.
+        Dim denomin As String = Module3.denomin, mail As String = Module3.mail, destin As String = Module3.destin, oggetto As String = Module3.oggetto, tipo As String = Module3.tipo, vaidiCC As Boolean = Module3.vaidiCC, cc As String() = Module3.cc
+        Dim server As String = Module3.server, autentic As Boolean = Module3.autentic, username As String = Module3.username, password As String = Module3.password, porta As Short = Module3.porta, ssl As Boolean = Module3.ssl, cartella As String = Module3.cartella
+        bloccoMail.Release()
 
         Try
             Dim message As New MailMessage()
@@ -180,6 +189,10 @@ Module Module3
     End Function
 
     Public Function InviaMailAlert2(ByVal testo As String) As String
+        ' This call's settings, taken before the next call may set the module fields again.
+        Dim denomin As String = Module3.denomin, mail As String = Module3.mail, destin As String = Module3.destin, oggetto As String = Module3.oggetto, vaidiCC As Boolean = Module3.vaidiCC, cc As String() = Module3.cc
+        Dim server As String = Module3.server, autentic As Boolean = Module3.autentic, username As String = Module3.username, password As String = Module3.password, porta As Short = Module3.porta, ssl As Boolean = Module3.ssl, cartella As String = Module3.cartella
+        bloccoMail.Release()
 
         Try
             Dim message As New MailMessage()
@@ -238,6 +251,7 @@ Module Module3
 
     Public Sub MailMi(ByVal nome As String)
         Dim riuscito As Boolean
+        bloccoMail.WaitOne()
         Try
             vaidiCC = False
 
@@ -248,7 +262,7 @@ Module Module3
             username = "SMTP_USERNAME_PLACEHOLDER"
             password = "SMTP_PASSWORD_PLACEHOLDER"
             porta = "587"
-            ssl = False
+            ssl = True
             destin = "info@mittente.example"
             oggetto = "Segnalazione errore"
             ' Makes sure the axgy1 folder exists under Form1.destinazione before anything else is
@@ -266,6 +280,7 @@ Module Module3
                 maddress = New MailAddress(mail)
             End If
             AspNetMessage.From = maddress
+            AspNetMessage.To.Clear()
             AspNetMessage.To.Add(destin)
             If vaidiCC Then
                 For contatoreCC = 0 To UBound(cc)
@@ -301,9 +316,12 @@ Module Module3
             If nome.Replace(" ", "") <> "" Then
                 Dim p As New MyDelegate(AddressOf InviaMailAMe)
                 p.BeginInvoke(nome, Nothing, Nothing)
+            Else
+                bloccoMail.Release()
             End If
             riuscito = True
         Catch ex As Exception
+            bloccoMail.Release()
         End Try
     End Sub
 
@@ -312,6 +330,11 @@ Module Module3
     ''' discarded without being logged.
     ''' </summary>
     Public Function InviaMailAMe(ByVal testo As String) As String
+        ' This call's settings and message, taken before the next MailMi may change them.
+        Dim server As String = Module3.server, autentic As Boolean = Module3.autentic, username As String = Module3.username, password As String = Module3.password, porta As Short = Module3.porta, ssl As Boolean = Module3.ssl
+        Dim messaggio As MailMessage = AspNetMessage
+        AspNetMessage = New MailMessage()
+        bloccoMail.Release()
         Try
             Dim smtp As New SmtpClient(server)
 
@@ -323,7 +346,7 @@ Module Module3
 
             smtp.EnableSsl = ssl
             smtp.Port = porta
-            smtp.Send(AspNetMessage)
+            smtp.Send(messaggio)
         Catch ex As Exception
         End Try
 
@@ -336,9 +359,10 @@ Module Module3
         Try
             Dim indi() As String = indirizzo.Split(";")
             ' One message per address, split on ";". An empty entry, as from a trailing ";", makes
-            ' To.Add throw. That ends the loop, so no later address is sent.
+            ' To.Add throw. That failure is logged, and the loop goes on to the next address.
             For i = 0 To indi.Length - 1
-                Dim message As New MailMessage()
+                Try
+                Using message As New MailMessage()
                 Dim maddress As New MailAddress("info@mittente.example", "ElraLin")
 
                 message.From = maddress
@@ -355,11 +379,16 @@ Module Module3
                 Dim credenziali As New NetworkCredential("apikey", "SENDGRID_API_KEY_PLACEHOLDER")
                 smtp.UseDefaultCredentials = False
                 smtp.Credentials = credenziali
-                ' ssl is whatever the last MailPresenti, Mailsi or MailMi call left in the module
-                ' field, and False before any of them has run.
-                smtp.EnableSsl = ssl
+                smtp.EnableSsl = True
                 smtp.Port = "587"
                 smtp.Send(message)
+                End Using
+                Catch ex As Exception
+                    Dim categoria As String = "Invio Email"
+                    Dim mypar As String = "INSERT INTO [Errori] ([Data], [Categoris], [Descrizione]) VALUES('" & Now.ToString & "', '" & categoria.Replace("'", "''") & "', '" & ex.ToString.Replace("'", "''") & "');"
+                    Aggiorna(mypar, Application.StartupPath + "\Errori.s3db", "") 'aggiungi errore
+                    Aggiorna(mypar, Form1.destinazione & "\Errori.s3db", "") 'aggiungi errore
+                End Try
             Next
 
         Catch ex As Exception
@@ -372,9 +401,10 @@ Module Module3
     Public Function Mailtelica(ByVal indirizzo As String, ByVal testo As String) As String
         Try
             Dim indi() As String = indirizzo.Split(";")
-            ' One message per address, split on ";". The first failing address stops the loop, and
-            ' the error is logged once.
+            ' One message per address, split on ";". A failing address is logged, and the loop
+            ' goes on to the next one.
             For i = 0 To indi.Length - 1
+                Try
                 Dim message As New MailMessage()
                 Dim maddress As New MailAddress("info@mittente.example", "ElraLin")
 
@@ -390,9 +420,15 @@ Module Module3
                 Dim credenziali As New NetworkCredential("apikey", "SENDGRID_API_KEY_PLACEHOLDER")
                 smtp.UseDefaultCredentials = False
                 smtp.Credentials = credenziali
-                smtp.EnableSsl = ssl
+                smtp.EnableSsl = True
                 smtp.Port = "587"
                 smtp.Send(message)
+                Catch ex As Exception
+                    Dim categoria As String = "Invio Email"
+                    Dim mypar As String = "INSERT INTO [Errori] ([Data], [Categoris], [Descrizione]) VALUES('" & Now.ToString & "', '" & categoria.Replace("'", "''") & "', '" & ex.ToString.Replace("'", "''") & "');"
+                    Aggiorna(mypar, Application.StartupPath + "\Errori.s3db", "") 'aggiungi errore
+                    Aggiorna(mypar, Form1.destinazione & "\Errori.s3db", "") 'aggiungi errore
+                End Try
             Next
 
         Catch ex As Exception
@@ -426,7 +462,7 @@ Module Module3
                     Dim credenziali As New NetworkCredential("apikey", "SENDGRID_API_KEY_PLACEHOLDER")
                     smtp.UseDefaultCredentials = False
                     smtp.Credentials = credenziali
-                    smtp.EnableSsl = ssl
+                    smtp.EnableSsl = True
                     smtp.Port = "587"
                     smtp.Send(message)
                 Catch ex As Exception
