@@ -387,6 +387,9 @@ prossimo:
             response = request.GetResponse()
 
         Catch ex As Exception
+            If TypeOf ex Is Net.WebException AndAlso DirectCast(ex, Net.WebException).Response IsNot Nothing Then
+                DirectCast(ex, Net.WebException).Response.Close()
+            End If
             pro = "Errore di rete"
 
             Dim colina = New System.Diagnostics.StackTrace(ex, True)

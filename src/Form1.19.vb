@@ -123,6 +123,7 @@ Partial Public Class Form1
       response = request.GetResponse()
       BufferRisposta = BufferRisposta & Salvati
     Catch ex As System.Net.WebException
+      If ex.Response IsNot Nothing Then ex.Response.Close()
       Dim Errore As String = "Errore di rete"
       Dim trace = New StackTrace(ex, True)
       Dim msgError As String = "3 Aggiornamento InOut"

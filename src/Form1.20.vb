@@ -285,6 +285,7 @@ Partial Public Class Form1
                 ' caller.
                 resp = req.GetResponse()
             Catch ex As WebException
+                If ex.Response IsNot Nothing Then ex.Response.Close()
                 Dim trace As New StackTrace(ex, True)
                 Dim errore As String = "3 Aggiornamento controlliamobene"
                 Dim rigaSql As String = "INSERT INTO [Errori] ([Data], [Categoris], [Descrizione]) VALUES('" & Now.ToString & "', '" & errore.Replace("'", "''") & "', '" & ex.ToString.Replace("'", "''") & "');"

@@ -346,6 +346,7 @@ Partial Public Class Form1
         Try
             risposta = richiesta.GetResponse()
         Catch ex As WebException
+            If ex.Response IsNot Nothing Then ex.Response.Close()
             Dim scrittore As New StreamWriter(destinazione & Path.DirectorySeparatorChar & "ErroreGardenia.txt", True)
             scrittore.WriteLine(ex.ToString)
             scrittore.Close()

@@ -234,6 +234,7 @@ Module Module2
             response = request.GetResponse()
             GiàControllati = GiàControllati & stringagiàcontr
         Catch ex As Net.WebException
+            If ex.Response IsNot Nothing Then ex.Response.Close()
             errorcode = "Errore di rete"
             Dim st As New StackTrace(ex, True)
             Dim eestring As String
@@ -548,6 +549,7 @@ ESCI:
         Try
             responsa = request2.GetResponse()
         Catch ex As Net.WebException
+            If ex.Response IsNot Nothing Then ex.Response.Close()
             responsa2 = "Errore di rete"
             Dim st As New StackTrace(ex, True)
             Dim eestring As String
@@ -1089,6 +1091,7 @@ ESCI:
             response = request.GetResponse()
             GiàControllati = GiàControllati & stringagiàcontr
         Catch ex As Net.WebException
+            If ex.Response IsNot Nothing Then ex.Response.Close()
             errorcode = "Errore di rete"
             Dim st As New StackTrace(ex, True)
             Dim eestring As String

@@ -83,8 +83,8 @@ Module Module4
                             ' Exactly one match is required. None or several marks the record 'N',
                             ' and it is not retried.
                             If dtKaron.Tables(0).Rows.Count = 1 Then
-                                sredato = sredato.Replace("KCODFISC", dtKaron.Tables(0).Rows(0).Item(3).ToString.Replace("'", "''"))
-                                sredato = sredato.Replace("KCATEGORIA", dtKaron.Tables(0).Rows(0).Item(4).ToString.Replace("'", "''"))
+                                sredato = sredato.Replace("KCODFISC", dtKaron.Tables(0).Rows(0).Item(3).ToString.Replace("\", "\\").Replace("""", "\"""))
+                                sredato = sredato.Replace("KCATEGORIA", dtKaron.Tables(0).Rows(0).Item(4).ToString.Replace("\", "\\").Replace("""", "\"""))
 
                                 ' Rebuilds "dd/MM/yyyy HH:mm:ss" as "yyyy-MM-dd HH:mm:ss". A value
                                 ' without a space or two slashes throws, is logged in the Catch,
@@ -95,7 +95,7 @@ Module Module4
                                 Dim PARTEA As String = dataspezzarizz(2) & "-" & dataspezzarizz(1) & "-" & dataspezzarizz(0) & " " & OraSpezzarizz(1)
 
                                 sredato = sredato.Replace("KORARIO", PARTEA)
-                                sredato = sredato.Replace("KNOMINATIVO", dtKaron.Tables(0).Rows(0).Item(1).ToString.Replace("'", "''"))
+                                sredato = sredato.Replace("KNOMINATIVO", dtKaron.Tables(0).Rows(0).Item(1).ToString.Replace("\", "\\").Replace("""", "\"""))
                                 sredato = sredato.Replace("KMAC", macinvio_Kar)
                                 sredato = sredato.Replace("KIDSCUOLA", scuola)
                                 sredato = sredato.Replace("KSEDE", timbratore)
@@ -165,6 +165,9 @@ Module Module4
                             Threading.Thread.Sleep(100)
 
                         Catch ex As Exception
+                            If TypeOf ex Is WebException AndAlso DirectCast(ex, WebException).Response IsNot Nothing Then
+                                DirectCast(ex, WebException).Response.Close()
+                            End If
                             Dim query As String
                             Dim tipo As String = "ErroreKaronCaricamento"
                             ' A 409 conflict means the server already holds the record, so it is
