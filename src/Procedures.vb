@@ -263,10 +263,15 @@ Module Procedures
         Dim TB As TextBox = CType(sender, TextBox)
         Dim bKey As Byte
 
+        ' An empty box is skipped, as in CheckHexBox.
+        If String.IsNullOrEmpty(TB.Text.Trim) Then Exit Sub
+
         Try
-            ' Only values above 255 are caught here. The message is shown and focus returns to the
-            ' box so the value can be corrected.
+            ' Values above 255 show the message and focus returns to the box so the value can be
+            ' corrected.
             bKey = Convert.ToByte(TB.Text.Trim, 10)
+        Catch ex As FormatException
+            ' Hex text left by the hex toggle is not decimal and is kept as it is.
         Catch ex As OverflowException
             MessageBox.Show(MAX_VALUE_ENTER, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             TB.SelectAll()
