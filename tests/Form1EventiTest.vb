@@ -171,6 +171,15 @@ Public Class Form1EventiTest
         Assert.Contains(righe, Function(r) Text.RegularExpressions.Regex.IsMatch(r, "^setcursor \d+ 33$"))
     End Sub
 
+    ' gardenia: a card's fiscal code, letters and all, stamps its person.
+    <Fact>
+    Public Sub ConGardeniaIlCodiceFiscaleTimbraLaSuaPersona()
+        Dim rilevatore = AvviaCon("gardenia", "000001;ROSSI MARIO")
+        GestioneDB.AggiornaP("UPDATE [Elenco] SET CodiceFiscale = @p0 WHERE Codice = @p1", Terminale.Cartella & "\DB.s3db", "RSSMRA80A01H501X", "000001")
+        Terminale.Timbra(rilevatore, "RSSMRA80A01H501X")
+        Assert.Equal("000001", Terminale.Timbrature().Rows(0)("CodDip"))
+    End Sub
+
     ' zalnorel: the exit dialog (Form67) shows the name as the staff list has it.
     <Fact>
     Public Sub ConZalnorelLUscitaMostraIlNomeComeNellElenco()

@@ -45,13 +45,13 @@ Public Class Form9Test
     End Sub
 
     ' The file starts with the header as Button9 exports it; the code already in the list keeps its
-    ' person.
+    ' person, and a blank line does not end the file.
     <Fact>
     Public Sub LImportazioneCsvSaltaChiEGiaInElenco()
         Dim rilevatore = Terminale.Avvia("000001;ROSSI MARIO")
         Dim csv = Path.Combine(Terminale.Cartella, "Importa.csv")
         File.WriteAllText(csv, "Codice;Nominativo;Password;CodiceFiscale;Categoria;OpzionaleOpzionale2Opzionale3Opzionale4Opzionale5Opzionale6" & vbCrLf &
-                          "000001;Altro Nome;;;;;;;;;" & vbCrLf & "000002;Bianchi Anna;;;;;;;;;" & vbCrLf)
+                          "000001;Altro Nome;;;;;;;;;" & vbCrLf & vbCrLf & "000002;Bianchi Anna;;;;;;;;;" & vbCrLf)
         Dim elenco = ApriElenco(rilevatore)
         Try
             elenco.OFD1.FileName = csv
@@ -60,6 +60,16 @@ Public Class Form9Test
         Finally
             elenco.Close()
         End Try
+    End Sub
+
+    ' Zentalix (Op.txt) rebuilds the staff list from elenco.csv at the start; a blank line in the
+    ' file does not end the list.
+    <Fact>
+    Public Sub LElencoZentalixNonSiFermaAUnaRigaVuota()
+        Dim rilevatore = Terminale.Avvia("000001;ROSSI MARIO")
+        File.WriteAllText(Path.Combine(Terminale.Cartella, "elenco.csv"), "000001;ROSSI MARIO;;" & vbCrLf & vbCrLf & "000002;BIANCHI ANNA;;" & vbCrLf)
+        rilevatore.aggiornaelencodacsv()
+        Assert.Equal({"000001;ROSSI MARIO", "000002;BIANCHI ANNA"}, Nominativi())
     End Sub
 
     ' With a filter typed, "Crea per tutti" (Button8) saves the badge of each person shown.

@@ -13,7 +13,7 @@ Public Class ServerTest
         "TABELLA_O_OUT = persone;", "COGNOME_M_OUT = id;", "CODICE_O_OUT = cf;"}
 
     ' Two people; the first one's card has a check-in today from entrata to uscita, in UTC as PC-Net
-    ' keeps it.
+    ' keeps it. Before it comes a card still in, with no exit yet.
     Private Sub RiempiPcNet(ByVal entrata As Date, ByVal uscita As Date)
         Using conn As New MySql.Data.MySqlClient.MySqlConnection("server=127.0.0.1;uid=root;pwd=;")
             conn.Open()
@@ -23,7 +23,7 @@ Public Class ServerTest
                 "CREATE TABLE ingressi (tessera VARCHAR(10), entrata DATETIME, uscita DATETIME);" &
                 "INSERT INTO persone VALUES (1, 'BIANCHI ANNA', 'BNCNNA80A41H501X'), (2, 'VERDI LUCA', 'VRDLCU75B12F205Y');" &
                 "INSERT INTO tessere VALUES ('T1', 1);" &
-                "INSERT INTO ingressi VALUES ('T1', @entrata, @uscita);", conn)
+                "INSERT INTO ingressi VALUES ('T9', @entrata, NULL), ('T1', @entrata, @uscita);", conn)
             cmd.Parameters.AddWithValue("@entrata", entrata.ToUniversalTime)
             cmd.Parameters.AddWithValue("@uscita", uscita.ToUniversalTime)
             cmd.ExecuteNonQuery()
@@ -180,17 +180,23 @@ Public Class ServerTest
         Dim rilevatore = Terminale.Avvia("000001;ROSSI MARIO")
         rilevatore.InOut = True
         Terminale.Timbra(rilevatore, "000001")
-        rilevatore.InvioDatiInOutToolStripMenuItem.PerformClick()
-        Dim errori As DataTable = Nothing
-        For i = 1 To 100
-            errori = GestioneDB.Seleziona("SELECT Categoris FROM [Errori] WHERE Categoris LIKE '%InOut%'", Programma & "\Errori.s3db", "").Tables(0)
-            If errori.Rows.Count > 0 Then Exit For
-            Terminale.Attendi(100)
-        Next
-        Assert.Equal("2 Aggiornamento InOut", errori.Rows(0)(0))
-        Assert.Equal("", GestioneDB.Seleziona("SELECT IFNULL(Caricato, '') FROM [Timbrature]", Terminale.Cartella & "\InOut.s3db", "").Tables(0).Rows(0)(0))
-        Terminale.Attendi(1000)
-        Terminale.Timbra(rilevatore, "000001")
-        Assert.Equal(2, Terminale.Timbrature().Rows.Count)
+        Try
+            rilevatore.InvioDatiInOutToolStripMenuItem.PerformClick()
+            Dim errori As DataTable = Nothing
+            For i = 1 To 100
+                errori = GestioneDB.Seleziona("SELECT Categoris FROM [Errori] WHERE Categoris LIKE '%InOut%'", Programma & "\Errori.s3db", "").Tables(0)
+                If errori.Rows.Count > 0 Then Exit For
+                Terminale.Attendi(100)
+            Next
+            Assert.Equal("2 Aggiornamento InOut", errori.Rows(0)(0))
+            Assert.Equal("", GestioneDB.Seleziona("SELECT IFNULL(Caricato, '') FROM [Timbrature]", Terminale.Cartella & "\InOut.s3db", "").Tables(0).Rows(0)(0))
+            ' The stamp still to send keeps the retry timer going.
+            Terminale.Attendi(1000)
+            Assert.True(Module2.Timer122.Enabled)
+            Terminale.Timbra(rilevatore, "000001")
+            Assert.Equal(2, Terminale.Timbrature().Rows.Count)
+        Finally
+            Module2.Timer122.Stop()
+        End Try
     End Sub
 End Class

@@ -44,4 +44,20 @@ Public Class TimbraturaTest
         Terminale.Timbra(rilevatore, "000003")
         Assert.Equal(1, Terminale.Timbrature().Rows.Count)
     End Sub
+
+    ' The automatic exit (Form26's times, run by timbraUscita at UA1) closes the open entries of the
+    ' day file at UA2. A code no longer in the staff list keeps its line, and so do the lines after it.
+    <Fact>
+    Public Sub LUscitaAutomaticaChiudeAncheDopoUnCodiceTolto()
+        Dim rilevatore = Terminale.Avvia("000001;ROSSI MARIO", "000002;BIANCHI ANNA")
+        Terminale.Timbra(rilevatore, "000001")
+        Terminale.Timbra(rilevatore, "000002")
+        GestioneDB.AggiornaP("DELETE FROM [Elenco] WHERE Codice = @p0", Terminale.Cartella & "\DB.s3db", "000001")
+        rilevatore.UA2 = "18:00"
+        rilevatore.UA4 = ""
+        rilevatore.UaPausa1 = ""
+        rilevatore.UaPausa2 = ""
+        rilevatore.timbraUscita(True, "")
+        Assert.Matches("^000001;\d\d:\d\d:\d\d;18:00:00\s+000002;\d\d:\d\d:\d\d;18:00:00\s*$", Terminale.FileDelGiorno())
+    End Sub
 End Class
