@@ -272,7 +272,7 @@ Namespace Tinkerforge
         End Sub
     End Class
 
-    ' Only imported by the program (Form1.14.vb), never used.
+    ' Only imported by the program (Form1.LettoreNFC.vb), never used.
     Public Class BrickletLCD16x2
         Inherits Device
 

@@ -8,7 +8,7 @@
 ' the reader does not open.
 ' Output: uFCoder.log beside the program, one line for each light and beep signal the program
 ' gives on the open reader, e.g. "ReaderUISignal(1, 4)".
-' Written from the program's callers only (Form1.8.vb, Form1.23.vb). DL_OK is 0 as in Procedures.vb;
+' Written from the program's callers only (Form1.Timbratura.vb, Form1.Regole.vb). DL_OK is 0 as in Procedures.vb;
 ' the other status codes are placeholders.
 
 Public Class uFCoder

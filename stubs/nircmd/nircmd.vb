@@ -5,7 +5,7 @@
 ' Output: nircmd.log beside this program, one line for each start with the arguments as given, e.g.
 ' "setcursor 790 33" and "sendmouse left click".
 ' nircmd.log.lock is there only while a start writes.
-' Written from the program's callers only (Form1.18.vb, Form1.11.vb).
+' Written from the program's callers only (Form1.ElencoDaCsv.vb, Form1.MenuImpostazioni.vb).
 Module nircmd
     Sub Main(ByVal args() As String)
         ' The program names this file with a backslash ("...\nircmd.exe"), which Mono hands on as

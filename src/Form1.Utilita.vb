@@ -153,7 +153,7 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Exit protection. Raised by MyBase.OnClosing, before the camera and the decoding thread are
-    ''' shut down (Form1.2.vb), so a refused close leaves them running. The form closes when the
+    ''' shut down (Form1.Costruttore.vb), so a refused close leaves them running. The form closes when the
     ''' exit password was typed or the licence was refused (prova = "1"), at logoff (chiusura), or
     ''' when the exit needs no password (PassUscita not "Si").
     ''' </summary>
