@@ -43,39 +43,39 @@ Partial Public Class Form1
             Dim UaPausa1 As String
             Dim UaPausa2 As String
             Dim tempo As Date
-            Dim gang As String
-            Dim userou() As String
+            Dim giorno As String
+            Dim campi() As String
             Dim indice1 As Int16
-            Dim userouoldi() As String
+            Dim partiUscita() As String
             Dim indice2 As Int16
-            Dim oldi() As String
+            Dim partiUltimo() As String
             Dim writeou As StreamWriter
-            Dim stupring As String
+            Dim riga As String
             Dim rigaLetta As String = ""
-            Dim Democle As Boolean = True
+            Dim senzaOrariPersonali As Boolean = True
             Dim gar As String
-            Dim gabin As DataSet
-            Dim ruvin As String
-            Dim saran As String
+            Dim datiPersona As DataSet
+            Dim nominativo As String
+            Dim nominativiUsciti As String
             Dim azione As String
-            Dim ganissa As Integer
-            Dim randall As Boolean
-            Dim valeria As Boolean
+            Dim commessaAperta As Integer
+            Dim rientroPausa1 As Boolean
+            Dim rientroPausa2 As Boolean
             Dim trim As Boolean
             datasetutenti = GestioneDB.Seleziona("SELECT * FROM [ElencoUA]", destinazione & "\DB.s3db", "", True)
             Try
                 If datasetutenti.Tables(0).Rows.Count = 0 Then
-                    Democle = True
+                    senzaOrariPersonali = True
                 Else
-                    Democle = False
+                    senzaOrariPersonali = False
                 End If
             Catch ex As Exception
             End Try
-            Dim santander As Boolean = False
+            Dim usciteFatte As Boolean = False
             Try
                 Do While True
-                    stupring = readout.ReadLine
-                    rigaLetta = stupring
+                    riga = readout.ReadLine
+                    rigaLetta = riga
 
                     tempo = DateTime.Now()
                     gar = ""
@@ -83,18 +83,18 @@ Partial Public Class Form1
                     UA4 = Me.UA4.Replace(".", ":")
                     UaPausa1 = Me.UaPausa1.Replace(".", ":")
                     UaPausa2 = Me.UaPausa2.Replace(".", ":")
-                    If Not stupring.IndexOf(";") = -1 Then
-                        userou = stupring.Split(";")
-                        If Democle Then
+                    If Not riga.IndexOf(";") = -1 Then
+                        campi = riga.Split(";")
+                        If senzaOrariPersonali Then
                         Else
-                            gabin = GestioneDB.Seleziona("SELECT * FROM [ElencoUA] WHERE Codice = '" & userou(0).ToUpper.Replace("'", "''") & "'", destinazione & "\DB.s3db", "", True)
-                            If gabin.Tables(0).Rows.Count = 1 Then
-                                uaLocale2 = gabin.Tables(0).Rows(0)(2).ToString.Replace(".", ":")
-                                UA4 = gabin.Tables(0).Rows(0)(5).ToString.Replace(".", ":")
-                                UaPausa1 = gabin.Tables(0).Rows(0)(3).ToString.Replace(".", ":")
-                                UaPausa2 = gabin.Tables(0).Rows(0)(6).ToString.Replace(".", ":")
-                                If prima = True And gabin.Tables(0).Rows(0)(4).ToString.Replace(".", ":") = personalizzata.Replace(".", ":") Then
-                                ElseIf prima = False And gabin.Tables(0).Rows(0)(7).ToString.Replace(".", ":") = personalizzata.Replace(".", ":") Then
+                            datiPersona = GestioneDB.Seleziona("SELECT * FROM [ElencoUA] WHERE Codice = '" & campi(0).ToUpper.Replace("'", "''") & "'", destinazione & "\DB.s3db", "", True)
+                            If datiPersona.Tables(0).Rows.Count = 1 Then
+                                uaLocale2 = datiPersona.Tables(0).Rows(0)(2).ToString.Replace(".", ":")
+                                UA4 = datiPersona.Tables(0).Rows(0)(5).ToString.Replace(".", ":")
+                                UaPausa1 = datiPersona.Tables(0).Rows(0)(3).ToString.Replace(".", ":")
+                                UaPausa2 = datiPersona.Tables(0).Rows(0)(6).ToString.Replace(".", ":")
+                                If prima = True And datiPersona.Tables(0).Rows(0)(4).ToString.Replace(".", ":") = personalizzata.Replace(".", ":") Then
+                                ElseIf prima = False And datiPersona.Tables(0).Rows(0)(7).ToString.Replace(".", ":") = personalizzata.Replace(".", ":") Then
                                 Else
                                     GoTo prossimo
                                 End If
@@ -102,22 +102,22 @@ Partial Public Class Form1
                                 GoTo prossimo
                             End If
                         End If
-                        If OddOrEven(userou.Length) = "pari" Then
+                        If OddOrEven(campi.Length) = "pari" Then
                             trim = False
-                            randall = False
-                            valeria = False
+                            rientroPausa1 = False
+                            rientroPausa2 = False
                             azione = ""
                             If prima Then
-                                userouoldi = uaLocale2.Split(Me.separatoree)
-                                oldi = userou(userou.Length - 1).Split(Me.separatoree)
-                                indice1 = CInt(userouoldi(0)) * 60 + CInt(userouoldi(1))
-                                indice2 = CInt(oldi(0)) * 60 + CInt(oldi(1))
-                                If stupring.IndexOf(";" & uaLocale2 & Me.separatoree & "00") = -1 Then
+                                partiUscita = uaLocale2.Split(Me.separatoree)
+                                partiUltimo = campi(campi.Length - 1).Split(Me.separatoree)
+                                indice1 = CInt(partiUscita(0)) * 60 + CInt(partiUscita(1))
+                                indice2 = CInt(partiUltimo(0)) * 60 + CInt(partiUltimo(1))
+                                If riga.IndexOf(";" & uaLocale2 & Me.separatoree & "00") = -1 Then
                                     modificato = True
-                                    stupring = stupring & ";" & uaLocale2 & Me.separatoree & "00"
+                                    riga = riga & ";" & uaLocale2 & Me.separatoree & "00"
                                     If Not UaPausa1 = "" Then
-                                        stupring = stupring & ";" & UaPausa1.Replace(".", ":") & Me.separatoree & "00"
-                                        randall = True
+                                        riga = riga & ";" & UaPausa1.Replace(".", ":") & Me.separatoree & "00"
+                                        rientroPausa1 = True
                                     End If
                                     azione = uaLocale2
                                     trim = True
@@ -126,16 +126,16 @@ Partial Public Class Form1
                                     GoTo prossimo
                                 End If
                             Else
-                                userouoldi = UA4.Split(Me.separatoree)
-                                oldi = userou(userou.Length - 1).Split(Me.separatoree)
-                                indice1 = CInt(userouoldi(0)) * 60 + CInt(userouoldi(1))
-                                indice2 = CInt(oldi(0)) * 60 + CInt(oldi(1))
-                                If stupring.IndexOf(";" & UA4 & Me.separatoree & "00") = -1 Then
+                                partiUscita = UA4.Split(Me.separatoree)
+                                partiUltimo = campi(campi.Length - 1).Split(Me.separatoree)
+                                indice1 = CInt(partiUscita(0)) * 60 + CInt(partiUscita(1))
+                                indice2 = CInt(partiUltimo(0)) * 60 + CInt(partiUltimo(1))
+                                If riga.IndexOf(";" & UA4 & Me.separatoree & "00") = -1 Then
                                     modificato = True
-                                    stupring = stupring & ";" & UA4 & Me.separatoree & "00"
+                                    riga = riga & ";" & UA4 & Me.separatoree & "00"
                                     If Not UaPausa2 = "" Then
-                                        stupring = stupring & ";" & UaPausa2.Replace(".", ":") & Me.separatoree & "00"
-                                        valeria = True
+                                        riga = riga & ";" & UaPausa2.Replace(".", ":") & Me.separatoree & "00"
+                                        rientroPausa2 = True
                                     End If
                                     azione = UA4
                                     trim = True
@@ -144,55 +144,55 @@ Partial Public Class Form1
                                     GoTo prossimo
                                 End If
                             End If
-                            gabin = GestioneDB.Seleziona("SELECT * FROM [Elenco] WHERE Codice = '" & userou(0).ToUpper.Replace("'", "''") & "'", destinazione & "\DB.s3db", "", True)
-                            ruvin = ""
-                            If Not gabin.Tables.Count = 0 AndAlso Not gabin.Tables(0).Rows.Count = 0 Then
-                                ruvin = gabin.Tables(0).Rows(0)(1).ToString
+                            datiPersona = GestioneDB.Seleziona("SELECT * FROM [Elenco] WHERE Codice = '" & campi(0).ToUpper.Replace("'", "''") & "'", destinazione & "\DB.s3db", "", True)
+                            nominativo = ""
+                            If Not datiPersona.Tables.Count = 0 AndAlso Not datiPersona.Tables(0).Rows.Count = 0 Then
+                                nominativo = datiPersona.Tables(0).Rows(0)(1).ToString
                             End If
-                            gang = tempo.Day
-                            If gang.Length = 1 Then
-                                gang = "0" & gang
+                            giorno = tempo.Day
+                            If giorno.Length = 1 Then
+                                giorno = "0" & giorno
                             End If
                             Dim parola As String
-                            datasetutenti = GestioneDB.Seleziona("SELECT * FROM [CommesseInOut] WHERE CodDip = '" & userou(0).ToUpper.Replace("'", "''") & "' and Data Like '" & gang & "/" & meseSelezionato & "/" & tempo.Year & "%' ORDER By Data DESC", destinazione & "\InOut.s3db", "", True)
-                            ganissa = 0
+                            datasetutenti = GestioneDB.Seleziona("SELECT * FROM [CommesseInOut] WHERE CodDip = '" & campi(0).ToUpper.Replace("'", "''") & "' and Data Like '" & giorno & "/" & meseSelezionato & "/" & tempo.Year & "%' ORDER By Data DESC", destinazione & "\InOut.s3db", "", True)
+                            commessaAperta = 0
                             Try
 
                                 If datasetutenti.Tables(0).Rows(0)(5).ToString = "I" Then
-                                    ganissa = 1
+                                    commessaAperta = 1
                                 End If
                             Catch ex As Exception
                             End Try
 
-                            If ganissa = 1 Then
+                            If commessaAperta = 1 Then
                                 aggcommessa2(datasetutenti.Tables(0).Rows(0)(1).ToString, datasetutenti.Tables(0).Rows(0)(3).ToString, datasetutenti.Tables(0).Rows(0)(2).ToString, datasetutenti.Tables(0).Rows(0)(4).ToString, azione.Replace(".", ":") & ":00")
                             End If
 
-                            parola = "INSERT INTO [Timbrature] ([CodDip], [Nome], [GMT], [IO], [Dataora], [locale]) VALUES ('" & userou(0).ToUpper.Replace("'", "''") & "', '" & Rimpiazza(ruvin) & "', 'GMT1', 'O', '" & gang & "/" & meseSelezionato & "/" & tempo.Year & " " & azione.Replace(".", ":") & ":00', '" & gang & "/" & meseSelezionato & "/" & tempo.Year & " " & azione.Replace(".", ":") & ":00')"
+                            parola = "INSERT INTO [Timbrature] ([CodDip], [Nome], [GMT], [IO], [Dataora], [locale]) VALUES ('" & campi(0).ToUpper.Replace("'", "''") & "', '" & Rimpiazza(nominativo) & "', 'GMT1', 'O', '" & giorno & "/" & meseSelezionato & "/" & tempo.Year & " " & azione.Replace(".", ":") & ":00', '" & giorno & "/" & meseSelezionato & "/" & tempo.Year & " " & azione.Replace(".", ":") & ":00')"
 
                             GestioneDB.Aggiorna2(parola, destinazione & "\InOut.s3db", "")
 
-                            If randall = True Then
-                                parola = "INSERT INTO [Timbrature] ([CodDip], [Nome], [GMT], [IO], [Dataora], [locale]) VALUES ('" & userou(0).ToUpper.Replace("'", "''") & "', '" & Rimpiazza(ruvin) & "', 'GMT1', 'I', '" & gang & "/" & meseSelezionato & "/" & tempo.Year & " " & UaPausa1.Replace(".", ":") & ":00', '" & gang & "/" & meseSelezionato & "/" & tempo.Year & " " & UaPausa1.Replace(".", ":") & ":00')"
+                            If rientroPausa1 = True Then
+                                parola = "INSERT INTO [Timbrature] ([CodDip], [Nome], [GMT], [IO], [Dataora], [locale]) VALUES ('" & campi(0).ToUpper.Replace("'", "''") & "', '" & Rimpiazza(nominativo) & "', 'GMT1', 'I', '" & giorno & "/" & meseSelezionato & "/" & tempo.Year & " " & UaPausa1.Replace(".", ":") & ":00', '" & giorno & "/" & meseSelezionato & "/" & tempo.Year & " " & UaPausa1.Replace(".", ":") & ":00')"
                                 GestioneDB.Aggiorna2(parola, destinazione & "\InOut.s3db", "")
-                                If ganissa = 1 Then
+                                If commessaAperta = 1 Then
                                     aggcommessa2(datasetutenti.Tables(0).Rows(0)(1).ToString, datasetutenti.Tables(0).Rows(0)(3).ToString, datasetutenti.Tables(0).Rows(0)(2).ToString, datasetutenti.Tables(0).Rows(0)(4).ToString, UaPausa1.Replace(".", ":") & ":00")
                                 End If
-                            ElseIf valeria = True Then
-                                parola = "INSERT INTO [Timbrature] ([CodDip], [Nome], [GMT], [IO], [Dataora], [locale]) VALUES ('" & userou(0).ToUpper.Replace("'", "''") & "', '" & Rimpiazza(ruvin) & "', 'GMT1', 'I', '" & gang & "/" & meseSelezionato & "/" & tempo.Year & " " & UaPausa2.Replace(".", ":") & ":00', '" & gang & "/" & meseSelezionato & "/" & tempo.Year & " " & UaPausa2.Replace(".", ":") & ":00')"
+                            ElseIf rientroPausa2 = True Then
+                                parola = "INSERT INTO [Timbrature] ([CodDip], [Nome], [GMT], [IO], [Dataora], [locale]) VALUES ('" & campi(0).ToUpper.Replace("'", "''") & "', '" & Rimpiazza(nominativo) & "', 'GMT1', 'I', '" & giorno & "/" & meseSelezionato & "/" & tempo.Year & " " & UaPausa2.Replace(".", ":") & ":00', '" & giorno & "/" & meseSelezionato & "/" & tempo.Year & " " & UaPausa2.Replace(".", ":") & ":00')"
                                 GestioneDB.Aggiorna2(parola, destinazione & "\InOut.s3db", "")
-                                If ganissa = 1 Then
+                                If commessaAperta = 1 Then
                                     aggcommessa2(datasetutenti.Tables(0).Rows(0)(1).ToString, datasetutenti.Tables(0).Rows(0)(3).ToString, datasetutenti.Tables(0).Rows(0)(2).ToString, datasetutenti.Tables(0).Rows(0)(4).ToString, UaPausa2.Replace(".", ":") & ":00")
                                 End If
                             End If
-                            santander = True
-                            saran = saran & ruvin & ", "
+                            usciteFatte = True
+                            nominativiUsciti = nominativiUsciti & nominativo & ", "
                         End If
 prossimo:
                     End If
 
-                    If stupring.Length <= 1 Then Exit Do
-                    datidafile = datidafile & stupring & vbCrLf
+                    If riga.Length <= 1 Then Exit Do
+                    datidafile = datidafile & riga & vbCrLf
                     If readout.EndOfStream Then
                         Exit Do
                     End If
@@ -220,11 +220,11 @@ prossimo:
                 End If
                 popolalista("")
             End If
-            If santander Then
+            If usciteFatte Then
                 If File.Exists(Application.StartupPath & "\pc-net.txt") Then
                     If Me.AlertEmailOk = True Then
                         Me.OggettoAlert = "Uscita forzata"
-                        Mailsi("Uscitimolti-" & saran, "Uscita forzata")
+                        Mailsi("Uscitimolti-" & nominativiUsciti, "Uscita forzata")
                     End If
                 End If
             End If
