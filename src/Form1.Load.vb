@@ -836,16 +836,16 @@ My.Computer.FileSystem.GetFileInfo((Application.StartupPath & "\aggiornamento.tx
             ElseIf ok = "Zentalix" Then
                 OpzioneCliente = "Zentalix"
                 opzioneX = "Zentalix"
-                Dim leggichdioio As System.IO.StreamReader
-                leggichdioio = New System.IO.StreamReader(destinazione & "\elenco.csv")
-                Dim esonoasardegna As String
-                esonoasardegna = leggichdioio.ReadLine()
+                Dim lettoreElenco As System.IO.StreamReader
+                lettoreElenco = New System.IO.StreamReader(destinazione & "\elenco.csv")
+                Dim primaRiga As String
+                primaRiga = lettoreElenco.ReadLine()
 
                 ' Only a first CSV line with exactly four ";" fields (UBound 3) triggers the list
                 ' refresh from elenco.csv. A missing file throws here.
-                Dim tamarretto() As String = esonoasardegna.Split(";")
-                leggichdioio.Close()
-                If UBound(tamarretto) = 3 Then
+                Dim campiPrimaRiga() As String = primaRiga.Split(";")
+                lettoreElenco.Close()
+                If UBound(campiPrimaRiga) = 3 Then
                     aggiornaelencodacsv()
                 End If
 
