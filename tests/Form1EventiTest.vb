@@ -180,6 +180,24 @@ Public Class Form1EventiTest
         Assert.Equal("000001", Terminale.Timbrature().Rows(0)("CodDip"))
     End Sub
 
+    ' CP: a guest registered on the terminal's own panel (Button8, then Button10) is kept under the
+    ' name typed, apostrophe and all, in the staff list and in Elenco.csv.
+    <Fact>
+    Public Sub ConCPLOspiteRegistratoTieneIlSuoNome()
+        Dim rilevatore = AvviaCon("CP", "000001;ROSSI MARIO")
+        Dim ospite = RilevatoreVirtuale.My.MyProject.Forms.Form49
+        ospite.Show()
+        ospite.ComboBox1.SelectedItem = "Si"
+        ospite.Button1.PerformClick()
+        rilevatore.Button8.PerformClick()
+        rilevatore.TextBox7.Text = "DNGLCU80A01H501X"
+        rilevatore.TextBox8.Text = "D'Angelo Luca"
+        rilevatore.Button10.PerformClick()
+        Terminale.Attendi(1500)
+        Assert.Equal("D'ANGELO LUCA", GestioneDB.Seleziona("SELECT Nominativo FROM [Elenco] WHERE Codice LIKE 'OS%'", Terminale.Cartella & "\DB.s3db", "").Tables(0).Rows(0)(0))
+        Assert.EndsWith(";D'ANGELO LUCA", File.ReadAllText(Path.Combine(Terminale.Cartella, "Elenco.csv")).TrimEnd())
+    End Sub
+
     ' zalnorel: the exit dialog (Form67) shows the name as the staff list has it.
     <Fact>
     Public Sub ConZalnorelLUscitaMostraIlNomeComeNellElenco()
