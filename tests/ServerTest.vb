@@ -69,12 +69,11 @@ Public Class ServerTest
             Terminale.Timbra(rilevatore, "000001")
             rilevatore.vaiDiSincro()
             Dim copia = Path.Combine(condivisa, "Postazione1", Today.ToString("yyyy-MM"), Today.Day & ".csv")
-            For i = 1 To 50
-                If File.Exists(copia) Then Exit For
-                Terminale.Attendi(100)
-            Next
+            ' The copy runs on a pool thread, and InOut.s3db is the last file it copies.
+            Dim db = Path.Combine(condivisa, "Postazione1", "InOut.s3db")
+            Terminale.AttendiFinche(Function() File.Exists(db) AndAlso New FileInfo(db).Length = New FileInfo(Path.Combine(Terminale.Cartella, "InOut.s3db")).Length, 5000)
             Assert.Equal(Terminale.FileDelGiorno(), File.ReadAllText(copia))
-            Assert.True(File.Exists(Path.Combine(condivisa, "Postazione1", "InOut.s3db")))
+            Assert.True(File.Exists(db))
         Finally
             rilevatore?.Timer35.Stop()
             File.Delete(Path.Combine(Programma, "sincronizza.txt"))
@@ -102,7 +101,15 @@ Public Class ServerTest
         Finally
             rilevatore?.Timer5.Stop()
             File.Delete(Path.Combine(Programma, "AutoBackup.txt"))
-            If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+            ' Runs that Timer5 started on pool threads may still be copying into the folder.
+            For i = 1 To 20
+                Try
+                    If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+                    Exit For
+                Catch ex As IOException
+                    Terminale.Attendi(500)
+                End Try
+            Next
         End Try
     End Sub
 
