@@ -91,7 +91,7 @@ Partial Public Class Form1
 
 7:
 
-    strPerPost = "IDAzienda=" & InOutID & "&timbrature=" & strPerPost.Replace("%", "%25").Replace("&", "%26").Replace("+", "%2B")
+    strPerPost = "IDAzienda=" & InOutID & "&timbrature=" & CampoDelModulo(strPerPost)
     ' This setting is process-wide. The body is sent at once, without waiting for a 100-Continue
     ' reply.
     System.Net.ServicePointManager.Expect100Continue = False

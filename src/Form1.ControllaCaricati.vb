@@ -252,7 +252,7 @@ Partial Public Class Form1
             Catch
             End Try
 
-            stringadipubb = "IDAzienda=" & InOutID & "&timbrature=" & stringadipubb.Replace("%", "%25").Replace("&", "%26").Replace("+", "%2B")
+            stringadipubb = "IDAzienda=" & InOutID & "&timbrature=" & CampoDelModulo(stringadipubb)
             Dim url As String = "https://www.timbrature-online.example/it/RilVirTest2.aspx"
             ' This setting is process-wide. The body is sent without waiting for a 100-Continue
             ' reply, and later requests are affected too.

@@ -196,7 +196,7 @@ Module Module2
         End Try
 
 7:
-        app = "IDAzienda=" & InOutID & "&timbrature=" & app.Replace("%", "%25").Replace("&", "%26").Replace("+", "%2B")
+        app = "IDAzienda=" & InOutID & "&timbrature=" & CampoDelModulo(app)
         Net.ServicePointManager.Expect100Continue = False
 
         Dim request As Net.WebRequest
@@ -501,6 +501,13 @@ ESCI:
         End Try
         Threading.Interlocked.Exchange(inCorso, 0)
     End Sub
+    ''' <summary>
+    ''' A value for a field of a form-encoded body: %, &amp; and + are escaped, so that the value
+    ''' stays one field and reads back as it was; the rest is sent as it is.
+    ''' </summary>
+    Friend Function CampoDelModulo(ByVal valore As String) As String
+        Return valore.Replace("%", "%25").Replace("&", "%26").Replace("+", "%2B")
+    End Function
     Private Function timbratureInSospeso() As Boolean
         Dim ds As DataSet = Seleziona("SELECT * FROM [Timbrature] WHERE Caricato IS NULL OR Caricato = ''", cartella & "\InOut.s3db", "")
         Return ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0
@@ -1050,7 +1057,7 @@ ESCI:
         End Try
 
 7:
-        Dim parametro2 As String = "IDAzienda=" & InOutID & "&timbrature=" & appStr.Replace("%", "%25").Replace("&", "%26").Replace("+", "%2B")
+        Dim parametro2 As String = "IDAzienda=" & InOutID & "&timbrature=" & CampoDelModulo(appStr)
         Dim parametro3 As String = appStr
         Dim postData As Byte()
         Net.ServicePointManager.Expect100Continue = False
