@@ -296,7 +296,8 @@ Partial Public Class Form1
 									' day grew by more than 5 seconds, e.g. 90507 to 90513, or fell by
 									' more than 10 seconds, as after midnight. Smaller gaps are dropped as
 									' duplicate reads.
-									If ((SecondiDaHMMSS(fulltime) - SecondiDaHMMSS(input)) > 5) Or (SecondiDaHMMSS(fulltime) - SecondiDaHMMSS(input) < -10) Then
+									Dim scarto As Integer = SecondiDaHMMSS(fulltime) - SecondiDaHMMSS(input)
+									If scarto > 5 Or scarto < -10 Then
 										UltimoCodice = (datiset.Tables(0).Rows(0)(0).ToString & ";" & fulltime)
 										codiceEuid = codiceEuid & sender.UID & "-" & datiset.Tables(0).Rows(0)(0).ToString & ";"
 										ChangeControlText(TextBox1, tagstring)
@@ -494,7 +495,8 @@ Partial Public Class Form1
 									codiceEuid = codiceEuid & sender.UID & "-" & datiset.Tables(0).Rows(0)(0).ToString & ";"
 									ChangeControlText(Me.TextBox1, tagstring)
 								Else
-									If ((SecondiDaHMMSS(fulltime) - SecondiDaHMMSS(input)) > 5) Or (SecondiDaHMMSS(fulltime) - SecondiDaHMMSS(input) < -10) Then
+									Dim scarto As Integer = SecondiDaHMMSS(fulltime) - SecondiDaHMMSS(input)
+									If scarto > 5 Or scarto < -10 Then
 										UltimoCodice = (datiset.Tables(0).Rows(0)(0).ToString & ";" & fulltime)
 										codiceEuid = codiceEuid & sender.UID & "-" & datiset.Tables(0).Rows(0)(0).ToString & ";"
 										ChangeControlText(TextBox1, tagstring)
