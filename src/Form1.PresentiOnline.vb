@@ -268,7 +268,6 @@ Partial Public Class Form1
 
         Dim bbieri As String
         Dim elem As String()
-        Dim d As StreamReader
         Dim lggg, lggg2 As String
         Dim contenuto() As String
         Dim nota As Boolean
@@ -309,13 +308,7 @@ Partial Public Class Form1
                 'altrimenti salta tutto, ma uso gg così posso più facilmente escludere quelli già inseriti
             Else
                 bbieri = aa & "" & System.IO.Path.DirectorySeparatorChar & Today.Year & "-" & meseieri & "" & System.IO.Path.DirectorySeparatorChar & Today.AddDays(-1).Day & ".csv"
-                If System.IO.File.Exists(bbieri) Then
-                    d = New StreamReader(bbieri)
-                    lggg = d.ReadToEnd()
-                    d.Close()
-                Else
-                    lggg = ""
-                End If
+                lggg = If(System.IO.File.Exists(bbieri), System.IO.File.ReadAllText(bbieri), "")
 
 
                 ' Splitting on CR alone leaves the LF at the start of every following line. That
@@ -361,13 +354,7 @@ Partial Public Class Form1
 
             End If
 
-            If System.IO.File.Exists(bb) Then
-                c = New StreamReader(bb)
-                lggg = c.ReadToEnd()
-                c.Close()
-            Else
-                lggg = ""
-            End If
+            lggg = If(System.IO.File.Exists(bb), System.IO.File.ReadAllText(bb), "")
 
             contenuto = lggg.Split(CChar(vbCr))
             nota = False
