@@ -306,7 +306,7 @@ Partial Public Class Form1
 
                         ris = GestioneDB.Seleziona(sql, destinazione + "\DB.s3db", "")
                         If ris.Tables(0).Rows.Count = 1 Then
-                            Dim giornoOK As String = CDate(dataora2).ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)
+                            Dim giornoOK As String = datacompleta(CDate(dataora2))
                             IndiceErr = 10
                             Dim CFoutTabuf As String = dataora2
                             carattere = New Char() {" "c}
@@ -429,11 +429,11 @@ Partial Public Class Form1
                                     endDate = endDate.AddDays(1)
                                     If startDate = endDate Then
                                         IndiceErr = 13
-                                        sql = "SELECT * FROM [Consentiti] WHERE Codice = '" & ris.Tables(0).Rows(0).Item(0).ToString.Replace("'", "''") & "' AND Data = '" & endDate.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "' AND Ingresso = '06:00'"
+                                        sql = "SELECT * FROM [Consentiti] WHERE Codice = '" & ris.Tables(0).Rows(0).Item(0).ToString.Replace("'", "''") & "' AND Data = '" & datacompleta(endDate) & "' AND Ingresso = '06:00'"
                                         mydr = New DataSet
                                         mydr = GestioneDB.Seleziona(sql, destinazione + "\DB.s3db", "")
                                         If mydr.Tables(0).Rows.Count = 0 Then
-                                            sql = "INSERT INTO Consentiti (Data, Ingresso, Uscita, Codice, UscitaBloccata) VALUES ('" & endDate.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', '06:00', '" & oraUscitaFinale.Replace("'", "''") & "','" & ris.Tables(0).Rows(0).Item(0).ToString.Replace("'", "''") & "', 'No')"
+                                            sql = "INSERT INTO Consentiti (Data, Ingresso, Uscita, Codice, UscitaBloccata) VALUES ('" & datacompleta(endDate) & "', '06:00', '" & oraUscitaFinale.Replace("'", "''") & "','" & ris.Tables(0).Rows(0).Item(0).ToString.Replace("'", "''") & "', 'No')"
                                             GestioneDB.Aggiorna(sql, destinazione + "\DB.s3db", "")
                                         End If
                                     Else
@@ -441,9 +441,9 @@ Partial Public Class Form1
                                         ' This DELETE removes this person's Consentiti rows for
                                         ' that in-between day before adding this person's
                                         ' 06:00–22:00 slot.
-                                        sql = "DELETE FROM Consentiti WHERE Data = '" & endDate.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "' AND Codice = '" & ris.Tables(0).Rows(0).Item(0).ToString.Replace("'", "''") & "'"
+                                        sql = "DELETE FROM Consentiti WHERE Data = '" & datacompleta(endDate) & "' AND Codice = '" & ris.Tables(0).Rows(0).Item(0).ToString.Replace("'", "''") & "'"
                                         GestioneDB.Aggiorna(sql, destinazione + "\DB.s3db", "")
-                                        sql = "INSERT INTO Consentiti (Data, Ingresso, Uscita, Codice, UscitaBloccata) VALUES ('" & endDate.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', '06:00', '22:00','" & ris.Tables(0).Rows(0).Item(0).ToString.Replace("'", "''") & "', 'No')"
+                                        sql = "INSERT INTO Consentiti (Data, Ingresso, Uscita, Codice, UscitaBloccata) VALUES ('" & datacompleta(endDate) & "', '06:00', '22:00','" & ris.Tables(0).Rows(0).Item(0).ToString.Replace("'", "''") & "', 'No')"
                                         GestioneDB.Aggiorna(sql, destinazione + "\DB.s3db", "")
                                     End If
 
