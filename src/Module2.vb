@@ -55,10 +55,7 @@ Module Module2
         End If
 
         If veloce Then
-            If Threading.Interlocked.CompareExchange(inCorso, 1, 0) = 0 Then
-                Dim chiamo1 As New MyDelegate(AddressOf aggInOut)
-                chiamo1.BeginInvoke("hello world", AddressOf fineAggInOut, chiamo1)
-            End If
+            avviaAggInOut()
 
         Else
 
@@ -487,12 +484,18 @@ ESCI:
         Return strato
     End Function
     Private Sub Timer122_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer122.Tick
+        avviaAggInOut()
+
+
+
+    End Sub
+    ''' <summary>
+    ''' Starts aggInOut on a pool thread, unless a run is still going.
+    ''' </summary>
+    Private Sub avviaAggInOut()
         If Threading.Interlocked.CompareExchange(inCorso, 1, 0) <> 0 Then Exit Sub
         Dim chiamo1 As New MyDelegate(AddressOf aggInOut)
         chiamo1.BeginInvoke("hello world", AddressOf fineAggInOut, chiamo1)
-
-
-
     End Sub
     Private Sub fineAggInOut(ByVal ar As IAsyncResult)
         Try
