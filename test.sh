@@ -43,7 +43,8 @@ mysql=$!
 trap 'set +e; kill $smtp $mysql 2>/dev/null; wait $mysql; rm -rf "$mydb"' EXIT
 for i in $(seq 30); do [ -S "$mydb/sock" ] || ! kill -0 $mysql 2>/dev/null && break; sleep 1; done
 set +e
-(cd tests/bin/Debug/net48 && xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe RilevatoreVirtuale.Tests.dll -parallel none -noshadow "$@") | tee tests/bin/xunit-out.txt
+# A run that hangs prints the stacks of all its threads after 40 minutes (Mono's answer to SIGQUIT), then ends.
+(cd tests/bin/Debug/net48 && xvfb-run -a -s "-screen 0 1280x1024x24" timeout -s QUIT -k 60 2400 mono xunit.console.exe RilevatoreVirtuale.Tests.dll -parallel none -noshadow "$@") | tee tests/bin/xunit-out.txt
 rc=${PIPESTATUS[0]}
 set -e
 # Each failed test with its message comes last, after the sound library's messages on stderr.

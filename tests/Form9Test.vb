@@ -130,9 +130,10 @@ Public Class Form9Test
     End Function
 
     ' Runs azione, answering each message box it shows with risposta (or its only button), and
-    ' returns their texts. A file dialog is closed, which leaves its FileName as it was set.
+    ' returns their texts. A file dialog is closed after a second, which leaves its FileName as it was set.
     Private Function Messaggi(ByVal azione As Action, Optional ByVal risposta As DialogResult = DialogResult.OK) As String()
         Dim testi As New List(Of String)
+        Dim aperto = 0
         Dim rispondi As New Timer With {.Interval = 100}
         AddHandler rispondi.Tick,
             Sub()
@@ -143,7 +144,13 @@ Public Class Form9Test
                         Dim pulsante = If(pulsanti.FirstOrDefault(Function(p) p.DialogResult = risposta), pulsanti.First())
                         pulsante.PerformClick()
                     ElseIf finestra.GetType().Name = "DialogForm" Then
-                        finestra.Close()
+                        ' Mono's file dialog can deadlock when it is closed while it still makes
+                        ' thumbnails of the folder's images, so it stays open for a second first.
+                        aperto += 1
+                        If aperto >= 10 Then
+                            aperto = 0
+                            finestra.Close()
+                        End If
                     End If
                 Next
             End Sub
