@@ -465,8 +465,7 @@ Partial Public Class Form1
                 If Not TextBox8.Text = "" Then
                     NominativoOspite = TextBox8.Text.ToUpper
                 End If
-                NominativoOspite = NominativoOspite.Replace("'", "''")
-                pregrid = "SELECT * FROM [Elenco] WHERE Nominativo = '" & NominativoOspite & "'"
+                pregrid = "SELECT * FROM [Elenco] WHERE Nominativo = '" & NominativoOspite.Replace("'", "''") & "'"
                 Dim dsa As DataSet
                 dsa = GestioneDB.Seleziona(pregrid, destinazione & "\DB.s3db", "")
                 ' A known name with an unknown codice fiscale is refused, and the panel stays open
@@ -534,8 +533,8 @@ Partial Public Class Form1
 
                     ' The guest goes into both Elenco and ElencoOspiti under the same code, with
                     ' an empty password.
-                    GestioneDB.Aggiorna("INSERT INTO [Elenco] (Codice, Nominativo, password, CodiceFiscale) VALUES ('" & progr & "', '" & Rimpiazza(NominativoOspite.Replace("''", "'")) & "', '', '" & TextBox7.Text.ToUpper.Replace("'", "''") & "')", destinazione & "\DB.s3db", "")
-                    GestioneDB.Aggiorna("INSERT INTO [ElencoOspiti] (Codice, Nominativo, password, CodiceFiscale) VALUES ('" & progr & "', '" & Rimpiazza(NominativoOspite.Replace("''", "'")) & "', '', '" & TextBox7.Text.ToUpper.Replace("'", "''") & "')", destinazione & "\DB.s3db", "")
+                    GestioneDB.Aggiorna("INSERT INTO [Elenco] (Codice, Nominativo, password, CodiceFiscale) VALUES ('" & progr & "', '" & Rimpiazza(NominativoOspite) & "', '', '" & TextBox7.Text.ToUpper.Replace("'", "''") & "')", destinazione & "\DB.s3db", "")
+                    GestioneDB.Aggiorna("INSERT INTO [ElencoOspiti] (Codice, Nominativo, password, CodiceFiscale) VALUES ('" & progr & "', '" & Rimpiazza(NominativoOspite) & "', '', '" & TextBox7.Text.ToUpper.Replace("'", "''") & "')", destinazione & "\DB.s3db", "")
 
 
                     Dim aggiy As String
@@ -548,7 +547,7 @@ Partial Public Class Form1
                     Sleep(50)
                     Dim writera As StreamWriter = New StreamWriter(destinazione & "\Elenco.csv")
                     writera.Write(aggiy)
-                    writera.WriteLine(progr & ";" & NominativoOspite.Replace("''", "'"))
+                    writera.WriteLine(progr & ";" & NominativoOspite)
                     writera.Close()
                     Sleep(800)
 
