@@ -280,11 +280,7 @@ Partial Public Class Form1
 
                         If dsclienti1.Tables(0).Rows(x).Item(4).ToString = "I" Then 'l'ultimo della lista si è messo in ingresso ed è ancora dentro
                             Dim dsCOM As New DataSet
-                            ' A job started today comes first; yesterday's is taken only when there is none.
-                            dsCOM = GestioneDB.Seleziona("Select * from CommesseInOut where coddip = '" & dsclienti1.Tables(0).Rows(x).Item(1).ToString.Replace("'", "''") & "' and Data like '" & dataa & "%' order by data desc", destinazione & "\" & "Inout.s3db", "")
-                            If dsCOM.Tables(0).Rows.Count = 0 Then
-                                dsCOM = GestioneDB.Seleziona("Select * from CommesseInOut where coddip = '" & dsclienti1.Tables(0).Rows(x).Item(1).ToString.Replace("'", "''") & "' and Data like '" & datof & "%' order by data desc", destinazione & "\" & "Inout.s3db", "")
-                            End If
+                            dsCOM = commesseDiOggiOIeri(dsclienti1.Tables(0).Rows(x).Item(1).ToString, dataa, datof)
                             If dsCOM.Tables(0).Rows.Count = 0 Then
                                 If contimbratura Then
                                     listatotinout = listatotinout & dsclienti1.Tables(0).Rows(x).Item(2).ToString & "|" & dsclienti1.Tables(0).Rows(x).Item(6).ToString.Substring(11) & ";"
@@ -318,11 +314,7 @@ Partial Public Class Form1
 
                             If dsclienti1.Tables(0).Rows(x).Item(4).ToString = "I" Then 'si è messo in ingresso ed è ancora dentro
                                 Dim dsCOM1 As New DataSet
-                                ' A job started today comes first; yesterday's is taken only when there is none.
-                                dsCOM1 = GestioneDB.Seleziona("Select * from CommesseInOut where coddip = '" & dsclienti1.Tables(0).Rows(x).Item(1).ToString.Replace("'", "''") & "' and Data like '" & dataa & "%' order by data desc", destinazione & "\" & "Inout.s3db", "")
-                                If dsCOM1.Tables(0).Rows.Count = 0 Then
-                                    dsCOM1 = GestioneDB.Seleziona("Select * from CommesseInOut where coddip = '" & dsclienti1.Tables(0).Rows(x).Item(1).ToString.Replace("'", "''") & "' and Data like '" & datof & "%' order by data desc", destinazione & "\" & "Inout.s3db", "")
-                                End If
+                                dsCOM1 = commesseDiOggiOIeri(dsclienti1.Tables(0).Rows(x).Item(1).ToString, dataa, datof)
                                 If dsCOM1.Tables(0).Rows.Count = 0 Then
                                     If contimbratura Then
                                         listatotinout = listatotinout & dsclienti1.Tables(0).Rows(x).Item(2).ToString & "|" & dsclienti1.Tables(0).Rows(x).Item(6).ToString.Substring(11) & ";"
@@ -355,6 +347,19 @@ Partial Public Class Form1
         ' call.
         Me.listatotinout = listatotinout
         Return ""
+    End Function
+
+    ''' <summary>
+    ''' The job events of coddip, newest first: today's (dataa), or yesterday's (datof) when today
+    ''' has none. A job event holds no date of the stamp it follows, so today's job goes first.
+    ''' </summary>
+    Private Function commesseDiOggiOIeri(ByVal coddip As String, ByVal dataa As String, ByVal datof As String) As DataSet
+        Dim ds As DataSet = Nothing
+        For Each giorno In {dataa, datof}
+            ds = GestioneDB.Seleziona("Select * from CommesseInOut where coddip = '" & coddip.Replace("'", "''") & "' and Data like '" & giorno & "%' order by data desc", destinazione & "\" & "Inout.s3db", "")
+            If ds.Tables(0).Rows.Count > 0 Then Exit For
+        Next
+        Return ds
     End Function
 
 
