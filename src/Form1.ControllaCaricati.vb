@@ -31,6 +31,7 @@ Partial Public Class Form1
         Dim Pubblicazioni As String
         Pubblicazioni = ""
         Dim stringadipubb As String = ""
+        Dim salvaData As Boolean = False
 
 
         Try
@@ -44,10 +45,11 @@ Partial Public Class Form1
 
             Dim datatempultima As Date = Today.Date.AddDays(-1)
             Dim datatempprimo As Date = Today.Date.AddDays(-31)
-            ' This file holds the date of the last run. If it already holds today's date, the
-            ' check and the upload are skipped for the rest of the day. CDate runs before that
-            ' test, so content that is not a date goes to the Catch below and the file is not
-            ' rewritten.
+            ' This file holds the date of the last complete run. If it already holds today's
+            ' date, the check and the upload are skipped for the rest of the day. CDate runs
+            ' before that test, so content that is not a date goes to the Catch below and the
+            ' file is not rewritten. Today's date is written at the end, only once the server
+            ' was read and the missing records, if any, were sent.
             If File.Exists(destinazione & "\contollodati.txt") Then
                 Dim a As StreamReader = New StreamReader(destinazione & "\contollodati.txt")
 
@@ -58,15 +60,11 @@ Partial Public Class Form1
                 If pippo = Today.Date.ToString Then
                     Exit Try
                 Else
-                    Dim ScriviFileContatore As New IO.StreamWriter(destinazione & "\contollodati.txt", False)
-                    ScriviFileContatore.WriteLine(Date.Today.Date.ToString)
-                    ScriviFileContatore.Close()
+                    salvaData = True
                 End If
             Else
 
-                Dim ScriviFileContatore As New IO.StreamWriter(destinazione & "\contollodati.txt", False)
-                ScriviFileContatore.WriteLine(Date.Today.Date.ToString)
-                ScriviFileContatore.Close()
+                salvaData = True
                 ' On the first run the window starts at this date. Day and month are equal, so the
                 ' literal reads the same in either order.
                 datatempprimo = "01/01/2014"
@@ -223,6 +221,7 @@ Partial Public Class Form1
             End Try
             command.Dispose()
         Catch ex As Exception
+            salvaData = False
             ' Errors are written to both Errori.s3db copies, in the startup folder and in
             ' destinazione.
             Dim Data As String = "Errore sub controlliamobene"
@@ -276,7 +275,7 @@ Partial Public Class Form1
                 GestioneDB.Aggiorna(rigaSql, Application.StartupPath & "\Errori.s3db", "")
                 GestioneDB.Aggiorna(rigaSql, destinazione & "\Errori.s3db", "")
                 ' The CSV is already written at this point. Records still missing are found again
-                ' on the next day's run, because the window starts at the stored run date.
+                ' on the next run, because the stored run date is not moved on.
                 Exit Function
             End Try
             Dim resp As System.Net.WebResponse
@@ -304,6 +303,7 @@ Partial Public Class Form1
                 resp.Close()
                 rp = swa
             Catch ex As Exception
+                salvaData = False
                 Dim trace As New StackTrace(ex, True)
                 Dim errore As String = "4 Aggiornamento controlliamobene"
                 Dim rigaSql As String = "INSERT INTO [Errori] ([Data], [Categoris], [Descrizione]) VALUES('" & Now.ToString & "', '" & errore.Replace("'", "''") & "', '" & ex.ToString.Replace("'", "''") & "');"
@@ -327,6 +327,11 @@ Partial Public Class Form1
             Next
         End If
 
+        If salvaData Then
+            Dim ScriviFileContatore As New IO.StreamWriter(destinazione & "\contollodati.txt", False)
+            ScriviFileContatore.WriteLine(Date.Today.Date.ToString)
+            ScriviFileContatore.Close()
+        End If
         Return ""
     End Function
     Private Sub Button15_Click(sender As System.Object, e As System.EventArgs) Handles Button15.Click
