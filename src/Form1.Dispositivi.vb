@@ -31,6 +31,10 @@ Partial Public Class Form1
                            ByVal enumerationType As Short)
 
         Try
+            ' A module that went away is reported too: nothing is made or sent for it.
+            If enumerationType = IPConnection.ENUMERATION_TYPE_DISCONNECTED Then
+                Exit Sub
+            End If
 
             If deviceIdentifier = Global.Tinkerforge.BrickMaster.DEVICE_IDENTIFIER Then
                 If UIDMaster = "" Then
@@ -161,9 +165,6 @@ Partial Public Class Form1
                 motion1 = New BrickletMotionDetectorV2(UIDMotionv21, ipcon)
                 AddHandler motion1.MotionDetectedCallback, AddressOf MotionDetectedCB
 
-            End If
-            If enumerationType = IPConnection.ENUMERATION_TYPE_DISCONNECTED Then
-                Exit Sub
             End If
         Catch e As Exception
             ' On any failure the error is appended to elencoErrori, the LCD, first NFC, buzzer and

@@ -81,6 +81,16 @@ Public Class TinkerforgeTest
     End Sub
 
     ' The unknown tag goes to the code box marked ErroreNFC and is refused as an unknown code.
+    ' A module reported as gone gets no new binding, and nothing is sent to it.
+    <Fact>
+    Public Sub UnModuloStaccatoNonRiceveComandi()
+        Dim rilevatore = AvviaConModuli()
+        Dim pulizie = Function() Registro().Split({vbLf}, StringSplitOptions.None).Count(Function(r) r.Contains("lcd ClearDisplay()"))
+        Dim prima = pulizie()
+        rilevatore.EnumerateCB(Nothing, "lcd", "0", "a"c, {1S, 0S, 0S}, {2S, 0S, 0S}, Tinkerforge.BrickletLCD20x4.DEVICE_IDENTIFIER, Tinkerforge.IPConnection.ENUMERATION_TYPE_DISCONNECTED)
+        Assert.Equal(prima, pulizie())
+    End Sub
+
     <Fact>
     Public Sub UnTagSconosciutoERifiutatoConIlSuoMessaggio()
         Dim rilevatore = AvviaConModuli()
