@@ -409,7 +409,7 @@ Partial Public Class Form1
                                 GoTo fine
                             End If
                             inizio = guardaseg.Substring(0, guardaseg.IndexOf(";"))
-                            If inizio.Contains(TextBox1.Text) = True Then
+                            If inizio.Trim = TextBox1.Text Then
                                 giornobuono = True
                                 Exit For
                             End If
@@ -632,8 +632,8 @@ Super:
 
                 ' {vbCrLf} becomes a single Char, the carriage return, so rows are split on CR
                 ' only. "A;08:00" CRLF "B;09:00" CRLF gives "A;08:00", LF + "B;09:00" and a final
-                ' LF. The loop stops at Length - 2 to skip that last piece, and Contains still
-                ' finds a code behind the leading LF.
+                ' LF. The loop stops at Length - 2 to skip that last piece, and Trim takes away
+                ' the leading LF before the code is compared.
                 Dim delimitator1 As Char() = {vbCrLf}
                 Dim parole As String() = readlines.Split(delimitator1)
 
@@ -651,9 +651,9 @@ Super:
                     End If
 
                     inizio = guardaseg.Substring(0, guardaseg.IndexOf(";"))
-                    ' Contains matches the typed code anywhere in the code field, and the first
-                    ' such row is used.
-                    If inizio.Contains(TextBox1.Text) = True Then
+                    ' The code field, less the line feed left by the split, must equal the typed
+                    ' code; the first such row is used.
+                    If inizio.Trim = TextBox1.Text Then
                         giornobuono = True
                         Exit For
                     End If
@@ -901,7 +901,7 @@ ultimo:
                             GoTo fine
                         End If
                         inizio = guardaseg.Substring(0, guardaseg.IndexOf(";"))
-                        If inizio.Contains(TextBox1.Text) = True Then
+                        If inizio.Trim = TextBox1.Text Then
                             giornobuono = True
 
                             Exit For
@@ -1294,7 +1294,7 @@ errore1987:
         entrata = oggimeno Mod 2
         ' With InOut and AgEl, the direction comes from the database instead of the row position.
         ' A newest record today of "I" means exit, and no record today means entry, except under
-        ' Turni, where yesterday's first returned record being "I" makes it an exit. oggimeno and
+        ' Turni, where yesterday's newest record being "I" makes it an exit. oggimeno and
         ' the daily file are not changed.
         If InOut = True And AgEl = "Si" Then
             Dim giornoIO, meseIO, annoIO, dataIO, queryIO As String
@@ -1322,7 +1322,7 @@ errore1987:
                     If meseIeri.Length = 1 Then meseIeri = "0" & meseIeri
                     annoIeri = dataIeri(2).ToString
                     dataIeriTesto = giornoIeri & "/" & meseIeri & "/" & annoIeri
-                    queryIO = "Select * from timbrature where coddip = '" & TextBox1.Text.Replace("'", "''") & "' and Locale like '" & dataIeriTesto & "%' "
+                    queryIO = "Select * from timbrature where coddip = '" & TextBox1.Text.Replace("'", "''") & "' and Locale like '" & dataIeriTesto & "%' order by id desc"
                     Dim resuIeri As Data.DataSet
                     resuIeri = New Data.DataSet
                     resuIeri = GestioneDB.Seleziona(queryIO, destinazione & "\InOut.s3db", "")
@@ -2184,7 +2184,7 @@ superping:
                     If appoggioprec <= 1 Then GoTo fine
 
                     inizio = guardaseg.Substring(0, guardaseg.IndexOf(";"))
-                    If inizio.Contains(codice) = True Then
+                    If inizio.Trim = codice Then
                         giornobuono = True
                         Exit For
                     End If
