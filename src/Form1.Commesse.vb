@@ -90,9 +90,9 @@ Partial Public Class Form1
             ' The last element of the split is whatever follows the final line break, so the loop
             ' stops one short of it.
             For w = 0 To CShort(arryrighe.Length - 2)
-                ' Each row is keyed by "employee code;date". The first row holding that key gets
-                ' the new time appended instead of a new row.
-                If arryrighe(w).IndexOf(cercato) = -1 Then
+                ' Each row is keyed by "employee code;date". The first row starting with that key
+                ' gets the new time appended instead of a new row.
+                If Not arryrighe(w).TrimStart(CChar(vbLf)).StartsWith(cercato) Then
 
                 Else
                     trovato = True
@@ -194,7 +194,7 @@ Partial Public Class Form1
 
 
             For w = 0 To CShort(arryrighe.Length - 2)
-                If arryrighe(w).IndexOf(cercato) = -1 Then
+                If Not arryrighe(w).TrimStart(CChar(vbLf)).StartsWith(cercato) Then
 
                 Else
                     trovato = True
@@ -334,9 +334,8 @@ Partial Public Class Form1
                 If entrata = True Then
                     Dim esiste1 As Boolean = False
                     For w As Int16 = 0 To ListBox1.Items.Count - 1
-                        ' Matching is by substring, so an entry that only contains nome also
-                        ' counts as present.
-                        If ListBox1.Items.Item(CInt(w)).IndexOf(nome) <> -1 Then
+                        ' An entry counts as present when its name, before any "|", is nome.
+                        If nomeDellaVoce(ListBox1.Items.Item(CInt(w)).ToString) = nome Then
                             esiste1 = True
                         End If
                     Next w
@@ -345,8 +344,8 @@ Partial Public Class Form1
                     End If
                 Else
                     For w As Int16 = 0 To ListBox1.Items.Count - 1
-                        If ListBox1.Items.Item(CInt(w)).IndexOf(nome) <> -1 Then
-                            ' An exact entry is a plain presence. A longer entry holding nome also
+                        If nomeDellaVoce(ListBox1.Items.Item(CInt(w)).ToString) = nome Then
+                            ' An exact entry is a plain presence. A longer entry of nome also
                             ' carries an open job, which is closed after removing it.
                             If ListBox1.Items.Item(CInt(w)).ToString = nome Then
                                 ListBox1.Items.Remove(nome)

@@ -415,9 +415,9 @@ Partial Public Class Form1
                                 dds = GestioneDB.Seleziona("SELECT * FROM [Elenco] WHERE Codice ='" & elem(0).Replace("'", "''") & "'", destinazione & "\DB.s3db", "")
                                 If dds.Tables.Count = 0 OrElse dds.Tables(0).Rows.Count = 0 Then Exit For
                                 caambiare = dds.Tables(0).Rows(0).Item(1).ToString
-                                ' The match is by substring, so every item containing the name
-                                ' gets the job text.
-                                If ListBox1.Items(pp2).IndexOf(caambiare) <> -1 Then
+                                ' The item whose name, before any "|", is this name gets the
+                                ' job text.
+                                If nomeDellaVoce(ListBox1.Items(pp2).ToString) = caambiare Then
 
                                     ' The job code is the file name without ".csv".
                                     camb = My.Computer.FileSystem.GetName(nomefile(cc))
