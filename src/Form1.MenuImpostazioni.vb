@@ -328,7 +328,7 @@ linkzz:
                 If an.IndexOf(";") <> -1 And an.ToUpper.IndexOf("CODICE;") = -1 Then
                     Dim all As String() = an.Split(";")
                     ' Single quotes are doubled so the values stay inside the SQL string literals.
-                    cercacommessa = Seleziona("SELECT * FROM [Commesse] WHERE Codice = '" & all(0).Replace("'", "''") & "'", destinazione & "\DB.s3db", "")
+                    cercacommessa = Seleziona("SELECT * FROM [Commesse] WHERE Codice = '" & all(0).ToUpper().Replace("'", "''") & "'", destinazione & "\DB.s3db", "")
                     ' Only exactly one match updates. Zero matches, or duplicate codes, fall
                     ' through to an INSERT.
                     If cercacommessa.Tables(0).Rows.Count = 1 Then

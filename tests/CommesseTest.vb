@@ -49,6 +49,22 @@ Public Class CommesseTest
         Assert.Equal({"C00001", "POSA", "10:00:00", "02:30:00", "07:30:00"}, riepilogo.ItemArray.Select(Function(v) v.ToString))
     End Sub
 
+    ' nuove_comm.csv (read with agg_comm.txt) updates the job whose code it gives in lower case.
+    <Fact>
+    Public Sub UnaCommessaDelCsvInMinuscoloAggiornaQuellaCheCE()
+        Dim rilevatore = Terminale.Avvia("000001;ROSSI MARIO")
+        GestioneDB.AggiornaP("INSERT INTO [Commesse] (Codice, Descrizione) VALUES ('C00001', 'POSA')", Db)
+        File.WriteAllText(Path.Combine(Terminale.Cartella, "nuove_comm.csv"), "c00001;scavo" & vbCrLf)
+        File.WriteAllText(Path.Combine(Application.StartupPath, "agg_comm.txt"), "")
+        Try
+            rilevatore.caricacommesse()
+        Finally
+            File.Delete(Path.Combine(Application.StartupPath, "agg_comm.txt"))
+        End Try
+        Dim commesse = GestioneDB.Seleziona("SELECT Codice, Descrizione FROM [Commesse]", Db, "").Tables(0)
+        Assert.Equal({"C00001;SCAVO"}, commesse.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString & ";" & r(1).ToString))
+    End Sub
+
     ' Only a known person on an open job is recorded.
     <Fact>
     Public Sub CommessaTerminataOCodiceSconosciutoNonRegistrano()
