@@ -574,8 +574,8 @@ Public Class Form25
         Dim numriga As Integer
 
         CONTESTODB.Open()
-        ' comboBox1 must hold an ID that has a row in the table. Otherwise Tables(0) or Rows(0)
-        ' below throws.
+        ' comboBox1 must hold an ID that has a row in the table. Otherwise there is nothing to
+        ' compare.
         If comboBox1.Text <> "" Then
             Dim Parsing() As String = comboBox1.Text.Split("-")
             SQL = "SELECT * FROM " & tabella & " WHERE ID = @ID"
@@ -586,6 +586,7 @@ Public Class Form25
         End If
 
         CONTESTODB.Close()
+        If tabellaDB.Tables.Count = 0 OrElse tabellaDB.Tables(0).Rows.Count = 0 Then Exit Sub
         If IsDBNull(tabellaDB.Tables(0).Rows(0).Item(1)) Then
         End If
         If IsDBNull(tabellaDB.Tables(0).Rows(0).Item(2)) Then
