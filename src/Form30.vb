@@ -521,8 +521,8 @@ Public Class Form30
         End If
 
 
-        ' An empty file name means no file was chosen and the import stops.
-        OFD1.ShowDialog()
+        ' An empty file name means no file was chosen and the import stops. A cancel empties it.
+        If OFD1.ShowDialog() <> DialogResult.OK Then OFD1.FileName = ""
         If OFD1.FileName = "" Then
             Exit Sub
         End If

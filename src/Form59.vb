@@ -323,7 +323,7 @@ aggiorna:
 
 
     Private Sub Button7_Click(sender As System.Object, e As System.EventArgs) Handles Button7.Click
-        OFD1.ShowDialog()
+        If OFD1.ShowDialog() <> DialogResult.OK Then OFD1.FileName = ""
         Dim stringafile As String
         If OFD1.FileName <> "" Then
             stringafile = DaCSVaDB3(OFD1.FileName)
@@ -369,41 +369,39 @@ aggiorna:
                                 Dim sqlcomm As New SqlCommand
                                 Dim sqlreader As Short
                                 Dim sqlscrivi As String
-                                For i As Integer = 0 To DataGridView1.SelectedRows.Count - 1
-                                    Try
-                                        sqlscrivi = "DELETE FROM dbo.ElencoPersone WHERE Username = 'eltavex1' AND Code_ID = @codeid"
-                                        sqlcomm = New SqlCommand(sqlscrivi, connstring)
-                                        sqlcomm.Parameters.AddWithValue("@codeid", str(0))
-                                        sqlreader = sqlcomm.ExecuteNonQuery()
-                                    Catch ex As Exception
-                                        stringafinale = stringafinale & sqlscrivi & ", " & ex.ToString & vbNewLine
-                                    End Try
-                                    Try
-                                        sqlscrivi = "INSERT INTO dbo.ElencoPersone (Username, Code_ID, Full_Name, Personal_Password, Other_Code, Categoria, Opzionale) VALUES ('eltavex1', @codeid, @fullname, @password, @othercode, @categoria, @opzionale)"
-                                        sqlcomm = New SqlCommand(sqlscrivi, connstring)
-                                        sqlcomm.Parameters.AddWithValue("@codeid", str(0).ToString)
-                                        sqlcomm.Parameters.AddWithValue("@fullname", str(1).ToString)
-                                        sqlcomm.Parameters.AddWithValue("@password", str(2))
-                                        sqlcomm.Parameters.AddWithValue("@othercode", str(3))
-                                        sqlcomm.Parameters.AddWithValue("@categoria", str(4))
-                                        sqlcomm.Parameters.AddWithValue("@opzionale", str(5))
-                                        sqlreader = sqlcomm.ExecuteNonQuery()
-                                        If str(4).ToUpper.IndexOf("ELIMINATO") <> -1 Then
-                                            sqlscrivi = "UPDATE dbo.ElencoPersone SET Full_Name = @fullname, Other_code = @othercode, Categoria = @categoria, Opzionale = @opzionale WHERE Username Like 'eltavex%' AND Code_ID = @codeid"
-                                        Else
-                                            sqlscrivi = "UPDATE dbo.ElencoPersone SET Full_Name = @fullname, Other_code = @othercode, Categoria = @categoria, Opzionale = @opzionale WHERE Username Like 'eltavex%' AND Code_ID = @codeid AND Other_code NOT LIKE 'XXX%' AND Categoria NOT LIKE 'XXX%'"
-                                        End If
-                                        sqlcomm = New SqlCommand(sqlscrivi, connstring)
-                                        sqlcomm.Parameters.AddWithValue("@fullname", str(1))
-                                        sqlcomm.Parameters.AddWithValue("@othercode", str(3))
-                                        sqlcomm.Parameters.AddWithValue("@categoria", str(4))
-                                        sqlcomm.Parameters.AddWithValue("@opzionale", str(5))
-                                        sqlcomm.Parameters.AddWithValue("@codeid", str(0))
-                                        sqlreader = sqlcomm.ExecuteNonQuery()
-                                    Catch ex As Exception
-                                        stringafinale = stringafinale & sqlscrivi & ", " & ex.ToString & vbNewLine
-                                    End Try
-                                Next
+                                Try
+                                    sqlscrivi = "DELETE FROM dbo.ElencoPersone WHERE Username = 'eltavex1' AND Code_ID = @codeid"
+                                    sqlcomm = New SqlCommand(sqlscrivi, connstring)
+                                    sqlcomm.Parameters.AddWithValue("@codeid", str(0))
+                                    sqlreader = sqlcomm.ExecuteNonQuery()
+                                Catch ex As Exception
+                                    stringafinale = stringafinale & sqlscrivi & ", " & ex.ToString & vbNewLine
+                                End Try
+                                Try
+                                    sqlscrivi = "INSERT INTO dbo.ElencoPersone (Username, Code_ID, Full_Name, Personal_Password, Other_Code, Categoria, Opzionale) VALUES ('eltavex1', @codeid, @fullname, @password, @othercode, @categoria, @opzionale)"
+                                    sqlcomm = New SqlCommand(sqlscrivi, connstring)
+                                    sqlcomm.Parameters.AddWithValue("@codeid", str(0).ToString)
+                                    sqlcomm.Parameters.AddWithValue("@fullname", str(1).ToString)
+                                    sqlcomm.Parameters.AddWithValue("@password", str(2))
+                                    sqlcomm.Parameters.AddWithValue("@othercode", str(3))
+                                    sqlcomm.Parameters.AddWithValue("@categoria", str(4))
+                                    sqlcomm.Parameters.AddWithValue("@opzionale", str(5))
+                                    sqlreader = sqlcomm.ExecuteNonQuery()
+                                    If str(4).ToUpper.IndexOf("ELIMINATO") <> -1 Then
+                                        sqlscrivi = "UPDATE dbo.ElencoPersone SET Full_Name = @fullname, Other_code = @othercode, Categoria = @categoria, Opzionale = @opzionale WHERE Username Like 'eltavex%' AND Code_ID = @codeid"
+                                    Else
+                                        sqlscrivi = "UPDATE dbo.ElencoPersone SET Full_Name = @fullname, Other_code = @othercode, Categoria = @categoria, Opzionale = @opzionale WHERE Username Like 'eltavex%' AND Code_ID = @codeid AND Other_code NOT LIKE 'XXX%' AND Categoria NOT LIKE 'XXX%'"
+                                    End If
+                                    sqlcomm = New SqlCommand(sqlscrivi, connstring)
+                                    sqlcomm.Parameters.AddWithValue("@fullname", str(1))
+                                    sqlcomm.Parameters.AddWithValue("@othercode", str(3))
+                                    sqlcomm.Parameters.AddWithValue("@categoria", str(4))
+                                    sqlcomm.Parameters.AddWithValue("@opzionale", str(5))
+                                    sqlcomm.Parameters.AddWithValue("@codeid", str(0))
+                                    sqlreader = sqlcomm.ExecuteNonQuery()
+                                Catch ex As Exception
+                                    stringafinale = stringafinale & sqlscrivi & ", " & ex.ToString & vbNewLine
+                                End Try
                             End If
                         End If
                     End If

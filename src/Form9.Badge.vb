@@ -47,6 +47,7 @@ Partial Public Class Form9
                 objectcommand2 = New System.Data.SqlClient.SqlCommand()
                 Dim nrow As Integer
                 For i = 0 To DataGridView1.Rows.Count - 1
+                    Dim identico As Boolean = False
                     'A questo punto mi trovo già nella linea e riga sotto esame
 
                     'Devo trovare l'indice jolly nell'elenco caricato all'avvio
@@ -68,6 +69,7 @@ Partial Public Class Form9
                             Dim nuovonominativo As String = DataGridView1.Rows(i).Cells(2).Value.ToString.ToUpper
                             If nuovaopzionalestr = ULEsplit(1).ToUpper And nuovonominativo = ULEsplit(2).ToUpper And nuovapassword = ULEsplit(3).ToUpper And nuovaotherid = ULEsplit(4).ToUpper And nuovacategoria = ULEsplit(5).ToUpper Then
                                 'Tutto identico non faccio nulla
+                                identico = True
                                 Exit For
                             Else
                                 ' cancello e inserisco
@@ -84,6 +86,7 @@ Partial Public Class Form9
                     Next
 
                     'CODICE CHE ESEGUO SE HO ELIMINATO
+                    If identico Then Continue For
                     selectSQL = "INSERT INTO dbo.ElencoPersone (Username, Code_ID, Full_Name, Personal_Password, Other_Code, Categoria, Opzionale) VALUES (@Username, @Code_ID, @Full_Name, @Personal_Password, @Other_Code, @Categoria, @Opzionale)"
                     objectcommand2 = New System.Data.SqlClient.SqlCommand(selectSQL, objectconnection)
                     objectcommand2.Parameters.AddWithValue("@Username", username2)
@@ -223,7 +226,9 @@ Partial Public Class Form9
                                 End Using
 
                             Catch ex As Exception
-
+                                ' The photo on the server is already deleted: the error ends the
+                                ' upload and is shown instead of the success message.
+                                Throw
 
                             End Try
                         Else
@@ -254,7 +259,7 @@ Partial Public Class Form9
     Private Sub Button16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button16.Click
         ' Carica dati da CSV
 
-        OFD1.ShowDialog()
+        If OFD1.ShowDialog() <> DialogResult.OK Then OFD1.FileName = ""
         If Not OFD1.FileName = "" Then
             DaCSVaDB3(OFD1.FileName)
             MsgBox(XmlDoc.SelectSingleNode("//root/" & Name & "/Msg20").InnerText.Trim)
@@ -364,10 +369,10 @@ Fuori:
 
         For i = 0 To DataGridView1.SelectedRows.Count - 1
             Try
-                Dim selectSQL As String = "DELETE FROM [" & nomeTabella & "] WHERE ([" & DataGridView1.Columns(0).HeaderText & "] = '" & TrovaText(DataGridView1.Columns(i).HeaderText) & "')"
+                Dim selectSQL As String = "DELETE FROM [" & nomeTabella & "] WHERE ([" & DataGridView1.Columns(0).HeaderText & "] = '" & DataGridView1.SelectedRows(i).Cells(0).Value.ToString.Replace("'", "''") & "')"
                 GestioneDB.Aggiorna(selectSQL, Form1.destinazione & "\DB.s3db", "")
 
-                selectSQL = "DELETE FROM [ElencoGT] WHERE ([" & DataGridView1.Columns(0).HeaderText & "] = '" & TrovaText(DataGridView1.Columns(15).HeaderText) & "')"
+                selectSQL = "DELETE FROM [ElencoGT] WHERE ([" & DataGridView1.Columns(0).HeaderText & "] = '" & DataGridView1.SelectedRows(i).Cells(0).Value.ToString.Replace("'", "''") & "')"
                 GestioneDB.Aggiorna(selectSQL, Form1.destinazione & "\DB.s3db", "")
                 If Form1.InOut = True Then
                     MsgBox(XmlDoc.SelectSingleNode("//root/" & Name & "/Msg3").InnerText.Trim)

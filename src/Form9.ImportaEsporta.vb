@@ -322,7 +322,7 @@ Partial Public Class Form9
             ' The separator text is placed literally between fields.
             Dim separatore As String = ComboBox1.Text
 
-            sw.WriteLine("Codice" & separatore & "Nominativo" & separatore & "Password" & separatore & "CodiceFiscale" & separatore & "Categoria" & separatore & "OpzionaleOpzionale2Opzionale3Opzionale4Opzionale5Opzionale6")
+            sw.WriteLine("Codice" & separatore & "Nominativo" & separatore & "Password" & separatore & "CodiceFiscale" & separatore & "Categoria" & separatore & "Opzionale" & separatore & "Opzionale2" & separatore & "Opzionale3" & separatore & "Opzionale4" & separatore & "Opzionale5" & separatore & "Opzionale6")
             Dim i As Integer = 0
             ' The export walks the whole table, not the filtered view, so a filter in TextBox4
             ' does not narrow it. Values are written as they are, unquoted, and the table
@@ -370,9 +370,8 @@ Partial Public Class Form9
 
     Private Sub Button11_Click(sender As System.Object, e As System.EventArgs) Handles Button11.Click
 
-        OFD1.ShowDialog()
-        ' The dialog result is not read; FileName decides. After a cancel it keeps whatever
-        ' value it already had.
+        ' After a cancel FileName would keep the file of an earlier import, so it is cleared.
+        If OFD1.ShowDialog() <> DialogResult.OK Then OFD1.FileName = ""
         If OFD1.FileName <> "" Then
 
             ' Form1.opzioneX selects which import routine reads the CSV.
@@ -391,7 +390,7 @@ Partial Public Class Form9
 
     Private Sub Button2_Click_1(sender As System.Object, e As System.EventArgs) Handles Button20.Click
         Try
-            OFD2.ShowDialog()
+            If OFD2.ShowDialog() <> DialogResult.OK Then OFD2.FileName = ""
 
             ' The folder is created even when the dialog was cancelled, so later photo lookups
             ' always have a parent folder.

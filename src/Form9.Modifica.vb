@@ -109,15 +109,14 @@ Partial Public Class Form9
                     Catch ex As Exception
                     End Try
                 Next
-                ' Confirming deletes every record with this tax code from both tables, including
-                ' the one being edited, and then saves the form as a new record.
+                ' Confirming deletes the other records with this tax code from both tables, and
+                ' then saves the form: an update when its code is already there, else a new record.
                 If conCFT >= 1 Then
                     If MsgBox(XmlDoc.SelectSingleNode("//root/" & Me.Name & "/Msg10").InnerText.Trim, vbYesNo) = MsgBoxResult.Yes Then
-                        Dim strD As String = "DELETE FROM [" & nomeTabella & "] WHERE ([CodiceFiscale] = '" & CodiceFiscaleTextBox.Text.Replace("'", "''") & "')"
+                        Dim strD As String = "DELETE FROM [" & nomeTabella & "] WHERE ([CodiceFiscale] = '" & CodiceFiscaleTextBox.Text.Replace("'", "''") & "' AND [Codice] <> '" & CodiceTextBox.Text.Replace("'", "''") & "')"
                         GestioneDB.Aggiorna(strD, Form1.destinazione & "\DB.s3db", "")
-                        strD = "DELETE FROM [ElencoGT] WHERE ([CodiceFiscale] = '" & CodiceFiscaleTextBox.Text.Replace("'", "''") & "')"
+                        strD = "DELETE FROM [ElencoGT] WHERE ([CodiceFiscale] = '" & CodiceFiscaleTextBox.Text.Replace("'", "''") & "' AND [Codice] <> '" & CodiceTextBox.Text.Replace("'", "''") & "')"
                         GestioneDB.Aggiorna(strD, Form1.destinazione & "\DB.s3db", "")
-                        modifica = False
                     Else
                         Exit Try
                     End If

@@ -45,18 +45,58 @@ Public Class Form9Test
     End Sub
 
     ' The file starts with the header as Button9 exports it; the code already in the list keeps its
-    ' person, and a blank line does not end the file.
+    ' person, and a blank line does not end the file. A cancelled dialog imports nothing again.
     <Fact>
     Public Sub LImportazioneCsvSaltaChiEGiaInElenco()
         Dim rilevatore = Terminale.Avvia("000001;ROSSI MARIO")
         Dim csv = Path.Combine(Terminale.Cartella, "Importa.csv")
-        File.WriteAllText(csv, "Codice;Nominativo;Password;CodiceFiscale;Categoria;OpzionaleOpzionale2Opzionale3Opzionale4Opzionale5Opzionale6" & vbCrLf &
+        File.WriteAllText(csv, "Codice;Nominativo;Password;CodiceFiscale;Categoria;Opzionale;Opzionale2;Opzionale3;Opzionale4;Opzionale5;Opzionale6" & vbCrLf &
                           "000001;Altro Nome;;;;;;;;;" & vbCrLf & vbCrLf & "000002;Bianchi Anna;;;;;;;;;" & vbCrLf)
         Dim elenco = ApriElenco(rilevatore)
         Try
             elenco.OFD1.FileName = csv
             Assert.Equal({Testo("Msg20")}, Messaggi(Sub() elenco.Button11.PerformClick()))
             Assert.Equal({"000001;ROSSI MARIO", "000002;BIANCHI ANNA"}, Nominativi())
+            Assert.Equal({"Selezionare un file"}, Messaggi(Sub() elenco.Button11.PerformClick(), DialogResult.Cancel))
+        Finally
+            elenco.Close()
+        End Try
+    End Sub
+
+    ' The export (Button9) has a header field for each column of the rows.
+    <Fact>
+    Public Sub LEsportazioneCsvHaUnaTestataPerOgniColonna()
+        Dim rilevatore = Terminale.Avvia("000001;ROSSI MARIO")
+        Dim csv = Path.Combine(Terminale.Cartella, "Esporta.csv")
+        Dim elenco = ApriElenco(rilevatore)
+        Try
+            elenco.ComboBox1.Text = ";"
+            elenco.SFD.FileName = csv
+            Messaggi(Sub() elenco.Button9.PerformClick())
+            Dim righe = File.ReadAllLines(csv)
+            Assert.Equal(11, righe(0).Split(";"c).Length)
+            Assert.Equal(11, righe(1).Split(";"c).Length)
+        Finally
+            elenco.Close()
+        End Try
+    End Sub
+
+    ' Giving a person the tax code of another, and confirming, deletes the other and keeps the
+    ' person with the new tax code.
+    <Fact>
+    Public Sub UnCodiceFiscaleDiUnAltroSostituisceLAltro()
+        Dim rilevatore = Terminale.Avvia("000001;ROSSI MARIO", "000002;BIANCHI ANNA")
+        GestioneDB.AggiornaP("UPDATE [Elenco] SET CodiceFiscale = 'RSSMRA80A01H501U' WHERE Codice = '000001'", Terminale.Cartella & "\DB.s3db")
+        GestioneDB.AggiornaP("UPDATE [Elenco] SET CodiceFiscale = 'BNCNNA80A41H501X' WHERE Codice = '000002'", Terminale.Cartella & "\DB.s3db")
+        Dim elenco = ApriElenco(rilevatore)
+        Try
+            elenco.CodiceTextBox.Text = "000001"
+            elenco.NominativoTextBox.Text = "ROSSI MARIO"
+            elenco.PasswordTextBox.Text = ""
+            elenco.CodiceFiscaleTextBox.Text = "BNCNNA80A41H501X"
+            Assert.Equal({Testo("Msg10"), Testo("Msg23"), Testo("Msg12")}, Messaggi(Sub() elenco.Button4.PerformClick(), DialogResult.Yes))
+            Assert.Equal({"000001;ROSSI MARIO"}, Nominativi())
+            Assert.Equal("BNCNNA80A41H501X", GestioneDB.Seleziona("SELECT CodiceFiscale FROM [Elenco]", Terminale.Cartella & "\DB.s3db", "").Tables(0).Rows(0)(0))
         Finally
             elenco.Close()
         End Try
@@ -130,7 +170,8 @@ Public Class Form9Test
     End Function
 
     ' Runs azione, answering each message box it shows with risposta (or its only button), and
-    ' returns their texts. A file dialog is closed after a second, which leaves its FileName as it was set.
+    ' returns their texts. A file dialog is answered after a second: closed when risposta is Cancel,
+    ' otherwise with its Open or Save button, which takes its FileName as it was set.
     Private Function Messaggi(ByVal azione As Action, Optional ByVal risposta As DialogResult = DialogResult.OK) As String()
         Dim testi As New List(Of String)
         Dim aperto = 0
@@ -149,7 +190,8 @@ Public Class Form9Test
                         aperto += 1
                         If aperto >= 10 Then
                             aperto = 0
-                            finestra.Close()
+                            Dim apri = finestra.Controls.OfType(Of Button)().FirstOrDefault(Function(p) p.Text = "Open" Or p.Text = "Save")
+                            If risposta = DialogResult.Cancel Or apri Is Nothing Then finestra.Close() Else apri.PerformClick()
                         End If
                     End If
                 Next
