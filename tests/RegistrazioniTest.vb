@@ -28,6 +28,8 @@ Public Class RegistrazioniTest
         Terminale.Timbra(rilevatore, "000001")
         Terminale.Attendi(1000)
         Terminale.Timbra(rilevatore, "000001")
+        ' The stamps reach InOut Timbrature from a pool thread.
+        Terminale.AttendiFinche(Function() Terminale.Timbrature().Rows.Count >= 2)
         Dim riga = Terminale.FileDelGiorno().Trim
 
         Dim aggiunta = RilevatoreVirtuale.My.MyProject.Forms.Form27
@@ -68,6 +70,7 @@ Public Class RegistrazioniTest
 
         Terminale.Timbra(rilevatore, "000002")
         Assert.Matches("^" & riga & "000002;\d\d:\d\d:\d\d\r\n$", Terminale.FileDelGiorno())
+        Terminale.AttendiFinche(Function() Terminale.Timbrature().Rows.Count >= 2)
         Assert.Equal(2, Terminale.Timbrature().Rows.Count)
     End Sub
     ' Form16, opened by a personal password: the arrows leave it open to move through the rows, any
