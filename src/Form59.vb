@@ -228,14 +228,17 @@ aggiorna:
             Dim sqlcomm As SqlCommand
             Dim sqlreader As Short
             Dim Zangolare1 As String
+            Dim errore As Exception = Nothing
             For a As Integer = 0 To TreeView1.Nodes.Count - 1
                 If TreeView1.Nodes(a).Checked = True Then
                     sqlcomm = New SqlCommand()
                     connString.Open()
                     For i As Integer = 0 To DataGridView1.SelectedRows.Count - 1
+                        ' The delete and the insert form one transaction, so a failed insert keeps the old row.
+                        Dim transazione As SqlTransaction = connString.BeginTransaction()
                         Try
                             Zangolare1 = "DELETE FROM dbo.ElencoPersone WHERE Username = @username AND Code_ID = @codeid"
-                            sqlcomm = New SqlCommand(Zangolare1, connstring)
+                            sqlcomm = New SqlCommand(Zangolare1, connstring, transazione)
                             sqlcomm.Parameters.AddWithValue("@username", TreeView1.Nodes(a).Text.ToString)
                             sqlcomm.Parameters.AddWithValue("@codeid", DataGridView1.SelectedRows(i).Cells(0).Value.ToString)
                             sqlreader = sqlcomm.ExecuteNonQuery()
@@ -244,7 +247,7 @@ aggiorna:
                         End Try
                         Try
                             Zangolare1 = "INSERT INTO dbo.ElencoPersone (Username, Code_ID, Full_Name, Personal_Password, Other_Code, Categoria, Opzionale) VALUES (@username, @codeid, @fullname, @password, @othercode, @categoria, @opzionale)"
-                            sqlcomm = New SqlCommand(Zangolare1, connstring)
+                            sqlcomm = New SqlCommand(Zangolare1, connstring, transazione)
                             sqlcomm.Parameters.AddWithValue("@username", TreeView1.Nodes(a).Text.ToString)
                             sqlcomm.Parameters.AddWithValue("@codeid", DataGridView1.SelectedRows(i).Cells(0).Value.ToString)
                             sqlcomm.Parameters.AddWithValue("@fullname", DataGridView1.SelectedRows(i).Cells(1).Value.ToString)
@@ -253,8 +256,10 @@ aggiorna:
                             sqlcomm.Parameters.AddWithValue("@categoria", DataGridView1.SelectedRows(i).Cells(5).Value.ToString)
                             sqlcomm.Parameters.AddWithValue("@opzionale", DataGridView1.SelectedRows(i).Cells(6).Value.ToString)
                             sqlreader = sqlcomm.ExecuteNonQuery()
+                            transazione.Commit()
                         Catch ex As Exception
-                            Dim stringazang = ex
+                            transazione.Rollback()
+                            errore = ex
                         End Try
                         If TreeView1.Nodes(a).Text = "eltavex1" Then
                             Zangolare1 = "UPDATE dbo.ElencoPersone SET Full_Name = @fullname, Other_code = @othercode, Categoria = @categoria, Opzionale = @opzionale WHERE Username Like 'eltavex%' AND Code_ID = @codeid AND Other_code NOT LIKE 'XXX%' AND Categoria NOT LIKE 'XXX%'"
@@ -273,7 +278,11 @@ aggiorna:
             Next
             Timer1.Stop()
             Timer1.Start()
-            MsgBox("Nomi Copiati la tabella verrà aggiornata tra 10 minuti")
+            If errore IsNot Nothing Then
+                MsgBox(errore.ToString)
+            Else
+                MsgBox("Nomi Copiati la tabella verrà aggiornata tra 10 minuti")
+            End If
             For a As Integer = 0 To TreeView1.Nodes.Count - 1
                 If TreeView1.Nodes(a).Checked = True Then
                     TreeView1.Nodes(a).Checked = False

@@ -337,8 +337,8 @@ Partial Public Class Form9
     End Sub
 
     ''' <summary>
-    ''' Saves the bare barcode of each selected row with no caption, photo or size options. Only
-    ''' Code_128 and Code_39 set a format here.
+    ''' Saves the bare barcode of each selected row with no caption, photo or size options, in the
+    ''' format chosen in ComboBox2.
     ''' </summary>
     Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
         Dim writer As New ZXing.BarcodeWriter
@@ -347,6 +347,8 @@ Partial Public Class Form9
                 writer.Format = ZXing.BarcodeFormat.CODE_128
             Case "Code_39"
                 writer.Format = ZXing.BarcodeFormat.CODE_39
+            Case "QR_code"
+                writer.Format = ZXing.BarcodeFormat.QR_CODE
 
         End Select
 

@@ -129,6 +129,24 @@ Public Class Form9Test
         End Try
     End Sub
 
+    ' Button10 saves the bare code of the selected person in the format chosen, QR code included.
+    <Fact>
+    Public Sub IlCodiceQrDelNominativoSelezionatoVieneSalvato()
+        Dim rilevatore = Terminale.Avvia("000001;ROSSI MARIO")
+        Dim cartella = Path.Combine(Terminale.Cartella, "Badge")
+        Directory.CreateDirectory(cartella)
+        Dim elenco = ApriElenco(rilevatore)
+        Try
+            elenco.DataGridView1.Rows(0).Selected = True
+            elenco.TextBox1.Text = cartella
+            elenco.ComboBox2.Text = "QR_code"
+            elenco.Button10.PerformClick()
+            Assert.True(File.Exists(Path.Combine(cartella, "000001-ROSSI MARIO.jpg")))
+        Finally
+            elenco.Close()
+        End Try
+    End Sub
+
     ' "Carica foto" (Button20) keeps the photo of the selected person as <code>.jpg in
     ' FotoIdentificativa and shows it; "Elimina foto" (Button17) removes it.
     <Fact>
