@@ -165,10 +165,12 @@ Public Class Form1EventiTest
         File.Delete(Path.Combine(Application.StartupPath, "nircmd.log"))
         Terminale.Avvia("000001;ROSSI MARIO")
         Dim registro = Path.Combine(Application.StartupPath, "nircmd.log")
-        Terminale.AttendiFinche(Function() File.Exists(registro) AndAlso File.ReadAllLines(registro).Length = 2, 15000)
+        ' The wake-up click (setcursor 250 250, from mm.txt) may come first, so the wait is for Timer25's.
+        Dim diTimer25 As Predicate(Of String) = Function(r) Text.RegularExpressions.Regex.IsMatch(r, "^setcursor \d+ 33$")
+        Terminale.AttendiFinche(Function() File.Exists(registro) AndAlso File.ReadAllLines(registro).Any(Function(r) diTimer25(r)) AndAlso File.ReadAllLines(registro).Contains("sendmouse left click"), 15000)
         Dim righe = File.ReadAllLines(registro)
         Assert.Contains("sendmouse left click", righe)
-        Assert.Contains(righe, Function(r) Text.RegularExpressions.Regex.IsMatch(r, "^setcursor \d+ 33$"))
+        Assert.Contains(righe, diTimer25)
     End Sub
 
     ' gardenia: a card's fiscal code, letters and all, stamps its person.
